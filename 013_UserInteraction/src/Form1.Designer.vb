@@ -1,0 +1,161 @@
+Partial Class Form1
+#Region "Windows Form Designer generated code "
+    Inherits System.Windows.Forms.Form
+    Public Sub New()
+        MyBase.New()
+        'This call is required by the Windows Form Designer.
+        InitializeComponent()
+    End Sub
+    'Form overrides dispose to clean up the component list.
+    Protected Overloads Overrides Sub Dispose(ByVal Disposing As Boolean)
+        If Disposing Then
+            If Not components Is Nothing Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(Disposing)
+    End Sub
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+    Public ToolTip1 As System.Windows.Forms.ToolTip
+    Public WithEvents EnableY1 As System.Windows.Forms.CheckBox
+    Public WithEvents HelpButton_Renamed As System.Windows.Forms.Button
+    Public WithEvents Popup1 As System.Windows.Forms.MenuItem
+    Public MainMenu1 As System.Windows.Forms.MainMenu
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.
+    'Do not modify it using the code editor.
+    Friend WithEvents DynaPlot1 As DynaPlot.DynaPlot
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Me.ToolTip1 = New System.Windows.Forms.ToolTip(components)
+        Me.EnableY1 = New System.Windows.Forms.CheckBox()
+        Me.HelpButton_Renamed = New System.Windows.Forms.Button()
+        Me.MainMenu1 = New System.Windows.Forms.MainMenu()
+        Me.Popup1 = New System.Windows.Forms.MenuItem()
+        Me.DynaPlot1 = New DynaPlot.DynaPlot()
+        Me.SuspendLayout
+        '
+        'EnableY1
+        '
+        Me.EnableY1.BackColor = System.Drawing.SystemColors.Control
+        Me.EnableY1.Cursor = System.Windows.Forms.Cursors.Default
+        Me.EnableY1.Font = New System.Drawing.Font("Arial", 8!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0,Byte))
+        Me.EnableY1.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.EnableY1.Location = New System.Drawing.Point(144, 360)
+        Me.EnableY1.Name = "EnableY1"
+        Me.EnableY1.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.EnableY1.Size = New System.Drawing.Size(153, 17)
+        Me.EnableY1.TabIndex = 1
+        Me.EnableY1.Text = "Show Second Y-Axis"
+        '
+        'HelpButton_Renamed
+        '
+        Me.HelpButton_Renamed.BackColor = System.Drawing.SystemColors.Control
+        Me.HelpButton_Renamed.Cursor = System.Windows.Forms.Cursors.Default
+        Me.HelpButton_Renamed.Font = New System.Drawing.Font("Arial", 8!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0,Byte))
+        Me.HelpButton_Renamed.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.HelpButton_Renamed.Location = New System.Drawing.Point(48, 352)
+        Me.HelpButton_Renamed.Name = "HelpButton_Renamed"
+        Me.HelpButton_Renamed.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.HelpButton_Renamed.Size = New System.Drawing.Size(65, 25)
+        Me.HelpButton_Renamed.TabIndex = 0
+        Me.HelpButton_Renamed.Text = "Help"
+        '
+        'MainMenu1
+        '
+        Me.MainMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.Popup1})
+        '
+        'Popup1
+        '
+        Me.Popup1.Index = 0
+        Me.Popup1.Text = "" 
+        '
+        'DynaPlot1
+        '
+        Me.DynaPlot1.Axes.XAxis.StringFrom = "-1,1"
+        Me.DynaPlot1.Axes.XAxis.TimeFormat = "d"&Global.Microsoft.VisualBasic.ChrW(10)&"T"
+        Me.DynaPlot1.Axes.Y1Axis.StringFrom = "-21"
+        Me.DynaPlot1.Axes.Y1Axis.StringTo = "220"
+        Me.DynaPlot1.Axes.Y1Axis.TimeFormat = "d"&Global.Microsoft.VisualBasic.ChrW(10)&"T"
+        Me.DynaPlot1.Axes.Y1Axis.Visible = false
+        Me.DynaPlot1.Axes.YAxis.StringFrom = "-1,1"
+        Me.DynaPlot1.Axes.YAxis.TimeFormat = "d"&Global.Microsoft.VisualBasic.ChrW(10)&"T"
+        Me.DynaPlot1.Chart.Background.Bitmap = ""
+        Me.DynaPlot1.Chart.Background.Color = System.Drawing.SystemColors.Control
+        Me.DynaPlot1.Chart.Border.Color = System.Drawing.SystemColors.ControlLightLight
+        Me.DynaPlot1.Chart.Border.ColorHighlight = System.Drawing.SystemColors.ActiveCaption
+        Me.DynaPlot1.Chart.Border.MaxWidth = 4
+        Me.DynaPlot1.Chart.Border.SizingFactor = 30
+        Me.DynaPlot1.Chart.Border.Type = DynaPlot.BorderType.Flat3D
+        Me.DynaPlot1.Chart.Border.TypeHighlight = DynaPlot.BorderType.Flat3D
+        Me.DynaPlot1.Chart.TextDescriptor.Cursor.SizingFactor = 20
+        Me.DynaPlot1.Chart.TextDescriptor.Cursor.TextColor = System.Drawing.SystemColors.ActiveCaptionText
+        Me.DynaPlot1.Chart.TextDescriptor.Legend.SizingFactor = 20
+        Me.DynaPlot1.Chart.TextDescriptor.Title.SizingFactor = 80
+        Me.DynaPlot1.Chart.TextDescriptor.Title.Text = "Title"
+        Me.DynaPlot1.Chart.TextDescriptor.XNumbers.SizingFactor = 20
+        Me.DynaPlot1.Chart.TextDescriptor.XText.MaxFontSize = 25
+        Me.DynaPlot1.Chart.TextDescriptor.XText.SizingFactor = 60
+        Me.DynaPlot1.Chart.TextDescriptor.XText.Text = "XText"
+        Me.DynaPlot1.Chart.TextDescriptor.XUnit.SizingFactor = 20
+        Me.DynaPlot1.Chart.TextDescriptor.XUnit.Text = "XUnit"
+        Me.DynaPlot1.Chart.TextDescriptor.Y1Numbers.SizingFactor = 20
+        Me.DynaPlot1.Chart.TextDescriptor.Y1Text.Orientation = - 90
+        Me.DynaPlot1.Chart.TextDescriptor.Y1Text.SizingFactor = 60
+        Me.DynaPlot1.Chart.TextDescriptor.Y1Text.Text = "Y1Text"
+        Me.DynaPlot1.Chart.TextDescriptor.Y1Unit.SizingFactor = 20
+        Me.DynaPlot1.Chart.TextDescriptor.Y1Unit.Text = "Y1Unit"
+        Me.DynaPlot1.Chart.TextDescriptor.YNumbers.SizingFactor = 20
+        Me.DynaPlot1.Chart.TextDescriptor.YText.Orientation = 90
+        Me.DynaPlot1.Chart.TextDescriptor.YText.SizingFactor = 60
+        Me.DynaPlot1.Chart.TextDescriptor.YText.Text = "YText"
+        Me.DynaPlot1.Chart.TextDescriptor.YUnit.SizingFactor = 20
+        Me.DynaPlot1.Chart.TextDescriptor.YUnit.Text = "YUnit"
+        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0,255,0), DynaPlot.LineStyle.Line0, 1))
+        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0,0,255), DynaPlot.LineStyle.Line0, 1))
+        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(255,255,0), DynaPlot.LineStyle.Line0, 1))
+        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0,255,255), DynaPlot.LineStyle.Line0, 1))
+        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(128,128,0), DynaPlot.LineStyle.Line0, 1))
+        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(255,0,255), DynaPlot.LineStyle.Line0, 1))
+        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0,192,0), DynaPlot.LineStyle.Line0, 1))
+        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0,0,128), DynaPlot.LineStyle.Line0, 1))
+        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(128,0,128), DynaPlot.LineStyle.Line0, 1))
+        Me.DynaPlot1.Legend.EnableSelection = true
+        Me.DynaPlot1.Logo = ""
+        Me.DynaPlot1.Name = "DynaPlot1"
+        Me.DynaPlot1.Plot.Background.Bitmap = ""
+        Me.DynaPlot1.Plot.Background.Color = System.Drawing.Color.Black
+        Me.DynaPlot1.Plot.Border.Color = System.Drawing.SystemColors.ControlLightLight
+        Me.DynaPlot1.Plot.Border.ColorHighlight = System.Drawing.Color.Blue
+        Me.DynaPlot1.Plot.Border.MaxWidth = 4
+        Me.DynaPlot1.Plot.Border.SizingFactor = 40
+        Me.DynaPlot1.Plot.Border.Type = DynaPlot.BorderType.Flat3D_Right
+        Me.DynaPlot1.Plot.Border.TypeHighlight = DynaPlot.BorderType.Flat3D_Right
+        Me.DynaPlot1.Plot.Pens.ActiveCursor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(255,0,0), DynaPlot.LineStyle.Line0, 1)
+        Me.DynaPlot1.Plot.Pens.InactiveCursor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(255,255,255), DynaPlot.LineStyle.Line2, 1)
+        Me.DynaPlot1.Plot.Pens.XMajor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0,128,0), DynaPlot.LineStyle.Line0, 1)
+        Me.DynaPlot1.Plot.Pens.XMinor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0,128,0), DynaPlot.LineStyle.Line1, 1)
+        Me.DynaPlot1.Plot.Pens.Y1Major = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0,0,192), DynaPlot.LineStyle.Line0, 1)
+        Me.DynaPlot1.Plot.Pens.Y1Minor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0,0,192), DynaPlot.LineStyle.Line1, 1)
+        Me.DynaPlot1.Plot.Pens.YMajor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0,128,0), DynaPlot.LineStyle.Line0, 1)
+        Me.DynaPlot1.Plot.Pens.YMinor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0,128,0), DynaPlot.LineStyle.Line1, 1)
+        Me.DynaPlot1.Size = New System.Drawing.Size(752, 344)
+        Me.DynaPlot1.TabIndex = 2
+        Me.DynaPlot1.ToleranceCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(255,255,0), DynaPlot.LineStyle.Line0, 1))
+        '
+        'Form1
+        '
+        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
+        Me.ClientSize = New System.Drawing.Size(760, 393)
+        Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.DynaPlot1, Me.EnableY1, Me.HelpButton_Renamed})
+        Me.Font = New System.Drawing.Font("Arial", 8!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0,Byte))
+        Me.Location = New System.Drawing.Point(11, 49)
+        Me.Menu = Me.MainMenu1
+        Me.Name = "Form1"
+        Me.Text = "UserInteraction"
+        Me.ResumeLayout(false)
+
+End Sub
+#End Region 
+End Class

@@ -1,0 +1,8 @@
+namespace DataSeries
+{
+    internal interface ICurveCollection
+    {
+        DynaPlot.Curve GetCurve(int index);
+        int Count { get; }
+    }
+}

@@ -1,0 +1,361 @@
+using System;
+using System.Collections;
+using System.Drawing;
+using System.Windows.Forms;
+using System.Drawing.Imaging;
+using System.Drawing.Drawing2D;
+using System.Drawing.Text;
+
+using System.Security;
+using System.Security.Policy;
+using System.Security.Permissions;
+using System.ComponentModel.Design;
+using System.ComponentModel.Design.Serialization;
+using System.Drawing.Design;
+using System.Windows.Forms.Design;
+
+namespace DynaPlot
+{
+	public partial class DynaPlot : UserControl
+	{               			
+		#region Drawing and GDI resources
+		/// <summary>
+		/// Validation runs in a fixed order: empty client area, zero ranges, log ranges, date
+		/// ranges, then uniform resolution. The first failure ends the paint.
+		/// </summary>
+		private void DrawPlot( Graphics screen, bool paintState )
+		{
+			if(DataSeries.LicenseChecker.IsUnregisteredTrial())
+				DataSeries.LicenseChecker.RegisterExtension( ComponentId, ControlTypeId );
+
+			int i;
+			// if canvas size is 0, we have a problem
+			// this can happen when for example the window is iconified
+			if ( ClientRectangle.Width == 0 || ClientRectangle.Height == 0 )
+				return;
+			// A zero-width range on any of the three axes would make the value-to-pixel scale
+			// divide by zero, so drawing stops and an error is shown instead.
+			if (this.XAxis.From == this.XAxis.To
+				|| this.YAxes[0].From == this.YAxes[0].To
+				|| this.YAxes[1].From == this.YAxes[1].To)
+			{
+				DrawError( screen, this.ClientRectangle, ErrorCode.IllegalScaleValues );
+				return;
+			}
+			if (this.XAxis.ScaleType == ScaleType.Log)
+			{
+				// A logarithmic axis needs both ends strictly positive, since the log of zero or a
+				// negative value is undefined.
+				if (this.XAxis.From <= 0.0 || this.XAxis.To <= 0.0)
+				{
+					DrawError( screen, this.ClientRectangle, ErrorCode.IllegalScaleValues );
+					return;
+				}
+			}
+			if (this.XAxis.Annotation == AnnotationType.DateTime)
+			{
+				// Only From is range-checked against DateTime; To is not, so a valid From with an
+				// out-of-range To still passes here. The cast is taken after multiplying days by
+				// ticks per day.
+				if ((long)(this.XAxis.From * DynaPlot.OneDayTicks) < DateTime.MinValue.Ticks
+					|| (long)(this.XAxis.From * DynaPlot.OneDayTicks) > DateTime.MaxValue.Ticks)
+				{
+					DrawError( screen, this.ClientRectangle, ErrorCode.IllegalTimeScaleValues );
+					return;
+				}
+			}
+			// The loop covers exactly two Y axes, indices 0 and 1; YAxes must hold at least that
+			// many.
+			for (i = 0; i < 2; i++)
+			{
+				if (this.YAxes[i].ScaleType == ScaleType.Log)
+				{
+					if (this.YAxes[i].From <= 0.0 || this.YAxes[i].To <= 0.0)
+					{
+						DrawError( screen, this.ClientRectangle, ErrorCode.IllegalScaleValues );
+						return;
+					}
+				}
+				if (this.YAxes[i].Annotation == AnnotationType.DateTime)
+				{
+					if ((long)(this.YAxes[i].From * DynaPlot.OneDayTicks) < DateTime.MinValue.Ticks
+						|| (long)(this.YAxes[i].From * DynaPlot.OneDayTicks) > DateTime.MaxValue.Ticks)
+					{
+						DrawError( screen, this.ClientRectangle, ErrorCode.IllegalTimeScaleValues );
+						return;
+					}
+				}
+			}
+			// Checked before the bitmap is built so the error path draws straight to the screen;
+			// the later check after ChartStyle.Paint throws rather than drawing an error.
+			if (!this.HasUniformResolution())
+			{
+				DrawError( screen, this.ClientRectangle, ErrorCode.InequalScaling );
+				return;
+			}
+
+			// The bitmap is reused across paints and rebuilt only when the client size changes, so
+			// a resize always gets a buffer of matching size.
+			if ((this.plotBitmap == null) || this.plotBitmap.Width != this.ClientRectangle.Width 
+				|| this.plotBitmap.Height != this.ClientRectangle.Height)
+				this.plotBitmap = new Bitmap(this.ClientRectangle.Width, this.ClientRectangle.Height);
+
+			Graphics g = Graphics.FromImage( plotBitmap );
+			
+			ChartStyle.Paint( g, this.ClientRectangle, paintState, this.Focused );
+			if (!this.HasUniformResolution())
+				throw new Exception( ErrorCode.InequalScaling );
+			DrawAxes( g, this.ClientRectangle );
+			DrawOverlay( g );
+			DrawCurves( g, false );
+			DrawMarkers( g );
+			// The whole frame is composed off-screen and copied in one step, so the selection
+			// frame and cursor pixels drawn afterwards go onto the screen on top of it, not into
+			// the bitmap.
+			screen.DrawImageUnscaled( plotBitmap, 0, 0 );
+			UpdateCursorPixels(screen);
+			if ((isDragging && frameDrawn) || cursorModeActive)
+				DrawSelectionFrame();
+			g.Dispose();
+			
+			// Markers are reset only after the bitmap reaches the screen, so every paint starts
+			// them from a clean state.
+			for (i = 0; i < markers.Count; i++)
+				markers[i].Reset();
+			
+			if (this.Focused)
+				HighlightMarkerAt( lastMousePosition );
+		}
+
+		private void DrawSideLabel( Graphics graphics, int top, int left, int right )
+		{
+			int i;
+			Point pt;
+			ArrayList sArray = new ArrayList();
+			char[] separators = new char[3]{ '\n', '\r', '\0' };
+			char[] delimiters = separators;
+			SizeF size = new SizeF();
+			// Each line break character starts a new line, so a CR LF pair also yields an empty
+			// line between them.
+			DataSeries.DrawingUtils.SplitIntoList( this.CaptionText.Text, sArray, delimiters );
+			int startYpos = top + this.CaptionText.GetFramingRect().Height / 2;
+			int schmittlength = this.CaptionText.GetTextSize().Height / 8;
+			int ypos = startYpos + schmittlength;
+			int xcenter = (right + left) / 2;
+			Rectangle br = this.CaptionText.GetFramingRect();
+			int startXpos = xcenter + br.Width / 2;
+			pt = CaptionText.GetTransformedOrigin();
+			i = 0;
+			foreach ( string str in sArray )
+			{
+				int lx;
+				if ( CaptionText.Orientation == 0 )
+				{
+					size = DataSeries.DrawingUtils.MeasureMultilineText( graphics, str, CaptionText.Font );
+					lx = ( int ) ( startXpos - size.Width / 2.0f );
+					lx = DataSeries.DrawingUtils.maxint( left, lx );
+				}
+				else
+					lx = (right + left) / 2;
+				// Each line moves by the transformed origin, so rotated text steps along its own
+				// direction rather than straight down.
+				this.CaptionText.Draw( lx + i * pt.X, ypos + i * pt.Y, str, graphics );
+				i++;
+			}
+			return;
+		}
+		private void DrawTopLabel( Graphics graphics, int ybase )
+		{
+			int i;
+			Point pt;
+			ArrayList sArray = new ArrayList();
+			char[] delimiters;
+			SizeF size = new SizeF();
+			char[] separators = new char[3]{ '\n', '\r', '\0' };
+			char[] delimiters1 = separators;
+			delimiters = delimiters1;
+			DataSeries.DrawingUtils.SplitIntoList( Title.Text, sArray, delimiters );
+			int xstart = (plotArea.Right + plotArea.Left) / 2 + Title.GetFramingRect().Width / 2;
+			int ystart = ybase - Title.GetFramingRect().Height / 2;
+			pt = Title.GetTransformedOrigin();
+			i = 0;
+			foreach ( string str in sArray )
+			{
+				int lx;
+				if ( Title.Orientation == 0 )
+				{
+					size = DataSeries.DrawingUtils.MeasureMultilineText( graphics, str, Title.Font );
+					lx = ( int ) ( xstart - size.Width / 2.0f );
+					lx = DataSeries.DrawingUtils.maxint( plotArea.Left, lx );
+				}
+				else
+					lx = (plotArea.Right + plotArea.Left) / 2;
+				// A title line wider than the plot area is skipped rather than clipped.
+				if ( size.Width < plotArea.Width )
+					this.Title.Draw( lx + i * pt.X, ystart + i * pt.Y, str, graphics );
+				i++;
+			}
+			return;
+		}
+		private void DrawLeftLabels( Graphics graphics, int xpos, int index )
+		{
+			int s;
+			ArrayList sArray = new ArrayList();
+			char[] delimiters;
+			int ystart, ytrack, width;
+			string str;
+
+			char[] separators = new char[3]{ '\n', '\r', '\0' };
+			char[] delimiters1 = separators;
+			delimiters = delimiters1;
+
+			ystart = plotArea.Bottom;
+			ytrack = plotArea.Top;
+
+			DataSeries.DrawingUtils.SplitIntoList( this.ScaleTexts[index].Text, sArray, delimiters );
+			s = ScaleTexts[index].GetTextSize().Height;
+
+			foreach ( string line in sArray )
+			{
+				str = line;
+				width = ScaleTexts[index].MeasureRotatedWidth( str, graphics );
+				DataSeries.DrawingUtils.MeasureMultilineText( graphics, str, ScaleTexts[index].Font );
+				// The sign of the cosine decides on which side of the axis text grows, so xpos
+				// moves by one text height to the right or to the left per line.
+				if ( ScaleTexts[index].IsCosPositive() )
+				{
+					ScaleTexts[index].Draw( xpos, ( ystart + ytrack + width -
+						ScaleTexts[index].GetFramingRect().Height ) / 2, str, graphics );
+					xpos += s;
+				}
+				else
+				{
+					ScaleTexts[index].Draw( xpos, ( ystart + ytrack - width +
+						ScaleTexts[index].GetFramingRect().Height ) / 2, str, graphics );
+					xpos -= s;
+				}
+			}
+			return;
+		}
+		
+		private void DrawBottomLabel( Graphics graphics, int xcenter, int ybase )
+		{
+			int ypos, xpos, i;
+			ArrayList sArray = new ArrayList();
+			char[] delimiters;
+			Point pt;
+
+			char[] separators = new char[3]{ '\n', '\r', '\0' };
+			char[] delimiters1 = separators;
+			delimiters = delimiters1;
+			DataSeries.DrawingUtils.SplitIntoList( this.FooterText.Text, sArray, delimiters );
+				ypos = ybase - 
+					this.FooterText.GetFramingRect().Height / 2 - 2;
+			xpos = xcenter - this.FooterText.GetFramingRect().Width / 2 - 
+				this.FooterText.GetTextSize().Width / 2;
+			pt = FooterText.GetTransformedOrigin();
+
+			i = 0;
+			foreach(string s2 in sArray)
+			{
+				DataSeries.DrawingUtils.MeasureMultilineText( graphics, s2, 
+					FooterText.Font );
+				// Footer lines that would start at or left of the plot area are not drawn.
+				if ( xpos + i * pt.X > plotArea.Left )
+					FooterText.Draw( xpos + i * pt.X, ypos + i * pt.Y, 
+						s2, graphics );
+				i++;
+			}
+		} 
+
+		private void DrawBottomLabels( Graphics graphics, int ybase, int xpos, int index )
+		{
+			int ystart, i, assignedWidth;
+			Point pt;
+			ArrayList sArray = new ArrayList();
+			char[] delimiters;
+			string str;
+			char[] separators = new char[3]{ '\n', '\r', '\0' };
+			char[] delimiters1 = separators;
+			delimiters = delimiters1;
+
+			DataSeries.DrawingUtils.SplitIntoList( CenterTexts[index].Text, sArray, delimiters );
+			xpos += CenterTexts[index].GetFramingRect().Width / 2;
+			ystart = ybase + 
+				CenterTexts[index].GetFramingRect().Height / 2 +
+				CenterTexts[index].GetTextSize().Height / 2;
+			assignedWidth = CenterTexts[index].GetFramingRect().Width;
+
+			pt = CenterTexts[index].GetTransformedOrigin();
+			i = 0;
+
+			foreach(string line in sArray)
+			{
+				str = line;
+				DataSeries.DrawingUtils.MeasureMultilineText( graphics, str, 
+					CenterTexts[index].Font );
+				// Only the first centre text is limited to the plot's right edge; other indices
+				// always draw.
+				if ( index != 0 || xpos + i * pt.X + assignedWidth < plotArea.Right )
+					CenterTexts[index].Draw( xpos + i * pt.X, ystart + i * pt.Y, 
+						str, graphics );
+				i++;
+			}
+			// When the first centre text reaches past the middle between the plot left edge and
+			// the caption, autoScaling is switched off.
+			if ( index == 0 && xpos + i * pt.X + assignedWidth >
+				( plotArea.Left + plotArea.Right - CaptionText.GetFramingRect().Width ) / 2 )
+				autoScaling = false;
+		}
+
+		private void DrawAxisTicks( Graphics graphics, Pen pen, int x, int length, int y )
+		{
+			if (XAxis.TickMarks )
+				DataSeries.DrawingUtils.DrawSegment(graphics, pen, x, y + length, x, y);
+		}
+		private void DrawTickMarks( Graphics graphics, Pen pen, int length, int y, int index )
+		{
+			if(YAxes[index].TickMarks)
+			{
+				int x;
+				// Index 0 is the left Y axis, with ticks pointing outward to the left; any other
+				// index uses the right edge with ticks pointing to the right.
+				if (index == 0)
+				{
+					x = Layout.GetLeft();
+					int newx = x - length;
+					DataSeries.DrawingUtils.DrawSegment(graphics, pen, x, y,
+						newx, y);
+				}
+				else
+				{
+					x = Layout.GetRight();
+					int newx = x + length;
+					DataSeries.DrawingUtils.DrawSegment(graphics, pen, x, y,
+						newx , y);
+				}
+			}
+		}
+
+		private void DrawOverlay( Graphics graphics )
+		{
+			// With a valid licence the legend text is drawn at the bottom right and the back
+			// buffer image is skipped.
+			if ( DataSeries.LicenseChecker.CheckLicense( ComponentId ) )
+			{
+				int x = Layout.GetRight();
+				int y = Layout.GetBottom();
+				LegendText.Draw( x, y, LegendText.Text, graphics );
+				return;
+			}
+			if ( backBuffer != null && isDrawing )
+			{
+				graphics.DrawImage( backBuffer, new Point(
+					Layout.Bounds.Right - (
+					(Image)backBuffer).Size.Width,
+					Layout.Bounds.Top));
+			}
+		}
+		#endregion
+	} // of class
+} // of ns

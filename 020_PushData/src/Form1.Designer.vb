@@ -1,0 +1,151 @@
+Option Strict Off
+Option Explicit On
+Partial Class Form1
+	Inherits System.Windows.Forms.Form
+	Public ToolTip1 As System.Windows.Forms.ToolTip
+	Public WithEvents HelpButton_Renamed As System.Windows.Forms.Button
+	Public WithEvents CheckAbsoluteTime As System.Windows.Forms.CheckBox
+	Public WithEvents Command1 As System.Windows.Forms.Button
+	Friend WithEvents DynaPlot1 As DynaPlot.DynaPlot
+#Region "Windows Form Designer generated code "
+	Public Sub New()
+		MyBase.New()
+		'This call is required by the Windows Form Designer.
+		InitializeComponent()
+	End Sub
+	'Form overrides dispose to clean up the component list.
+	Protected Overloads Overrides Sub Dispose(ByVal Disposing As Boolean)
+		If Disposing Then
+			If Not components Is Nothing Then
+				components.Dispose()
+			End If
+		End If
+		MyBase.Dispose(Disposing)
+	End Sub
+	'Required by the Windows Form Designer
+	Private components As System.ComponentModel.IContainer
+	'NOTE: The following procedure is required by the Windows Form Designer
+	'It can be modified using the Windows Form Designer.
+	'Do not modify it using the code editor.
+	<System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+		Me.components = New System.ComponentModel.Container()
+		Me.ToolTip1 = New System.Windows.Forms.ToolTip(components)
+		Me.HelpButton_Renamed = New System.Windows.Forms.Button
+		Me.CheckAbsoluteTime = New System.Windows.Forms.CheckBox
+		Me.Command1 = New System.Windows.Forms.Button
+		Me.DynaPlot1 = New DynaPlot.DynaPlot
+		Me.SuspendLayout()
+		Me.HelpButton_Renamed.BackColor = System.Drawing.SystemColors.Control
+		Me.HelpButton_Renamed.Cursor = System.Windows.Forms.Cursors.Default
+		Me.HelpButton_Renamed.Font = New System.Drawing.Font("Arial", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.HelpButton_Renamed.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.HelpButton_Renamed.Location = New System.Drawing.Point(8, 232)
+		Me.HelpButton_Renamed.Name = "HelpButton_Renamed"
+		Me.HelpButton_Renamed.RightToLeft = System.Windows.Forms.RightToLeft.No
+		Me.HelpButton_Renamed.Size = New System.Drawing.Size(65, 25)
+		Me.HelpButton_Renamed.TabIndex = 2
+		Me.HelpButton_Renamed.Text = "Help"
+		Me.CheckAbsoluteTime.BackColor = System.Drawing.SystemColors.Control
+		Me.CheckAbsoluteTime.Cursor = System.Windows.Forms.Cursors.Default
+		Me.CheckAbsoluteTime.Font = New System.Drawing.Font("Arial", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.CheckAbsoluteTime.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.CheckAbsoluteTime.Location = New System.Drawing.Point(176, 240)
+		Me.CheckAbsoluteTime.Name = "CheckAbsoluteTime"
+		Me.CheckAbsoluteTime.RightToLeft = System.Windows.Forms.RightToLeft.No
+		Me.CheckAbsoluteTime.Size = New System.Drawing.Size(73, 17)
+		Me.CheckAbsoluteTime.TabIndex = 1
+		Me.CheckAbsoluteTime.Text = "Abs. Time"
+		Me.Command1.BackColor = System.Drawing.SystemColors.Control
+		Me.Command1.Cursor = System.Windows.Forms.Cursors.Default
+		Me.Command1.Font = New System.Drawing.Font("Arial", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.Command1.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.Command1.Location = New System.Drawing.Point(88, 232)
+		Me.Command1.Name = "Command1"
+		Me.Command1.RightToLeft = System.Windows.Forms.RightToLeft.No
+		Me.Command1.Size = New System.Drawing.Size(65, 25)
+		Me.Command1.TabIndex = 0
+		Me.Command1.Text = "Stop"
+		Me.DynaPlot1.Axes.XAxis.StringFrom = "-1,1"
+		Me.DynaPlot1.Axes.XAxis.TimeFormat = "d" & Global.Microsoft.VisualBasic.ChrW(10) & "T"
+		Me.DynaPlot1.Axes.Y1Axis.StringFrom = "-21"
+		Me.DynaPlot1.Axes.Y1Axis.StringTo = "220"
+		Me.DynaPlot1.Axes.Y1Axis.TimeFormat = "d" & Global.Microsoft.VisualBasic.ChrW(10) & "T"
+		Me.DynaPlot1.Axes.Y1Axis.Visible = False
+		Me.DynaPlot1.Axes.YAxis.StringFrom = "-1,1"
+		Me.DynaPlot1.Axes.YAxis.TimeFormat = "d" & Global.Microsoft.VisualBasic.ChrW(10) & "T"
+		Me.DynaPlot1.Chart.Background.Bitmap = ""
+		Me.DynaPlot1.Chart.Background.Color = System.Drawing.SystemColors.Control
+		Me.DynaPlot1.Chart.Border.Color = System.Drawing.SystemColors.ControlLightLight
+		Me.DynaPlot1.Chart.Border.ColorHighlight = System.Drawing.SystemColors.ActiveCaption
+		Me.DynaPlot1.Chart.Border.MaxWidth = 4
+		Me.DynaPlot1.Chart.Border.SizingFactor = 30
+		Me.DynaPlot1.Chart.Border.Type = DynaPlot.BorderType.SunkenOuter
+		Me.DynaPlot1.Chart.Border.TypeHighlight = DynaPlot.BorderType.SunkenOuter
+		Me.DynaPlot1.Chart.TextDescriptor.Cursor.SizingFactor = 20
+		Me.DynaPlot1.Chart.TextDescriptor.Cursor.TextColor = System.Drawing.SystemColors.ActiveCaptionText
+		Me.DynaPlot1.Chart.TextDescriptor.Legend.SizingFactor = 20
+		Me.DynaPlot1.Chart.TextDescriptor.Title.SizingFactor = 80
+		Me.DynaPlot1.Chart.TextDescriptor.Title.Text = "Title"
+		Me.DynaPlot1.Chart.TextDescriptor.XNumbers.SizingFactor = 20
+		Me.DynaPlot1.Chart.TextDescriptor.XText.FontName = "MS Sans Serif"
+		Me.DynaPlot1.Chart.TextDescriptor.XText.MaxFontSize = 25
+		Me.DynaPlot1.Chart.TextDescriptor.XText.SizingFactor = 60
+		Me.DynaPlot1.Chart.TextDescriptor.XText.Text = "XText"
+		Me.DynaPlot1.Chart.TextDescriptor.XUnit.SizingFactor = 20
+		Me.DynaPlot1.Chart.TextDescriptor.XUnit.Text = "XUnit"
+		Me.DynaPlot1.Chart.TextDescriptor.Y1Numbers.SizingFactor = 20
+		Me.DynaPlot1.Chart.TextDescriptor.Y1Text.Orientation = -90
+		Me.DynaPlot1.Chart.TextDescriptor.Y1Text.SizingFactor = 60
+		Me.DynaPlot1.Chart.TextDescriptor.Y1Text.Text = "Y1Text"
+		Me.DynaPlot1.Chart.TextDescriptor.Y1Unit.SizingFactor = 20
+		Me.DynaPlot1.Chart.TextDescriptor.Y1Unit.Text = "Y1Unit"
+		Me.DynaPlot1.Chart.TextDescriptor.YNumbers.SizingFactor = 20
+		Me.DynaPlot1.Chart.TextDescriptor.YText.Orientation = 90
+		Me.DynaPlot1.Chart.TextDescriptor.YText.SizingFactor = 60
+		Me.DynaPlot1.Chart.TextDescriptor.YText.Text = "YText"
+		Me.DynaPlot1.Chart.TextDescriptor.YUnit.SizingFactor = 20
+		Me.DynaPlot1.Chart.TextDescriptor.YUnit.Text = "YUnit"
+		Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Solid, 1))
+		Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer)), DynaPlot.LineStyle.Solid, 1))
+		Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Solid, 1))
+		Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer)), DynaPlot.LineStyle.Solid, 1))
+		Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Solid, 1))
+		Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer)), DynaPlot.LineStyle.Solid, 1))
+		Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Solid, 1))
+		Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(128, Byte), Integer)), DynaPlot.LineStyle.Solid, 1))
+		Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(128, Byte), Integer)), DynaPlot.LineStyle.Solid, 1))
+		Me.DynaPlot1.Legend.EnableSelection = True
+		Me.DynaPlot1.Location = New System.Drawing.Point(8, 16)
+		Me.DynaPlot1.Logo = ""
+		Me.DynaPlot1.Name = "DynaPlot1"
+		Me.DynaPlot1.Plot.Background.Bitmap = ""
+		Me.DynaPlot1.Plot.Background.Color = System.Drawing.Color.Black
+		Me.DynaPlot1.Plot.Border.Color = System.Drawing.SystemColors.ControlLightLight
+		Me.DynaPlot1.Plot.Border.ColorHighlight = System.Drawing.Color.Blue
+		Me.DynaPlot1.Plot.Border.MaxWidth = 4
+		Me.DynaPlot1.Plot.Border.SizingFactor = 40
+		Me.DynaPlot1.Plot.Border.Type = DynaPlot.BorderType.SunkenInner
+		Me.DynaPlot1.Plot.Border.TypeHighlight = DynaPlot.BorderType.SunkenInner
+		Me.DynaPlot1.Plot.Pens.ActiveCursor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Solid, 1)
+		Me.DynaPlot1.Plot.Pens.InactiveCursor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer)), DynaPlot.LineStyle.Dashed, 1)
+		Me.DynaPlot1.Plot.Pens.XMajor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Solid, 1)
+		Me.DynaPlot1.Plot.Pens.XMinor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Dotted, 1)
+		Me.DynaPlot1.Plot.Pens.Y1Major = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(192, Byte), Integer)), DynaPlot.LineStyle.Solid, 1)
+		Me.DynaPlot1.Plot.Pens.Y1Minor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(192, Byte), Integer)), DynaPlot.LineStyle.Dotted, 1)
+		Me.DynaPlot1.Plot.Pens.YMajor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Solid, 1)
+		Me.DynaPlot1.Plot.Pens.YMinor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Dotted, 1)
+		Me.DynaPlot1.Size = New System.Drawing.Size(560, 200)
+		Me.DynaPlot1.TabIndex = 3
+		Me.DynaPlot1.ToleranceCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Solid, 1))
+		Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
+		Me.ClientSize = New System.Drawing.Size(594, 265)
+		Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.DynaPlot1, Me.HelpButton_Renamed, Me.CheckAbsoluteTime, Me.Command1})
+		Me.Font = New System.Drawing.Font("Arial", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+		Me.Location = New System.Drawing.Point(4, 23)
+		Me.Name = "Form1"
+		Me.Text = "PushData"
+		Me.ResumeLayout(False)
+
+	End Sub
+#End Region 
+End Class

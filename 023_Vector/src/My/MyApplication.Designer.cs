@@ -1,0 +1,12 @@
+namespace Vector.My;
+
+[global::System.CodeDom.Compiler.GeneratedCodeAttribute("MyTemplate", "8.0.0.0")]
+[global::System.ComponentModel.EditorBrowsableAttribute(global::System.ComponentModel.EditorBrowsableState.Never)]
+internal partial class MyApplication : global::Microsoft.VisualBasic.ApplicationServices.ConsoleApplicationBase
+{
+    [global::System.Diagnostics.DebuggerNonUserCodeAttribute]
+    public MyApplication()
+        : base(global::Microsoft.VisualBasic.ApplicationServices.AuthenticationMode.Windows)
+    {
+    }
+}
