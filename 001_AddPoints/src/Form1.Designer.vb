@@ -47,8 +47,8 @@ Partial Class Form1
         Me.DynaPlot1.Chart.Border.ColorHighlight = System.Drawing.SystemColors.ActiveCaption
         Me.DynaPlot1.Chart.Border.MaxWidth = 4
         Me.DynaPlot1.Chart.Border.SizingFactor = 30
-        Me.DynaPlot1.Chart.Border.Type = DynaPlot.BorderType.Etched
-        Me.DynaPlot1.Chart.Border.TypeHighlight = DynaPlot.BorderType.Etched
+        Me.DynaPlot1.Chart.Border.Type = DynaPlot.BorderType.EtchedIn
+        Me.DynaPlot1.Chart.Border.TypeHighlight = DynaPlot.BorderType.EtchedIn
         Me.DynaPlot1.Chart.TextDescriptor.Cursor.SizingFactor = 20
         Me.DynaPlot1.Chart.TextDescriptor.Cursor.TextColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.DynaPlot1.Chart.TextDescriptor.Legend.SizingFactor = 20

@@ -9,6 +9,58 @@ namespace DataSeries
     private DynaPlot.LegendItemType itemType;
     private System.Drawing.Rectangle bounds;
     private int order;
+    private bool highlighted=false;
+
+    internal LegendEntry(DynaPlot.DataCurve curve, int order)
+    {
+      this.dataCurve=curve;
+      this.itemType=DynaPlot.LegendItemType.DataCurve;
+      this.order=order;
+    }
+
+    internal LegendEntry(DynaPlot.ToleranceCurve curve, int order)
+    {
+      this.toleranceCurve=curve;
+      this.itemType=DynaPlot.LegendItemType.ToleranceCurve;
+      this.order=order;
+    }
+
+    internal LegendEntry(DynaPlot.DataBitmap bitmap, int order)
+    {
+      this.dataBitmap=bitmap;
+      this.itemType=DynaPlot.LegendItemType.DataBitmap;
+      this.order=order;
+    }
+
+    /// <summary>
+    /// Index of the item in its own collection (data curves, tolerance curves or bitmaps).
+    /// </summary>
+    internal int GetIndex()
+    {
+      switch( this.itemType )
+      {
+        case DynaPlot.LegendItemType.DataCurve:
+          return this.dataCurve.Index;
+        case DynaPlot.LegendItemType.DataBitmap:
+          return this.dataBitmap.Index;
+        case DynaPlot.LegendItemType.ToleranceCurve:
+          return this.toleranceCurve.Index;
+      }
+      return -1;
+    }
+
+    internal void Highlight()
+    {
+      this.highlighted=true;
+    }
+
+    internal bool IsHighlighted
+    {
+      get
+      {
+        return this.highlighted;
+      }
+    }
     internal DynaPlot.LegendItemType ItemType
     {
       get

@@ -33,6 +33,22 @@ namespace DataSeries
         private int licenseCode;
         private Guid productGuid;
 
+        internal LicenseManager(Guid productId)
+        {
+            productGuid = productId;
+            cipherKeyGuid = productId;
+            registryPathPrefix = DynaPlot.Text.TextShifter.ShiftCharacters("", 1540283329);
+            registryPathSuffix = DynaPlot.Text.TextShifter.ShiftCharacters("", 703712894);
+            installDateValueName = DynaPlot.Text.TextShifter.ShiftCharacters("", 1219375562);
+            licenseKeyValueName = DynaPlot.Text.TextShifter.ShiftCharacters("", 1832016447);
+            machineKeyValueName = DynaPlot.Text.TextShifter.ShiftCharacters("", 411857306);
+            userKeyValueName = DynaPlot.Text.TextShifter.ShiftCharacters("", 967301155);
+            licenseCodeValueName = DynaPlot.Text.TextShifter.ShiftCharacters("", 1375094608);
+            LicenseKey = "";
+            MachineKey = "";
+            UserKey = "";
+        }
+
         // Format a GUID, the result is uppercase, and it is enclosed within curlies
         internal static string FormatGuid(Guid guid)
         {

@@ -92,7 +92,7 @@ length, StoreAction action)
         /// </summary>
         private int PrepareRange(int start, ref int length, StoreAction action, ref int overflow)
         {
-            if (action == StoreAction.SET)
+            if (action == StoreAction.NEW)
             {
                 this.Resize(start + length);
             }
@@ -238,6 +238,82 @@ length, StoreAction action)
         internal void AddTrack(CurveSettings track)
         {
             base.List.Add(track);
+        }
+
+        /// <summary>
+        /// Merges two track lists of one curve. Each list alternates in- and out-of-tolerance tracks,
+        /// starting in tolerance; a track holds its point count and the crossing that ends it (the
+        /// last track has none), and an empty list means the whole curve is in tolerance. A point of
+        /// the result is out of tolerance where it is out in either list, so the result is split at
+        /// the crossings of both where that state changes.
+        /// </summary>
+        internal static TrackCollection Merge(TrackCollection first, TrackCollection second)
+        {
+            if (first == null || first.Count == 0)
+                return second;
+            if (second == null || second.Count == 0)
+                return first;
+
+            System.Collections.ArrayList bounds = new System.Collections.ArrayList();
+            int total = CollectBounds(first, 0, bounds);
+            CollectBounds(second, 1, bounds);
+            // Stable order along the curve: the first list's crossing comes first at a tie.
+            bounds.Sort(System.Collections.Comparer.Default);
+
+            TrackCollection result = new TrackCollection();
+            bool[] outside = new bool[2];
+            bool wasOutside = false;
+            int start = 0;
+            foreach (TrackBound bound in bounds)
+            {
+                outside[bound.Source] = !outside[bound.Source];
+                bool isOutside = outside[0] || outside[1];
+                if (isOutside == wasOutside)
+                    continue;
+                result.AddTrack(new CurveSettings(bound.Position - start, bound.Track.Minimum, bound.Track.Maximum,
+                    bound.Track.Color, bound.Track.Style));
+                start = bound.Position;
+                wasOutside = isOutside;
+            }
+            if (result.Count > 0)
+                result.AddTrack(new CurveSettings(total - start, 0.0, 0.0));
+            return result;
+        }
+
+        private static int CollectBounds(TrackCollection tracks, int source, System.Collections.ArrayList bounds)
+        {
+            int position = 0;
+            for (int i = 0; i < tracks.Count; i++)
+            {
+                position += tracks[i].Index;
+                if (i < tracks.Count - 1)
+                    bounds.Add(new TrackBound(position, source, bounds.Count, tracks[i]));
+            }
+            return position;
+        }
+
+        private class TrackBound : System.IComparable
+        {
+            internal readonly int Position;
+            internal readonly int Source;
+            private readonly int order;
+            internal readonly CurveSettings Track;
+
+            internal TrackBound(int position, int source, int order, CurveSettings track)
+            {
+                Position = position;
+                Source = source;
+                this.order = order;
+                Track = track;
+            }
+
+            public int CompareTo(object other)
+            {
+                TrackBound bound = (TrackBound) other;
+                if (Position != bound.Position)
+                    return Position.CompareTo(bound.Position);
+                return order.CompareTo(bound.order);
+            }
         }
     }
 

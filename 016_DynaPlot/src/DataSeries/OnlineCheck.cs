@@ -31,6 +31,10 @@ namespace DataSeries
 		private System.Windows.Forms.Button cobButton3;
 		private System.ComponentModel.Container components = null;
 
+		private void InitializeComponent()
+		{
+		}
+
 		internal AboutForm2()
 		{
 			InitializeComponent();

@@ -291,14 +291,14 @@ namespace DataSeries
 			{
 				return;
 			}
-			x2dd49c857c53aecc(graphics, outerPen, outerRect, outerThickness);
-			x437a3359b5af24f3(graphics, outerPen2, outerRect, outerThickness);
+			PlotFrame.DrawTopLeftEdge(graphics, outerPen, outerRect, outerThickness);
+			PlotFrame.DrawBottomRightEdge(graphics, outerPen2, outerRect, outerThickness);
 			// The inner band starts where the outer band ends. The background image fills only
 			// what is left inside both bands.
 			Rectangle innerRect = outerRect;
 			innerRect.Inflate(-outerThickness, -outerThickness);
-			x2dd49c857c53aecc(graphics, innerPen, innerRect, innerThickness);
-			x437a3359b5af24f3(graphics, innerPen2, innerRect, innerThickness);
+			PlotFrame.DrawTopLeftEdge(graphics, innerPen, innerRect, innerThickness);
+			PlotFrame.DrawBottomRightEdge(graphics, innerPen2, innerRect, innerThickness);
 			DrawBackground(graphics, innerRect);
 		}
 

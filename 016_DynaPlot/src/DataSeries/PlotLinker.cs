@@ -102,7 +102,7 @@ namespace DataSeries {
 
       // The edges across the linked axis are set to a minimal margin. UpdateMargins later raises
       // them to the widest value in the group.
-      if (primaryAxis == DynaPlot.AxisType.Bottom) {
+      if (primaryAxis == DynaPlot.AxisType.X) {
         SetMargin(plot, DynaPlot.Edge.Left, 1);
         SetMargin(plot, DynaPlot.Edge.Right, 1);
       }

@@ -210,7 +210,7 @@ namespace DataSeries
                 {
                     return start2;
                 }
-                state = TriState.X;
+                state = TriState.FALSE;
                 return a;
             }
 

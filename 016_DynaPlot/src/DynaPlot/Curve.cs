@@ -504,7 +504,7 @@ namespace DynaPlot
 			{
 				return this.xValues.GetValue(index);
 			}
-			if (scaleType == ScaleType.Linear)
+			if (scaleType == ScaleType.Lin)
 			{
 				return (this.xValues.GetValue(index) + this.offsetX);
 			}
@@ -517,7 +517,7 @@ namespace DynaPlot
 			{
 				return this.yValues.GetValue(index);
 			}
-			if (scaleType == ScaleType.Linear)
+			if (scaleType == ScaleType.Lin)
 			{
 				return (this.yValues.GetValue(index) + this.offsetY);
 			}
@@ -544,11 +544,11 @@ namespace DynaPlot
 		{
 			if (start < 0)
 			{
-				throw new Exception(ErrorCode.IllegalArgument);
+				throw new Exception(ErrorCode.IllegalValue);
 			}
 			if ((start + count) > this.yValues.GetCount())
 			{
-				throw new Exception(ErrorCode.IllegalArgument);
+				throw new Exception(ErrorCode.IllegalValue);
 			}
 			
 			double[] result;
@@ -1234,8 +1234,8 @@ namespace DynaPlot
 			double num = 1E+10;
 			if (this.cScaleTypeChanged != null)
 			{
-				ScaleType scaleX = this.IsLogX() ? ScaleType.Logarithmic : ScaleType.Linear;
-				ScaleType scaleY = this.IsLogY() ? ScaleType.Logarithmic : ScaleType.Linear;
+				ScaleType scaleX = this.IsLogX() ? ScaleType.Log : ScaleType.Lin;
+				ScaleType scaleY = this.IsLogY() ? ScaleType.Log : ScaleType.Lin;
 				for (int i = 0; i < this.xValues.GetCount(); i++)
 				{
 					double dx = x - this.cScaleTypeChanged.LogCoordinateX(this.GetScaledX(i, scaleX));

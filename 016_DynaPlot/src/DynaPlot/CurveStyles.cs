@@ -41,6 +41,7 @@ namespace DynaPlot
 		/// <summary>
 		/// Style flag, is set automatically when a bar graphics is to be plotted.
 		/// </summary>   
-		BandWidth = 0x40
+		BandWidth = 0x40,
+		Filled = 0x80
 	}
 }

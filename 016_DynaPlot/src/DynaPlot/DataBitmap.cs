@@ -7,7 +7,7 @@ namespace DynaPlot
     public class DataBitmap
     {
         private LegendMode legendMode = LegendMode.Selectable;
-        private BoolChangedHandler redrawHandler = null;
+        private DynaPlot.BoolChangedHandler redrawHandler = null;
         private System.Drawing.Bitmap bitmap;
         private int index;
         private string name;
@@ -19,7 +19,7 @@ namespace DynaPlot
 
         private ToggleSwitch visible = null;
 
-        internal DataBitmap(BoolChangedHandler redrawHandler, ToggleSwitchHandler visibilityHandler, string name, string fileName, double positionX, double positionY, double resolutionX, double resolutionY)
+        internal DataBitmap(DynaPlot.BoolChangedHandler redrawHandler, DynaPlot.ToggleSwitchHandler visibilityHandler, string name, string fileName, double positionX, double positionY, double resolutionX, double resolutionY)
         {
             this.redrawHandler = redrawHandler;
             visible = new ToggleSwitch(true, visibilityHandler);
@@ -174,10 +174,10 @@ namespace DynaPlot
     public class DataBitmaps : System.Collections.CollectionBase
     {
 
-        private ToggleSwitchHandler visibilityHandler;
-        private BoolChangedHandler redrawHandler = null;
+        private DynaPlot.ToggleSwitchHandler visibilityHandler;
+        private DynaPlot.BoolChangedHandler redrawHandler = null;
 
-        internal DataBitmaps(BoolChangedHandler redrawHandler, ToggleSwitchHandler visibilityHandler)
+        internal DataBitmaps(DynaPlot.BoolChangedHandler redrawHandler, DynaPlot.ToggleSwitchHandler visibilityHandler)
         {
             this.redrawHandler = redrawHandler;
             this.visibilityHandler = visibilityHandler;

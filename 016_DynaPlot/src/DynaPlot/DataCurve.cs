@@ -12,8 +12,8 @@ namespace DynaPlot
 
         private DataSeries.IPlotView plotView = null;
 
-        internal DataCurve(BoolChangedHandler redrawHandler, CurveHandler curveHandler,
-                           ToggleSwitchHandler visibilityHandler, string name,
+        internal DataCurve(DynaPlot.BoolChangedHandler redrawHandler, DynaPlot.CurveHandler curveHandler,
+                           DynaPlot.ToggleSwitchHandler visibilityHandler, string name,
                            double[] xValues, double[] yValues,
                            int colorIndex, PenStyle penStyle, PenStyle outOfBoundsPen)
         {
@@ -28,8 +28,8 @@ namespace DynaPlot
             toleranceCurves = new ToleranceCurves(null, redrawHandler, curveHandler, visibilityHandler);
         }//end of constructor for a non-function curve
 
-        internal DataCurve(BoolChangedHandler redrawHandler, CurveHandler curveHandler,
-                           ToggleSwitchHandler visibilityHandler, string name,
+        internal DataCurve(DynaPlot.BoolChangedHandler redrawHandler, DynaPlot.CurveHandler curveHandler,
+                           DynaPlot.ToggleSwitchHandler visibilityHandler, string name,
                            double start, double end, double[] values,
                            int colorIndex, PenStyle penStyle, PenStyle outOfBoundsPen)
         {
@@ -103,20 +103,20 @@ namespace DynaPlot
 
     public class DataCurves : DataSeries.ICurveCollection
     {
-        private ToggleSwitchHandler visibilityHandler;
+        private DynaPlot.ToggleSwitchHandler visibilityHandler;
         private PenStyles penStyles;
         private PenStyle outOfBoundsPen;
 
-        private CurveHandler curveHandler = null;
-        private BoolChangedHandler redrawHandler = null;
+        private DynaPlot.CurveHandler curveHandler = null;
+        private DynaPlot.BoolChangedHandler redrawHandler = null;
 
         private DataSeries.IPlotView plotView = null;
 
         private DataSeries.DataCurveCollection curves = new DataSeries.DataCurveCollection();
 
-        internal DataCurves( DataSeries.IPlotView plotView, BoolChangedHandler redrawHandler, 
-                             CurveHandler curveHandler, 
-                             ToggleSwitchHandler visibilityHandler )
+        internal DataCurves( DataSeries.IPlotView plotView, DynaPlot.BoolChangedHandler redrawHandler, 
+                             DynaPlot.CurveHandler curveHandler, 
+                             DynaPlot.ToggleSwitchHandler visibilityHandler )
 	    {
             this.plotView = plotView;
             this.redrawHandler = redrawHandler;

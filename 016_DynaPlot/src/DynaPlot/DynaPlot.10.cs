@@ -233,7 +233,7 @@ namespace DynaPlot
    for(int i=0;i<legend2.Count;i++)
    {
     Point pos = points[i];
-    s = legend2[index[i]].GetLabel();
+    s = legend2[index[i]].GetName();
 
     size = DrawingUtils.MeasureMultilineText(gr,s,this.LeftLabel.Font);
 
@@ -243,19 +243,19 @@ namespace DynaPlot
 
     switch(legend2[index[i]].ItemType)
     {
-     case LegendItemType.Curve:
-      this.DrawCurve(gr,legend2[index[i]].CurveItem.Curve,rc,rc.Left+2*spacingx+1);
+     case LegendItemType.DataCurve:
+      this.DrawCurve(gr,legend2[index[i]].dataCurve.Curve,rc,rc.Left+2*spacingx+1);
       break;
 
-     case LegendItemType.Bitmap:
-      Bitmap bm = legend2[index[i]].BitmapItem.LoadBitmap();
+     case LegendItemType.DataBitmap:
+      Bitmap bm = legend2[index[i]].dataBitmap.LoadBitmap();
       if (bm!=null)
        gr.DrawImage(bm,rc.Left,rc.Top,2*spacingx,rc.Height);
       this.LeftLabel.Draw(rc.Left+2*spacingx+1,rc.Top,s,gr);
       break;
 
      case LegendItemType.ToleranceCurve:
-      this.DrawCurve(gr,legend2[index[i]].ToleranceItem.Curve,rc,rc.Left+2*spacingx+1);
+      this.DrawCurve(gr,legend2[index[i]].toleranceCurve.Curve,rc,rc.Left+2*spacingx+1);
       break;
     }
 
@@ -288,28 +288,28 @@ namespace DynaPlot
 
    switch (curve.PointStyle)
    {
-    case PointStyle.Point:
+    case PointStyle.Dot:
      // SetPixel throws for points outside the bitmap, so the point is only set inside the plot
      // area.
      if (this.plotArea.Contains(center))
       this.plotBitmap.SetPixel(center.X,center.Y,pointPen.Color);
      break;
-    case PointStyle.Dot:
+    case PointStyle.Bullet:
      DrawingUtils.FillCircle(gr,pointPen,center,spacingy);
      break;
     case PointStyle.Circle:
      DrawingUtils.DrawCircle(gr,pointPen,center,spacingy);
      break;
-    case PointStyle.BoldSquare:
+    case PointStyle.Box:
      DrawingUtils.FillSquare(gr,pointPen,center,spacingy);
      break;
     case PointStyle.Square:
      DrawingUtils.DrawSquare(gr,pointPen,center,spacingy);
      break;
-    case PointStyle.TriangleUp:
+    case PointStyle.Triangle:
      DrawingUtils.DrawTriangleUp(gr,pointPen,center,spacingy);
      break;
-    case PointStyle.TriangleDown:
+    case PointStyle.InvertedTriangle:
      DrawingUtils.DrawTriangleDown(gr,pointPen,center,spacingy);
      break;
     case PointStyle.Diamond:
@@ -318,7 +318,7 @@ namespace DynaPlot
     case PointStyle.Cross:
      DrawingUtils.DrawCross(gr,pointPen,center,3);
      break;
-    case PointStyle.Asterisk:
+    case PointStyle.Star:
      DrawingUtils.DrawAsterisk(gr,pointPen,center,spacingy);
      break;
     case PointStyle.VerticalLine:

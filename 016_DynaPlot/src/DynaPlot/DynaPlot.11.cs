@@ -57,7 +57,7 @@ namespace DynaPlot
 							InvalidateLegendItem(hitIndex);
 							legend2[hitIndex].Highlight();
 							itemType=legend2[hitIndex].ItemType;
-							curveIndex=legend2[hitIndex].GetCurveIndex();
+							curveIndex=legend2[hitIndex].GetIndex();
 						}//if
 						OnEnterLegendRectangle(curveIndex,itemType);
 					}//if
@@ -305,7 +305,7 @@ namespace DynaPlot
         ToleranceCurves.Load(reader);
       } else
       {
-        throw new Exception(ErrorCode.NotADynaPlotFile);
+        throw new Exception(ErrorCode.BadFileFormat);
       }
       stream.Close();
       Invalidate();

@@ -245,6 +245,8 @@ namespace DynaPlot
 				license.Dispose();
 				license = null;
 			}
+			if (refreshTimer != null)
+				refreshTimer.Enable = false;
 			// Managed components are disposed only on the explicit Dispose path, never from the
 			// finalizer.
 			if (disposing && components != null)
@@ -260,8 +262,24 @@ namespace DynaPlot
 		/// </summary>
 		private static void TimerTick(object state)
 		{
-			((DynaPlot)state).OnTimer();
+			DynaPlot plot = (DynaPlot)state;
+			// The tick runs on a thread-pool thread; TimerEvent handlers change curves and controls,
+			// so the event is raised on the UI thread. A tick that comes while the last one still
+			// waits there is dropped.
+			if (plot.timerTickQueued || !plot.IsHandleCreated || plot.IsDisposed)
+				return;
+			plot.timerTickQueued = true;
+			try
+			{
+				plot.BeginInvoke(new System.Windows.Forms.MethodInvoker(delegate { plot.timerTickQueued = false; plot.OnTimer(); }));
+			}
+			catch (InvalidOperationException)
+			{
+				plot.timerTickQueued = false;
+			}
 		}
+
+		private volatile bool timerTickQueued;
 
 		/// <summary>
 		/// Legt die Defaulteigenschaften fest 

@@ -178,7 +178,7 @@ namespace DynaPlot
 
 			ranges = new System.Collections.ArrayList();
 			ranges.Insert(0, initialRange);
-			FindLabelIndices((axis == 0) ? AxisType.Y : AxisType.Y2, ref first, ref last);
+			FindLabelIndices((axis == 0) ? AxisType.Y : AxisType.Y1, ref first, ref last);
 			step = (last >= first) ? 1 : -1;
 			last = last + step;
 			title = AxisTitles[axis];
@@ -307,7 +307,7 @@ namespace DynaPlot
 			Point center = new Point(x, y);
 			switch (type)
 			{
-				case MarkerType.CrossHair:
+				case MarkerType.HairCross:
 					// The crosshair is drawn as four segments from the plot edges to the point, so
 					// it spans the whole plot area.
 					DataSeries.DrawingUtils.DrawSegment(graphics, pen, x, plotArea.Bottom, x, y);
@@ -332,7 +332,7 @@ namespace DynaPlot
 					DataSeries.DrawingUtils.DrawCircle(graphics, pen, center, size);
 					break;
 
-				case MarkerType.FilledCircle:
+				case MarkerType.Bullet:
 					// This branch fills a circle of radius size, so its bounding box is 2*size
 					// square. With size 3 at (10,10), the box is (7,7,6,6).
 					SolidBrush brush = new SolidBrush(pen.Color);
@@ -349,7 +349,7 @@ namespace DynaPlot
 					DataSeries.DrawingUtils.FillCircle(graphics, pen, center, 1);
 					break;
 
-				case MarkerType.FilledSquare:
+				case MarkerType.Box:
 					DataSeries.DrawingUtils.FillSquare(graphics, pen, center, size);
 					break;
 

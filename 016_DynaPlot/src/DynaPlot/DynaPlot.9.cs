@@ -257,7 +257,7 @@ namespace DynaPlot
 					xTransition = curve.GetXValue(start + size - 1);
 					yTransition = curve.GetYValue(start + size - 1);
 				}
-				else if (control == TransitionControl.MidPoint && size >= 1)
+				else if (control == TransitionControl.HalfwayPoint && size >= 1)
 				{
 					xTransition = curve.GetXValue(start + size - 1);
 					yTransition = curve.GetYValue(start + size - 1);
@@ -266,12 +266,12 @@ namespace DynaPlot
 					if (start + size - 1 < nPts - 1)
 					{
 						// Halfway to the first point of the next segment
-						if (xScale != ScaleType.Linear)
+						if (xScale != ScaleType.Lin)
 							xTransition = Math.Sqrt(xTransition * curve.GetXValue(start + size));
 						else
 							xTransition = 0.5 * (xTransition + curve.GetXValue(start + size));
 
-						if (yScale != ScaleType.Linear)
+						if (yScale != ScaleType.Lin)
 							yTransition = Math.Sqrt(yTransition * curve.GetYValue(start + size));
 						else
 							yTransition = 0.5 * (yTransition + curve.GetYValue(start + size));

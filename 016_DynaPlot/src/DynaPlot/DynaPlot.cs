@@ -59,14 +59,14 @@ public class Action : System.Collections.DictionaryBase
 		SetActionEntry(UIMessage.MOUSEWHEEL, false, true, false, Keys.LButton, ActionType.ScrollRight);
 		SetActionEntry(UIMessage.MOUSEWHEEL, false, true, false, Keys.RButton, ActionType.ScrollLeft);
 		
-		SetActionEntry(UIMessage.MOUSEDOWN, false, true, false, Keys.None, ActionType.EnterMouseZoom);
-		SetActionEntry(UIMessage.MOUSEDOWN, true, true, false, Keys.None, ActionType.EnterMouseZoom);
-		SetActionEntry(UIMessage.MOUSEUP, false, true, false, Keys.None, ActionType.ExitZoom);
+		SetActionEntry(UIMessage.LBUTTONDOWN, false, true, false, Keys.None, ActionType.EnterMouseZoom);
+		SetActionEntry(UIMessage.LBUTTONDOWN, true, true, false, Keys.None, ActionType.EnterMouseZoom);
+		SetActionEntry(UIMessage.LBUTTONUP, false, true, false, Keys.None, ActionType.ExitZoom);
 		// Releasing the mouse without Control cancels a drag zoom. Control alone commits it, and
 		// Control with Shift commits it on both axes.
-		SetActionEntry(UIMessage.MOUSEUP, false, false, false, Keys.None, ActionType.CancelZoom);
-		SetActionEntry(UIMessage.MOUSEUP, true, true, false, Keys.None, ActionType.ExitZoomBothAxes);
-		SetActionEntry(UIMessage.MOUSEDOWN, false, false, false, Keys.None, ActionType.MoveCursor);
+		SetActionEntry(UIMessage.LBUTTONUP, false, false, false, Keys.None, ActionType.CancelZoom);
+		SetActionEntry(UIMessage.LBUTTONUP, true, true, false, Keys.None, ActionType.ExitZoomBothAxes);
+		SetActionEntry(UIMessage.LBUTTONDOWN, false, false, false, Keys.None, ActionType.MoveCursor);
 		SetActionEntry(UIMessage.MOUSEMOVE, false, true, false, Keys.None, ActionType.MoveZoomRectangle);
 		SetActionEntry(UIMessage.MOUSEMOVE, true, true, false, Keys.None, ActionType.MoveZoomRectangle);
 		SetActionEntry(UIMessage.MOUSEMOVE, false, false, false, Keys.LButton, ActionType.MoveCursor);
@@ -100,14 +100,14 @@ public class Action : System.Collections.DictionaryBase
 		
 		SetActionEntry(UIMessage.KEYDOWN, false, false, false, Keys.I, ActionType.CopyToClipboard);
 		SetActionEntry(UIMessage.KEYDOWN, false, false, false, Keys.P, ActionType.ShowProperties);
-		SetActionEntry(UIMessage.KEYDOWN, false, false, false, Keys.Y, ActionType.ToggleActiveYAxis);
+		SetActionEntry(UIMessage.KEYDOWN, false, false, false, Keys.Y, ActionType.ToggleYAxis);
 		
 		// These Add calls must come after the Set calls for the same combinations (line 67 and
 		// line 70). A plain mouse down then runs MoveCursor and CaptureKeyboardZoomBorder, and a
 		// left-drag runs MoveCursor and MoveKeyboardZoomBorder. Using Set here would drop the
 		// cursor action.
-		AddActionEntry(UIMessage.MOUSEDOWN, false, false, false, Keys.None, ActionType.CaptureKeyboardZoomBorder);
-		AddActionEntry(UIMessage.MOUSEUP, false, false, false, Keys.None, ActionType.ReleaseKeyboardZoomBorder);
+		AddActionEntry(UIMessage.LBUTTONDOWN, false, false, false, Keys.None, ActionType.CaptureKeyboardZoomBorder);
+		AddActionEntry(UIMessage.LBUTTONUP, false, false, false, Keys.None, ActionType.ReleaseKeyboardZoomBorder);
 		// Set is correct here because no earlier entry binds a plain mouse move with no button.
 		SetActionEntry(UIMessage.MOUSEMOVE, false, false, false, Keys.None, ActionType.MoveKeyboardZoomBorder);
 		AddActionEntry(UIMessage.MOUSEMOVE, false, false, false, Keys.LButton, ActionType.MoveKeyboardZoomBorder);
@@ -179,9 +179,9 @@ public class Action : System.Collections.DictionaryBase
 		
 		switch (actionType)
 		{
-			// Binding ActionType.None deletes every action on that key combination instead of
+			// Binding ActionType.Naught deletes every action on that key combination instead of
 			// storing it.
-			case ActionType.None:
+			case ActionType.Naught:
 				Dictionary.Remove(dictEntryID);
 				return;
 		}

@@ -18,6 +18,41 @@ namespace DynaPlot
 
 		#region  Public Constructors 
 
+		internal TextDescriptor(DynaPlot.BoolChangedHandler redraw)
+		{
+			Redraw = redraw;
+			mstrFontName = "Microsoft Sans Serif";
+			blnBold = true;
+			msngMinFontSize = 10;
+			msngMaxFontSize = 30;
+			msngSizingFactor = 10;
+			mblnBackgroundTransparent = true;
+			mblnVisible = true;
+			textColor = System.Drawing.Color.Black;
+			mclrBackgroundColor = System.Drawing.Color.Black;
+			blnFontDirty = true;
+			RecalcMyFont();
+		}
+
+		internal TextDescriptor(TextDescriptor source)
+		{
+			Redraw = source.Redraw;
+			mstrFontName = source.mstrFontName;
+			blnBold = source.blnBold;
+			msngMinFontSize = source.msngMinFontSize;
+			msngMaxFontSize = source.msngMaxFontSize;
+			msngSizingFactor = source.msngSizingFactor;
+			mblnBackgroundTransparent = source.mblnBackgroundTransparent;
+			mblnVisible = source.mblnVisible;
+			textColor = source.textColor;
+			mclrBackgroundColor = source.mclrBackgroundColor;
+			msngOrientation = source.msngOrientation;
+			mstrText = source.mstrText;
+			mePosition = source.mePosition;
+			blnFontDirty = true;
+			RecalcMyFont();
+		}
+
 		#endregion 
 		#region  Public Properties 
 
@@ -306,7 +341,7 @@ namespace DynaPlot
 		#endregion 
 		#region  Private and Friend Variables 
 		
-		internal BoolChangedHandler Redraw;
+		internal DynaPlot.BoolChangedHandler Redraw;
 		private string mstrFontName;
 		private int msngMaxFontSize;
 		private int msngMinFontSize;
@@ -559,6 +594,28 @@ namespace DynaPlot
 
 			mrctFramingRect = mclsFramingPolygon.FramingRect();
 			return mclsFramingPolygon;
+		}
+
+		/// <summary>
+		/// Builds the rotation for Orientation (degrees, counter-clockwise on screen):
+		/// x' = x·cos + y·sin, y' = -x·sin + y·cos in screen coordinates (y down).
+		/// </summary>
+		internal void RecalcMyFont()
+		{
+			double angle = msngOrientation * Math.PI / 180.0;
+			mdblxmultiplier = Math.Cos(angle);
+			mdblymultiplier = Math.Sin(angle);
+			mmatTransformationMatrix = new double[2, 2] { { mdblxmultiplier, mdblymultiplier }, { -mdblymultiplier, mdblxmultiplier } };
+		}
+
+		/// <summary>
+		/// Rotates p about t with the matrix m.
+		/// </summary>
+		private Point Transform(Point p, double[,] m, Point t)
+		{
+			double dx = p.X - t.X;
+			double dy = p.Y - t.Y;
+			return new Point(t.X + (int)Math.Round(m[0, 0] * dx + m[0, 1] * dy), t.Y + (int)Math.Round(m[1, 0] * dx + m[1, 1] * dy));
 		}
 
 		private LayoutBox Transform(Rectangle rctIn, double[,] matTransform, Point ptTrans)

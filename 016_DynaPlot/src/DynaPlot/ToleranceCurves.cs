@@ -247,7 +247,7 @@ namespace DynaPlot
 			int iFileFormatVersion = SR.ReadInt32();
 			// Only version 1 is accepted; any other value throws before anything is read.
 			if(iFileFormatVersion != 1)
-				throw new Exception(ErrorCode.InvalidPlotFileFormat);
+				throw new Exception(ErrorCode.BadFileFormat);
 			PenStyles.ReadBinary(SR);
 			// Reads into the existing pen object, so references already handed out see the loaded
 			// settings.

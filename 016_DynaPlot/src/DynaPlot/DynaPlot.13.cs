@@ -1,0 +1,168 @@
+using System;
+using System.Collections;
+using System.Drawing;
+using System.Windows.Forms;
+using DataSeries;
+
+namespace DynaPlot
+{
+	public partial class DynaPlot
+	{
+		/// <summary>
+		/// First entry of every skin file; LoadSkin refuses a file that does not start with it.
+		/// </summary>
+		internal static readonly string SkinSignature = "DynaPlot skin 1";
+
+		/// <summary>
+		/// Creates the chart with all its parts, the Scope style and valid axis ranges.
+		/// </summary>
+		public DynaPlot()
+		{
+			Context = new BoolChangedHandler(RedrawIfNeeded);
+			license = System.ComponentModel.LicenseManager.Validate(typeof(DynaPlot), this);
+			components = new System.ComponentModel.Container();
+
+			ChartStyle = new PlotFrame(Context);
+			Layout = new PlotCell(Context);
+			Layout2 = new PlotCell(Context);
+			chart = new Chart(this);
+			plot = new Plot(this);
+			AxesPart = new Axes(this);
+			plotProperties = new Properties(this);
+			actionController = new ActionState(this);
+
+			axisLabels = new Labels();
+			labelSets = new Labels[] { new Labels(), new Labels() };
+			XAxis = new Axis(actionController, AxisType.X, axisLabels, this);
+			YAxes = new Axis[] { new Axis(actionController, AxisType.Y, labelSets[0], this), new Axis(actionController, AxisType.Y1, labelSets[1], this) };
+			XAxis.StringFrom = "-1.1";
+			XAxis.StringTo = "21";
+			YAxes[0].StringFrom = YAxes[1].StringFrom = "-1.1";
+			YAxes[0].StringTo = YAxes[1].StringTo = "1.1";
+			ActiveAxis = new ActiveYAxis(Context);
+			AutoScaleSwitch = new ToggleSwitch(false, SetSwitchState);
+			legendSwitch = new ToggleSwitch(false, SetSwitchState);
+			legend2 = new HitTestCollection();
+			legend = new Legend(legend2, legendSwitch);
+
+			InitializeTexts();
+			markers = new Markers(RightLabel, Context);
+			Curves = new DataCurves(actionController, Context, UpdateCurve, SetSwitchState);
+			toleranceCurves = new ToleranceCurves(actionController, Context, UpdateCurve, SetSwitchState);
+			dataBitmaps = new DataBitmaps(Context, SetSwitchState);
+			cursorSet = new Cursors(SetSwitchState, SetActiveCursorIndex, Context, SetCursorLock, MoveCursorTo);
+
+			primaryStyle = new PenStyle(Color.Green, LineStyle.Solid, 1, Context);
+			secondaryStyle = new PenStyle(Color.Green, LineStyle.Dot, 1, Context);
+			seriesStyles = new PenStyle[] { new PenStyle(Color.Green, LineStyle.Solid, 1, Context), new PenStyle(Color.Blue, LineStyle.Solid, 1, Context) };
+			bandStyles = new PenStyle[] { new PenStyle(Color.Green, LineStyle.Dot, 1, Context), new PenStyle(Color.Blue, LineStyle.Dot, 1, Context) };
+			LockPen = new PenStyle(Color.Red, LineStyle.Solid, 1, Context);
+			CursorPen = new PenStyle(Color.White, LineStyle.Solid, 1, Context);
+
+			pendingAction = new Action(ExecuteAction);
+			refreshTimer = new Timer(TimerTick, this);
+			AxisSeries = new ArrayList[] { new ArrayList(), new ArrayList() };
+			currentScale = new BoundingBox();
+			cursorXValues = new double[2];
+			cursorYValues = new double[2];
+			axisNames = new string[3];
+			NumberFormats = new string[] { "0.0", "0.0" };
+			UnitSymbol = "0.0";
+
+			SetStyle(StockStyle.Scope);
+			SetStyle(ControlStyles.UserPaint | ControlStyles.AllPaintingInWmPaint | ControlStyles.Selectable, true);
+			Paint += HandlePaintRefresh;
+			Resize += HandleRefreshEvent;
+			KeyDown += HandleKeyDown;
+			KeyUp += HandleKeyUp;
+			MouseLeave += HandleMouseLeave;
+		}
+
+		#region Layout and drawing of a frame
+		private void DrawAxes(Graphics g, Rectangle clientRect)
+		{
+		}
+
+		private void DrawCurveCollection(Graphics g, ICurveCollection curves, bool forPrinting)
+		{
+		}
+
+		private void DrawLegendSelection(int index)
+		{
+		}
+
+		private void InvalidateLegendItem(int index)
+		{
+		}
+
+		private void PaintMarker(Graphics graphics, Font font, Marker marker)
+		{
+		}
+		#endregion
+
+		#region Cursors
+		private void UpdateCursorPixels(Graphics g)
+		{
+		}
+
+		private void PaintCursorLabels(Graphics g)
+		{
+		}
+
+		private string FilterAxisLabels(int line)
+		{
+			return "";
+		}
+
+		private void LockCursor(int pointIndex)
+		{
+		}
+
+		private void UpdateCursorPosition(int curveIndex)
+		{
+		}
+
+		private void RefreshCursors()
+		{
+		}
+
+		private void SetCursorMode(bool on)
+		{
+		}
+
+		private void SetActiveCursorIndex(int index)
+		{
+		}
+
+		private void SetCursorLock(int curveIndex, int pointIndex)
+		{
+		}
+
+		private void DrawCursorShape(int x, int y, CursorType type, int size, Color color)
+		{
+		}
+		#endregion
+
+		#region User actions
+		private bool OnKeyDown_internal(Message msg)
+		{
+			return false;
+		}
+
+		private bool BeginMouseZoom(Point point, bool checkOnly)
+		{
+			return false;
+		}
+		#endregion
+
+		#region Autoscale
+		private void ReconnectCurvesToAxes()
+		{
+		}
+
+		private void AutoScaleSingleAxis(AxisType axisType)
+		{
+		}
+		#endregion
+	}
+}

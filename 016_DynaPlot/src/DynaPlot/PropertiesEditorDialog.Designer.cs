@@ -1,0 +1,9 @@
+namespace DynaPlot
+{
+	public partial class PropertiesEditorDialog
+	{
+		private void InitializeComponent()
+		{
+		}
+	}
+}
