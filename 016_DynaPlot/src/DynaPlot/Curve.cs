@@ -124,7 +124,7 @@ namespace DynaPlot
 		/// <param name="xData">The x scale values</param>
 		/// <param name="yData">The y scale values</param>
 		/// <param name="count">The number of points to update.</param>
-		public void UpdateData(double[] xData, double[] yData, int count)
+		public void UpdateData(double[] xData, double[] yData, int count = -1)
 		{
 			// Null arrays are accepted only if count matches the current length.
 			if ((xData == null) || (yData == null))
@@ -142,7 +142,7 @@ namespace DynaPlot
 			}
 		}
 
-		public void UpdateDataParametric(double xStart, double xStep, double[] yData, int count)
+		public void UpdateDataParametric(double xStart, double xStep, double[] yData, int count = -1)
 		{
 			yValues.Splice(yData, 0, count, StoreAction.NEW);
 			xValues=new LinearSeries(yValues.GetCount(),xStart,xStep);

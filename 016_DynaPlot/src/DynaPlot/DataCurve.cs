@@ -168,7 +168,7 @@ namespace DynaPlot
         /// is drawn on top of all other curves.  OutOfBoundsColor refers to the color which 
         /// is used to display portions of a curve that are outside the graph area @ieditor; function( disablereplay)
         /// </summary>
-        public DataCurve Add(string name, double[] xValues, double[] yValues, int colorIndex, bool isAFunction)
+        public DataCurve Add(string name, double[] xValues, double[] yValues, int colorIndex = -1, bool isAFunction = false)
         {
             PenStyle penStyle = penStyles.GetNext();
 
@@ -195,7 +195,7 @@ namespace DynaPlot
         /// parametric representation [xi(t), yi(t)], for ti1 <= t <= ti2.
         /// @ieditor; function( disablereplay )
         /// </summary>
-        public DataCurve AddParametric(string name, double start, double end, double[] values, int colorIndex)
+        public DataCurve AddParametric(string name, double start, double end, double[] values, int colorIndex = -1)
         {
             PenStyle penStyle = penStyles.GetNext();
 

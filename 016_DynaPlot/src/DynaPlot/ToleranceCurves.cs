@@ -64,8 +64,8 @@ namespace DynaPlot
 			}
 
 		public ToleranceCurve Add(string sTitle, double[] dblXA, double[] dblY0A,
-			int iPointCount, ToleranceType tolType, 
-			bool bToleranceTestEnabled, bool bIsAFunction)
+			int iPointCount = -1, ToleranceType tolType = ToleranceType.Upper, 
+			bool bToleranceTestEnabled = true, bool bIsAFunction = false)
 			{
 			// The pen is taken before the empty check, so a rejected empty curve still uses up a
 			// pen style.
