@@ -86,7 +86,7 @@ length, StoreAction action)
         }
 
         /// <summary>
-        /// Returns the write position and may shorten length, resize or shift the buffer. SET first
+        /// Returns the write position and may shorten length, resize or shift the buffer. NEW first
         /// grows or shrinks the series to start + length. Any action fails with BadIndex if length
         /// exceeds the resulting count.
         /// </summary>
