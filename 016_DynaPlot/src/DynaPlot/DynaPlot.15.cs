@@ -1,5 +1,6 @@
 using System;
 using System.Drawing;
+using System.Drawing.Drawing2D;
 using System.Windows.Forms;
 using DataSeries;
 
@@ -8,8 +9,246 @@ namespace DynaPlot
 	public partial class DynaPlot
 	{
 		#region Curves and markers
+		/// <summary>
+		/// Set while the curves that lie behind the grid are drawn (DrawCurvesBehindGrid); once
+		/// they were drawn in a frame, the pass after the grid leaves them out.
+		/// </summary>
+		private bool drawingBehindGrid;
+		private bool behindGridDrawn;
+
+		/// <summary>
+		/// Draws the curves whose DrawBehindGrid is set; the layout calls it after the plot
+		/// background and before the grid lines.
+		/// </summary>
+		internal void DrawCurvesBehindGrid(Graphics g, bool forPrinting)
+		{
+			drawingBehindGrid = true;
+			DrawCurves(g, forPrinting);
+			drawingBehindGrid = false;
+			behindGridDrawn = true;
+		}
+
+		/// <summary>
+		/// Draws every visible curve of the collection in DrawIndex order (the highest on top),
+		/// clipped to the plot area: its bands and fill, its line by track (segments with their
+		/// own colour and style, tolerance tracks alternating in and out of tolerance) and its
+		/// points.
+		/// </summary>
 		private void DrawCurveCollection(Graphics g, ICurveCollection curves, bool forPrinting)
 		{
+			int count = curves.Count;
+			int[] order = new int[count];
+			int[] keys = new int[count];
+			for (int i = 0; i < count; i++)
+			{
+				order[i] = i;
+				keys[i] = curves.GetCurve(i).DrawIndex;
+			}
+			// Stable, so curves with the same draw index keep the order of the collection.
+			for (int i = 1; i < count; i++)
+			{
+				for (int j = i; j > 0 && keys[j - 1] > keys[j]; j--)
+				{
+					int k = keys[j]; keys[j] = keys[j - 1]; keys[j - 1] = k;
+					int o = order[j]; order[j] = order[j - 1]; order[j - 1] = o;
+				}
+			}
+
+			Region oldClip = g.Clip;
+			g.SetClip(plotArea);
+			for (int i = 0; i < count; i++)
+			{
+				Curve curve = curves.GetCurve(order[i]);
+				if (!curve.Visible.IsOn() || curve.GetCount() == 0)
+					continue;
+				if (curve.DrawBehindGrid != drawingBehindGrid && (drawingBehindGrid || behindGridDrawn))
+					continue;
+				DrawOneCurve(g, curve, curves is ToleranceCurves, forPrinting);
+			}
+			g.Clip = oldClip;
+			if (curves == Curves && !drawingBehindGrid)
+				behindGridDrawn = false;
+		}
+
+		private void DrawOneCurve(Graphics g, Curve curve, bool isTolerance, bool forPrinting)
+		{
+			int n = curve.GetCount();
+			int yAxis = curve.YAxis;
+			ScaleType xScale = XAxis.ScaleType;
+			ScaleType yScale = YAxes[yAxis].ScaleType;
+			double[] xs = new double[n];
+			double[] ys = new double[n];
+			for (int i = 0; i < n; i++)
+			{
+				xs[i] = curve.GetScaledX(i, xScale);
+				ys[i] = curve.GetScaledY(i, yScale);
+			}
+			Point[] points = null;
+			int first, last;
+			BoundingBox range = CreateRange(yAxis);
+			DrawingUtils.TransformPoints(plotArea, xs, ys, 0, ref points, 0, n, out first, out last, range, xScale, yScale, false, 0, 0);
+
+			// Pens are scaled to the chart size as the texts are; a printer scales by its resolution.
+			int thickness = Math.Min(ClientRectangle.Width, ClientRectangle.Height);
+			double scale = forPrinting ? g.DpiX / 100.0 : 1.0;
+			CurveStyles style = curve.Style;
+
+			// The tracks of the curve: point ranges with their pen, and the point that joins each
+			// to the next (a segment's transition point or a tolerance crossing).
+			TrackCollection tracks = curve.pointSet;
+			bool segmented = curve.Segments.Count > 0;
+			int trackCount = tracks.Count > 0 ? tracks.Count : 1;
+			int start = 0;
+			bool hasJoin = false;
+			Point join = Point.Empty;
+			for (int t = 0; t < trackCount && start < n; t++)
+			{
+				PenStyle penStyle;
+				int size;
+				bool endsInJoin = false;
+				Point endJoin = Point.Empty;
+				if (tracks.Count == 0)
+				{
+					penStyle = curve.PenStyle;
+					size = n;
+				}
+				else
+				{
+					CurveSettings track = tracks[t];
+					size = Math.Min(track.Index, n - start);
+					if (segmented)
+						penStyle = new PenStyle(track.Color, track.Style, curve.PenStyle.Width);
+					else
+						penStyle = (t & 1) == 0 ? curve.PenStyle : curve.Penstyle2;
+					if (t < tracks.Count - 1)
+					{
+						endsInJoin = true;
+						endJoin = TransformPoint(track.Minimum, track.Maximum, yAxis, range);
+					}
+				}
+				Pen pen = penStyle.CreatePen(thickness, scale, false);
+
+				Point[] trackPoints = new Point[size + 2];
+				int m = 0;
+				if (hasJoin && size > 0)
+					trackPoints[m++] = join;
+				for (int i = 0; i < size; i++)
+					trackPoints[m++] = points[start + i];
+				if (endsInJoin)
+					trackPoints[m++] = endJoin;
+
+				DrawTrack(g, curve, pen, trackPoints, m, yAxis, range, isTolerance);
+				DrawPoints(g, curve, penStyle.Color, points, start, size, curve.GetPenSegment(thickness, scale));
+				pen.Dispose();
+
+				start += size;
+				// A track without points (a curve that starts out of tolerance) hands on no join.
+				hasJoin = endsInJoin && size > 0;
+				join = endJoin;
+			}
+		}
+
+		private Point TransformPoint(double x, double y, int yAxis, BoundingBox range)
+		{
+			Point[] p = null;
+			int first, last;
+			DrawingUtils.TransformPoints(plotArea, new double[] { x }, new double[] { y }, 0, ref p, 0, 1, out first, out last, range, XAxis.ScaleType, YAxes[yAxis].ScaleType, false, 0, 0);
+			return p[0];
+		}
+
+		/// <summary>
+		/// Draws one track: the filled polygon, the bands to the base line and the connecting line
+		/// as the curve's style and interpolation ask.
+		/// </summary>
+		private void DrawTrack(Graphics g, Curve curve, Pen pen, Point[] pts, int count, int yAxis, BoundingBox range, bool isTolerance)
+		{
+			if (count == 0)
+				return;
+			CurveStyles style = curve.Style;
+			Point[] line = pts;
+			int lineCount = count;
+			if (curve.InterpolationMethod == InterpolationMethod.Step && count > 1)
+			{
+				// Each value holds until the next point's x, then the line steps to its value.
+				line = new Point[2 * count - 1];
+				lineCount = 0;
+				for (int i = 0; i < count; i++)
+				{
+					if (i > 0)
+						line[lineCount++] = new Point(pts[i].X, pts[i - 1].Y);
+					line[lineCount++] = pts[i];
+				}
+			}
+
+			if ((style & CurveStyles.Filled) != 0)
+				DrawingUtils.FillPolygon(g, pen, line, 0, lineCount);
+
+			if (curve.InterpolationMethod != InterpolationMethod.None && (style & CurveStyles.Edge) == 0)
+				DrawingUtils.DrawPolyline(g, pen, line, 0, lineCount);
+
+			if (isTolerance && curve.IsFlipped)
+				DrawToleranceBand(yAxis, g, plotArea, pts, 0, count, curve.toleranceType, pen);
+		}
+
+		/// <summary>
+		/// Draws the point style of the curve at each of its points, the shapes as in the legend.
+		/// </summary>
+		private void DrawPoints(Graphics g, Curve curve, Color color, Point[] points, int start, int count, int penWidth)
+		{
+			PointStyle pointStyle = curve.PointStyle;
+			if (pointStyle == PointStyle.None || count == 0)
+				return;
+			Pen pointPen = new Pen(color, penWidth);
+			int size = 2 + penWidth;
+			for (int i = start; i < start + count; i++)
+			{
+				Point center = points[i];
+				if (!plotArea.Contains(center))
+					continue;
+				switch (pointStyle)
+				{
+					case PointStyle.Dot:
+						DrawingUtils.FillRectangle(g, new SolidBrush(color), center.X, center.Y, 1, 1);
+						break;
+					case PointStyle.Bullet:
+						DrawingUtils.FillCircle(g, pointPen, center, size);
+						break;
+					case PointStyle.Circle:
+						DrawingUtils.DrawCircle(g, pointPen, center, size);
+						break;
+					case PointStyle.Box:
+						DrawingUtils.FillSquare(g, pointPen, center, size);
+						break;
+					case PointStyle.Square:
+						DrawingUtils.DrawSquare(g, pointPen, center, size);
+						break;
+					case PointStyle.Triangle:
+						DrawingUtils.DrawTriangleUp(g, pointPen, center, size);
+						break;
+					case PointStyle.InvertedTriangle:
+						DrawingUtils.DrawTriangleDown(g, pointPen, center, size);
+						break;
+					case PointStyle.Diamond:
+						DrawingUtils.DrawDiamond(g, pointPen, center, size + 1);
+						break;
+					case PointStyle.Cross:
+						DrawingUtils.DrawCross(g, pointPen, center, size);
+						break;
+					case PointStyle.Star:
+						DrawingUtils.DrawAsterisk(g, pointPen, center, size);
+						break;
+					case PointStyle.VerticalLine:
+						DrawingUtils.DrawVerticalLine(g, pointPen, center, size);
+						break;
+					case PointStyle.HorizontalLine:
+						DrawingUtils.DrawHorizontalLine(g, pointPen, center, size);
+						break;
+					case PointStyle.Bitmap:
+						curve.DrawBitmap(g, center);
+						break;
+				}
+			}
+			pointPen.Dispose();
 		}
 
 		private void PaintMarker(Graphics graphics, Font font, Marker marker)
