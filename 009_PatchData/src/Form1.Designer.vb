@@ -99,15 +99,15 @@
         Me.DynaPlot1.Chart.TextDescriptor.YText.Text = "YText"
         Me.DynaPlot1.Chart.TextDescriptor.YUnit.SizingFactor = 20
         Me.DynaPlot1.Chart.TextDescriptor.YUnit.Text = "YUnit"
-        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Line_, 1))
-        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer)), DynaPlot.LineStyle.Line_, 1))
-        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Line_, 1))
-        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer)), DynaPlot.LineStyle.Line_, 1))
-        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Line_, 1))
-        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer)), DynaPlot.LineStyle.Line_, 1))
-        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Line_, 1))
-        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(128, Byte), Integer)), DynaPlot.LineStyle.Line_, 1))
-        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(128, Byte), Integer)), DynaPlot.LineStyle.Line_, 1))
+        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Solid, 1))
+        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer)), DynaPlot.LineStyle.Solid, 1))
+        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Solid, 1))
+        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer)), DynaPlot.LineStyle.Solid, 1))
+        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Solid, 1))
+        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer)), DynaPlot.LineStyle.Solid, 1))
+        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Solid, 1))
+        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(128, Byte), Integer)), DynaPlot.LineStyle.Solid, 1))
+        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(128, Byte), Integer)), DynaPlot.LineStyle.Solid, 1))
         Me.DynaPlot1.Legend.EnableSelection = True
         Me.DynaPlot1.Location = New System.Drawing.Point(0, 16)
         Me.DynaPlot1.Logo = ""
@@ -120,17 +120,17 @@
         Me.DynaPlot1.Plot.Border.SizingFactor = 40
         Me.DynaPlot1.Plot.Border.Type = DynaPlot.BorderType.Sunken
         Me.DynaPlot1.Plot.Border.TypeHighlight = DynaPlot.BorderType.Sunken
-        Me.DynaPlot1.Plot.Pens.ActiveCursor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Line_, 1)
-        Me.DynaPlot1.Plot.Pens.InactiveCursor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer)), DynaPlot.LineStyle.Line_Dash, 1)
-        Me.DynaPlot1.Plot.Pens.XMajor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Line_, 1)
-        Me.DynaPlot1.Plot.Pens.XMinor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Line_Rare_Dash, 1)
-        Me.DynaPlot1.Plot.Pens.Y1Major = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(192, Byte), Integer)), DynaPlot.LineStyle.Line_, 1)
-        Me.DynaPlot1.Plot.Pens.Y1Minor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(192, Byte), Integer)), DynaPlot.LineStyle.Line_Rare_Dash, 1)
-        Me.DynaPlot1.Plot.Pens.YMajor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Line_, 1)
-        Me.DynaPlot1.Plot.Pens.YMinor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Line_Rare_Dash, 1)
+        Me.DynaPlot1.Plot.Pens.ActiveCursor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Solid, 1)
+        Me.DynaPlot1.Plot.Pens.InactiveCursor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer)), DynaPlot.LineStyle.Dash, 1)
+        Me.DynaPlot1.Plot.Pens.XMajor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Solid, 1)
+        Me.DynaPlot1.Plot.Pens.XMinor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Dash5, 1)
+        Me.DynaPlot1.Plot.Pens.Y1Major = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(192, Byte), Integer)), DynaPlot.LineStyle.Solid, 1)
+        Me.DynaPlot1.Plot.Pens.Y1Minor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(192, Byte), Integer)), DynaPlot.LineStyle.Dash5, 1)
+        Me.DynaPlot1.Plot.Pens.YMajor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Solid, 1)
+        Me.DynaPlot1.Plot.Pens.YMinor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Dash5, 1)
         Me.DynaPlot1.Size = New System.Drawing.Size(584, 232)
         Me.DynaPlot1.TabIndex = 2
-        Me.DynaPlot1.ToleranceCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Line_, 1))
+        Me.DynaPlot1.ToleranceCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Solid, 1))
         '
         'Form1
         '

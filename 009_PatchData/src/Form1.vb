@@ -25,7 +25,7 @@ Friend Class Form1
 	Private Sub Form1_Load(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 		'needed for watermark. Otherwise timer could have been started at design time
 		'=== begin add marker
-		M = DynaPlot1.Markers.Add((0), (0), System.Drawing.Color.Lime, DynaPlot.MarkerType.Reverse)
+		M = DynaPlot1.Markers.Add((0), (0), System.Drawing.Color.Lime, DynaPlot.MarkerType.HairCross)
 		'=== end add marker
 		
 		'===timer parameters
@@ -75,10 +75,10 @@ Friend Class Form1
 				Curve.PatchData(nInsertpos, Nothing, NewData, -1)
 				nInsertpos = nInsertpos + nBlockSize
 				' 300 is a multiple of 15, so the write position wraps back to exactly 0.
-				' nInsertpos must stay below nNumSamples because y(nInsertpos) is read just below.
+				' nInsertpos must stay below nNumSamples because the curve is read at nInsertpos just below.
 				If nInsertpos >= nNumSamples Then nInsertpos = nInsertpos - nNumSamples
 				M.PositionX = nInsertpos * SamplePeriod
-				M.PositionY = y(nInsertpos)
+				M.PositionY = Curve.YValue(nInsertpos)
 				
 			End If
 	End Sub

@@ -42,7 +42,7 @@ Friend Class Form1
         DynaPlot1.Axes.YAxis.From = -60
         DynaPlot1.Axes.YAxis.To = 60
 
-        DynaPlot1.Chart.TextDescriptor.Item(DynaPlot.TextDescriptorId.XText).Text = "Time"
+        DynaPlot1.Chart.TextDescriptor.Item(DynaPlot.TextDescriptorId.X).Text = "Time"
         DynaPlot1.Chart.TextDescriptor.Item(DynaPlot.TextDescriptorId.XUnit).Text = "s"
 
         go = True
