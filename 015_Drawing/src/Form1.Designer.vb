@@ -41,8 +41,8 @@ Partial Class Form1
         Me.DynaPlot1.Chart.Border.ColorHighlight = System.Drawing.SystemColors.ActiveCaption
         Me.DynaPlot1.Chart.Border.MaxWidth = 4
         Me.DynaPlot1.Chart.Border.SizingFactor = 30
-        Me.DynaPlot1.Chart.Border.Type = DynaPlot.BorderType.grooveUp
-        Me.DynaPlot1.Chart.Border.TypeHighlight = DynaPlot.BorderType.grooveUp
+        Me.DynaPlot1.Chart.Border.Type = DynaPlot.BorderType.EtchedOut
+        Me.DynaPlot1.Chart.Border.TypeHighlight = DynaPlot.BorderType.EtchedOut
         Me.DynaPlot1.Chart.TextDescriptor.Cursor.SizingFactor = 20
         Me.DynaPlot1.Chart.TextDescriptor.Cursor.TextColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.DynaPlot1.Chart.TextDescriptor.Legend.SizingFactor = 20
@@ -85,10 +85,10 @@ Partial Class Form1
         Me.DynaPlot1.Plot.Border.ColorHighlight = System.Drawing.Color.Blue
         Me.DynaPlot1.Plot.Border.MaxWidth = 4
         Me.DynaPlot1.Plot.Border.SizingFactor = 40
-        Me.DynaPlot1.Plot.Border.Type = DynaPlot.BorderType.GrooveDown
-        Me.DynaPlot1.Plot.Border.TypeHighlight = DynaPlot.BorderType.GrooveDown
+        Me.DynaPlot1.Plot.Border.Type = DynaPlot.BorderType.EtchedIn
+        Me.DynaPlot1.Plot.Border.TypeHighlight = DynaPlot.BorderType.EtchedIn
         Me.DynaPlot1.Plot.Pens.ActiveCursor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Solid, 1)
-        Me.DynaPlot1.Plot.Pens.InactiveCursor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer)), DynaPlot.LineStyle.DotDash, 1)
+        Me.DynaPlot1.Plot.Pens.InactiveCursor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer)), DynaPlot.LineStyle.DashDot, 1)
         Me.DynaPlot1.Plot.Pens.XMajor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Solid, 1)
         Me.DynaPlot1.Plot.Pens.XMinor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Dash, 1)
         Me.DynaPlot1.Plot.Pens.Y1Major = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(192, Byte), Integer)), DynaPlot.LineStyle.Solid, 1)

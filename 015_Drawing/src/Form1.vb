@@ -15,7 +15,7 @@ Friend Class Form1
         DynaPlot1.Chart.TextDescriptor(DynaPlot.TextDescriptorId.XNumbers).Visible = False
 
         'Allow sufficient margin width at the top for the text box.
-        DynaPlot1.Chart.MarginWidth(DynaPlot.Edge.Ytop) = 50
+        DynaPlot1.Chart.MarginWidth(DynaPlot.Edge.Top) = 50
 
         ' Shrinking the height by one pixel raises Resize, so Form1_Resize lays out the chart and
         ' the button before the form is first shown.
@@ -49,13 +49,13 @@ Friend Class Form1
             DynaPlot1.Axes.XAxis.PixelCoordinate(10), _
             DynaPlot1.Axes.YAxis.PixelCoordinate(20))
 
-        DrawingRegion.X = DynaPlot1.Chart.InnerBoundary(DynaPlot.Edge.Xleft)
+        DrawingRegion.X = DynaPlot1.Chart.InnerBoundary(DynaPlot.Edge.Left)
         ' The box spans from the outer to the inner top boundary, which is the 50-pixel top margin
         ' set in Form1_Load.
-        DrawingRegion.Y = DynaPlot1.Chart.OuterBoundary(DynaPlot.Edge.Ytop)
-        DrawingRegion.Width = DynaPlot1.Chart.InnerBoundary(DynaPlot.Edge.Xright) - _
+        DrawingRegion.Y = DynaPlot1.Chart.OuterBoundary(DynaPlot.Edge.Top)
+        DrawingRegion.Width = DynaPlot1.Chart.InnerBoundary(DynaPlot.Edge.Right) - _
             DrawingRegion.X
-        DrawingRegion.Height = DynaPlot1.Chart.InnerBoundary(DynaPlot.Edge.Ytop) - _
+        DrawingRegion.Height = DynaPlot1.Chart.InnerBoundary(DynaPlot.Edge.Top) - _
             DrawingRegion.Y
         ' Pixel units keep the 15-pixel text height inside the 50-pixel margin.
         DrawingFont = New System.Drawing.Font("Arial", 15, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Pixel)

@@ -49,7 +49,7 @@ Friend Class Form1
     ' The helper subs below all write through XLabels, so they must only run after this
     ' assignment.
     XLabels = DynaPlot1.Axes.XAxis.Labels
-    DynaPlot1.Chart.TextDescriptor(DynaPlot.TextDescriptorId.XText).Text = MethodCombo.Text
+    DynaPlot1.Chart.TextDescriptor(DynaPlot.TextDescriptorId.X).Text = MethodCombo.Text
     ' Ranges are reset and labels cleared on every change so one method's settings do not carry
     ' into the next. A helper may then override these.
     DynaPlot1.Axes.YAxis.From = 0
@@ -107,7 +107,7 @@ Friend Class Form1
         ls.Priority = True
       End If
     Next
-    XLabels.Sort(DynaPlot.SortingOrder.XValues)
+    XLabels.Sort(DynaPlot.SortingOrder.Ascending)
   End Sub
   Private Sub datetime()
     Dim low, high As Double
@@ -130,20 +130,20 @@ Friend Class Form1
   Private Sub multiline()
     Dim ls As DynaPlot.Label
     DynaPlot1.Axes.XAxis.Annotation = DynaPlot.AnnotationType.Custom
-    DynaPlot1.Axes.XAxis.GridType = DynaPlot.GridType.ValuesOnly
+    DynaPlot1.Axes.XAxis.GridType = DynaPlot.GridType.None
     ls = XLabels.Add("0" & Chr(13) & Chr(10) & "zero", 0)
     ls.Priority = True
     XLabels.Add("25" & Chr(13) & Chr(10) & "twentyfive", 25)
-    ls = XLabels.Add("50" & Chr(13) & "fifty", 50)
+    ls = XLabels.Add("50" & Chr(13) & Chr(10) & "fifty", 50)
     ls.Priority = True
     XLabels.Add("75" & Chr(13) & Chr(10) & "seventyfive", 75)
     ls = XLabels.Add("100" & Chr(13) & Chr(10) & "one hundred", 100)
     ls.Priority = True
-    XLabels.Add("125" & Chr(13) & Chr(10) & "one hundred" & Chr(13) & Chr(10) & "and fifty", 150)
+    XLabels.Add("150" & Chr(13) & Chr(10) & "one hundred" & Chr(13) & Chr(10) & "and fifty", 150)
   End Sub
   Private Sub arbitrarydensities()
     DynaPlot1.Axes.XAxis.Annotation = DynaPlot.AnnotationType.Custom
-    DynaPlot1.Axes.XAxis.GridType = DynaPlot.GridType.GridlinesAndValues
+    DynaPlot1.Axes.XAxis.GridType = DynaPlot.GridType.Normal
     ' Each label shows twice its position, and the step narrows from 25 to 5 between 40 and 60 to
     ' show uneven spacing.
     XLabels.Add("0", 0)
@@ -161,7 +161,7 @@ Friend Class Form1
   Private Sub TickMarks()
     Dim count As Short
     DynaPlot1.Axes.XAxis.Annotation = DynaPlot.AnnotationType.Custom
-    DynaPlot1.Axes.XAxis.GridType = DynaPlot.GridType.GridlinesAndValues
+    DynaPlot1.Axes.XAxis.GridType = DynaPlot.GridType.Normal
     For count = 0 To 200 Step 25
       XLabels.Add(" ", count)
     Next
@@ -169,7 +169,7 @@ Friend Class Form1
   Private Sub everyother()
     Dim count As Short
     DynaPlot1.Axes.XAxis.Annotation = DynaPlot.AnnotationType.Custom
-    DynaPlot1.Axes.XAxis.GridType = DynaPlot.GridType.GridlinesAndValues
+    DynaPlot1.Axes.XAxis.GridType = DynaPlot.GridType.Normal
     For count = -90 To 390 Step 30
       ' count/30 runs from -3 to 13, and even results keep a label, so text appears at -60, 0, 60
       ' … 360 and odd steps get an empty label. Str puts a leading space before non-negative
@@ -180,7 +180,7 @@ Friend Class Form1
   Private Sub hexnumbers()
     Dim count As Short
     DynaPlot1.Axes.XAxis.Annotation = DynaPlot.AnnotationType.Custom
-    DynaPlot1.Axes.XAxis.GridType = DynaPlot.GridType.GridlinesAndValues
+    DynaPlot1.Axes.XAxis.GridType = DynaPlot.GridType.Normal
     For count = 0 To 200 Step 32
       ' 0, 32 … 192 give "0x0" to "0xC0".
       XLabels.Add("0x" & Hex(count), count)
@@ -192,13 +192,13 @@ Friend Class Form1
     XLabels.Add("Two", 50)
     XLabels.Add("Three", 100)
     XLabels.Add("Four", 150)
-    DynaPlot1.Axes.XAxis.GridType = DynaPlot.GridType.ValuesOnly
+    DynaPlot1.Axes.XAxis.GridType = DynaPlot.GridType.None
   End Sub
   Private Sub gridlinesonly()
     Dim tick As DynaPlot.Label
     Dim count As Integer
     DynaPlot1.Axes.XAxis.Annotation = DynaPlot.AnnotationType.Custom
-    DynaPlot1.Axes.XAxis.GridType = DynaPlot.GridType.GridlinesAndValues
+    DynaPlot1.Axes.XAxis.GridType = DynaPlot.GridType.Normal
     For count = 0 To 200 Step 25
       tick = XLabels.Add("", count)
       tick.TickMark = DynaPlot.TickMark.None
@@ -209,7 +209,7 @@ Friend Class Form1
     Dim ndx As Integer
     Dim ival As String
     DynaPlot1.Axes.XAxis.Annotation = DynaPlot.AnnotationType.Custom
-    DynaPlot1.Axes.XAxis.GridType = DynaPlot.GridType.GridlinesAndValues
+    DynaPlot1.Axes.XAxis.GridType = DynaPlot.GridType.Normal
     ' 201 labels, one per unit. Text and priority go every 50.
     For ndx = 0 To 200
       If ndx Mod 50 = 0 Then
@@ -223,14 +223,14 @@ Friend Class Form1
       End If
       ' Multiples of 10 are tested first because they are also multiples of 5.
       If ndx Mod 10 = 0 Then
-        tick.TickMark = DynaPlot.TickMark.CrossBorder
-        tick.Gridline = DynaPlot.GridLine.Normal
+        tick.TickMark = DynaPlot.TickMark.Long
+        tick.Gridline = DynaPlot.GridLine.Minor
       Else
         If ndx Mod 5 = 0 Then
-          tick.TickMark = DynaPlot.TickMark.Normal
-          tick.Gridline = DynaPlot.GridLine.Normal
+          tick.TickMark = DynaPlot.TickMark.Medium
+          tick.Gridline = DynaPlot.GridLine.Minor
         Else
-          tick.TickMark = DynaPlot.TickMark.Small
+          tick.TickMark = DynaPlot.TickMark.Short
           tick.Gridline = DynaPlot.GridLine.None
         End If
       End If

@@ -224,13 +224,13 @@ namespace DynaPlot
 				// moves by one text height to the right or to the left per line.
 				if ( ScaleTexts[index].IsCosPositive() )
 				{
-					ScaleTexts[index].Draw( xpos, ( ystart + ytrack + width -
+					ScaleTexts[index].Draw( xpos, ( ystart + ytrack + width +
 						ScaleTexts[index].GetFramingRect().Height ) / 2, str, graphics );
 					xpos += s;
 				}
 				else
 				{
-					ScaleTexts[index].Draw( xpos, ( ystart + ytrack - width +
+					ScaleTexts[index].Draw( xpos, ( ystart + ytrack - width -
 						ScaleTexts[index].GetFramingRect().Height ) / 2, str, graphics );
 					xpos -= s;
 				}

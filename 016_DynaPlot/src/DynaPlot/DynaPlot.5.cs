@@ -437,7 +437,7 @@ namespace DynaPlot
 			if (XAxis.Annotation == AnnotationType.DateTime)
 			{
 				ArrayList itemsList = new ArrayList();
-				DateTime dt = new DateTime((long)(val * OneDayTicks));
+				DateTime dt = new DateTime((long)Math.Round(val * OneDayTicks));
 				char[] splitString = new char[]{'\n', '\r', '\0'};
 				DrawingUtils.SplitIntoList(XAxis.TimeFormat, itemsList, splitString);
 
@@ -483,7 +483,7 @@ namespace DynaPlot
 			if (YAxes[aiAxisIndex].Annotation == AnnotationType.DateTime)
 			{
 				ArrayList itemsList = new ArrayList();
-				DateTime dt = new DateTime((long)(val * OneDayTicks));
+				DateTime dt = new DateTime((long)Math.Round(val * OneDayTicks));
 				char[] splitString = new char[]{'\n', '\r', '\0'};
 				DrawingUtils.SplitIntoList(YAxes[aiAxisIndex].TimeFormat, itemsList, splitString);
 
@@ -496,7 +496,8 @@ namespace DynaPlot
 					}
 				}
 
-				if (s.EndsWith(TextShifter.ShiftCharacters("", 1973744210)))
+				string suffix = TextShifter.ShiftCharacters("", 1973744210);
+				if (suffix.Length > 0 && s.EndsWith(suffix))
 				{
 					s = s.Substring(0, s.Length - 3);
 				}
