@@ -162,8 +162,8 @@ Partial Class Form1
         Me.DynaPlot1.Plot.Border.ColorHighlight = System.Drawing.Color.Blue
         Me.DynaPlot1.Plot.Border.MaxWidth = 4
         Me.DynaPlot1.Plot.Border.SizingFactor = 40
-        Me.DynaPlot1.Plot.Border.Type = DynaPlot.BorderType.BoxBelow
-        Me.DynaPlot1.Plot.Border.TypeHighlight = DynaPlot.BorderType.BoxBelow
+        Me.DynaPlot1.Plot.Border.Type = DynaPlot.BorderType.Plain
+        Me.DynaPlot1.Plot.Border.TypeHighlight = DynaPlot.BorderType.Plain
         Me.DynaPlot1.Plot.Pens.ActiveCursor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Solid, 1)
         Me.DynaPlot1.Plot.Pens.InactiveCursor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer)), DynaPlot.LineStyle.Dot, 1)
         Me.DynaPlot1.Plot.Pens.XMajor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Solid, 1)

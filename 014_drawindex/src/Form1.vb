@@ -40,8 +40,8 @@ Partial Class Form1
         Dim myMarker As DynaPlot.Marker
 
         DynaPlot1.Chart.TextDescriptor(DynaPlot.TextDescriptorId.Title).Visible = False
-        DynaPlot1.Chart.TextDescriptor(DynaPlot.TextDescriptorId.XText).Visible = False
-        DynaPlot1.Chart.TextDescriptor(DynaPlot.TextDescriptorId.YText).Visible = False
+        DynaPlot1.Chart.TextDescriptor(DynaPlot.TextDescriptorId.X).Visible = False
+        DynaPlot1.Chart.TextDescriptor(DynaPlot.TextDescriptorId.Y).Visible = False
         DynaPlot1.Chart.TextDescriptor(DynaPlot.TextDescriptorId.XNumbers).Visible = False
         DynaPlot1.Chart.TextDescriptor(DynaPlot.TextDescriptorId.YNumbers).Visible = False
 
@@ -59,36 +59,36 @@ Partial Class Form1
         ' its marker at (3, 3) sits on its outer corner.
         oCurve1.OffsetX = -1
         oCurve1.OffsetY = -1
-        oCurve1.Style = DynaPlot.CurveStyles.FilledPolygons
+        oCurve1.Style = DynaPlot.CurveStyles.Filled
         myMarker = DynaPlot1.Markers.Add(3, 3, System.Drawing.Color.Black, DynaPlot.MarkerType.Dot)
-        myMarker.TextPosition = DynaPlot.MarkerPositions.TopRight
+        myMarker.TextPosition = DynaPlot.MarkerPositions.Right Or DynaPlot.MarkerPositions.Above
         myMarker.TextDescriptor.BackgroundTransparent = True
 
         oCurve2 = DynaPlot1.DataCurves.Add("Blue", XVec, YVec).Curve
         oCurve2.PenStyle.Color = System.Drawing.Color.Blue
         oCurve2.OffsetX = -1
         oCurve2.OffsetY = -3
-        oCurve2.Style = DynaPlot.CurveStyles.FilledPolygons
+        oCurve2.Style = DynaPlot.CurveStyles.Filled
         myMarker = DynaPlot1.Markers.Add(3, -3, System.Drawing.Color.Black, DynaPlot.MarkerType.Dot)
-        myMarker.TextPosition = DynaPlot.MarkerPositions.BottomRight
+        myMarker.TextPosition = DynaPlot.MarkerPositions.Right Or DynaPlot.MarkerPositions.Below
         myMarker.TextDescriptor.BackgroundTransparent = True
 
         oCurve3 = DynaPlot1.DataCurves.Add("Yellow", XVec, YVec).Curve
         oCurve3.PenStyle.Color = System.Drawing.Color.Yellow
         oCurve3.OffsetX = -3
         oCurve3.OffsetY = -3
-        oCurve3.Style = DynaPlot.CurveStyles.FilledPolygons
+        oCurve3.Style = DynaPlot.CurveStyles.Filled
         myMarker = DynaPlot1.Markers.Add(-3, -3, System.Drawing.Color.Black, DynaPlot.MarkerType.Dot)
-        myMarker.TextPosition = DynaPlot.MarkerPositions.BottomLeft
+        myMarker.TextPosition = DynaPlot.MarkerPositions.Left Or DynaPlot.MarkerPositions.Below
         myMarker.TextDescriptor.BackgroundTransparent = True
 
         oCurve4 = DynaPlot1.DataCurves.Add("Aqua", XVec, YVec).Curve
         oCurve4.PenStyle.Color = System.Drawing.Color.Aqua
         oCurve4.OffsetX = -3
         oCurve4.OffsetY = -1
-        oCurve4.Style = DynaPlot.CurveStyles.FilledPolygons
+        oCurve4.Style = DynaPlot.CurveStyles.Filled
         myMarker = DynaPlot1.Markers.Add(-3, 3, System.Drawing.Color.Black, DynaPlot.MarkerType.Dot)
-        myMarker.TextPosition = DynaPlot.MarkerPositions.TopLeft
+        myMarker.TextPosition = DynaPlot.MarkerPositions.Left Or DynaPlot.MarkerPositions.Above
         myMarker.TextDescriptor.BackgroundTransparent = True
         ' Still initialising here, so this selection does not reach
         ' CurveCombo_SelectedIndexChanged.

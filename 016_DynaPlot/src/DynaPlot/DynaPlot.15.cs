@@ -132,12 +132,13 @@ namespace DynaPlot
 				int m = 0;
 				if (hasJoin && size > 0)
 					trackPoints[m++] = join;
+				int firstPoint = m;
 				for (int i = 0; i < size; i++)
 					trackPoints[m++] = points[start + i];
 				if (endsInJoin)
 					trackPoints[m++] = endJoin;
 
-				DrawTrack(g, curve, pen, trackPoints, m, yAxis, range, isTolerance);
+				DrawTrack(g, curve, pen, trackPoints, m, firstPoint, xs, ys, start, size, yAxis, range, isTolerance);
 				DrawPoints(g, curve, penStyle.Color, points, start, size, curve.GetPenSegment(thickness, scale));
 				pen.Dispose();
 
@@ -158,9 +159,11 @@ namespace DynaPlot
 
 		/// <summary>
 		/// Draws one track: the filled polygon, the bands to the base line and the connecting line
-		/// as the curve's style and interpolation ask.
+		/// as the curve's style and interpolation ask. pts holds the track's points from
+		/// firstPoint on (the data points start..start+size-1), with the joins to the tracks before
+		/// and after it.
 		/// </summary>
-		private void DrawTrack(Graphics g, Curve curve, Pen pen, Point[] pts, int count, int yAxis, BoundingBox range, bool isTolerance)
+		private void DrawTrack(Graphics g, Curve curve, Pen pen, Point[] pts, int count, int firstPoint, double[] xs, double[] ys, int start, int size, int yAxis, BoundingBox range, bool isTolerance)
 		{
 			if (count == 0)
 				return;
@@ -183,11 +186,88 @@ namespace DynaPlot
 			if ((style & CurveStyles.Filled) != 0)
 				DrawingUtils.FillPolygon(g, pen, line, 0, lineCount);
 
+			if ((style & (CurveStyles.Band | CurveStyles.FilledBand | CurveStyles.BandWidth)) != 0)
+			{
+				int baseLine = BaseLinePixel(curve, yAxis, range);
+				if ((style & CurveStyles.BandWidth) != 0)
+				{
+					// A bar of BandWidth around each point (a factor on a logarithmic x axis).
+					double half = XAxis.ScaleType == ScaleType.Log ? Math.Sqrt(curve.BandWidth) : curve.BandWidth / 2;
+					for (int i = 0; i < size; i++)
+					{
+						double x = xs[start + i];
+						int left = XAxis.ScaleType == ScaleType.Log ? TransformPoint(x / half, ys[start + i], yAxis, range).X : TransformPoint(x - half, ys[start + i], yAxis, range).X;
+						int right = XAxis.ScaleType == ScaleType.Log ? TransformPoint(x * half, ys[start + i], yAxis, range).X : TransformPoint(x + half, ys[start + i], yAxis, range).X;
+						int top = pts[firstPoint + i].Y;
+						Point[] bar = new Point[] { new Point(left, baseLine), new Point(left, top), new Point(right, top), new Point(right, baseLine) };
+						DrawBand(g, pen, style, bar, 4, true);
+					}
+				}
+				else
+				{
+					// The band closes the line with the base line below (or above) it.
+					Point[] band = new Point[lineCount + 2];
+					band[0] = new Point(line[0].X, baseLine);
+					Array.Copy(line, 0, band, 1, lineCount);
+					band[lineCount + 1] = new Point(line[lineCount - 1].X, baseLine);
+					DrawBand(g, pen, style, band, lineCount + 2, false);
+					// Separated bands: each point is joined to the base line on its own.
+					if ((style & CurveStyles.BandsSeparated) != 0 && (style & CurveStyles.Band) != 0)
+					{
+						for (int i = firstPoint; i < firstPoint + size; i++)
+							DrawingUtils.DrawSegment(g, pen, pts[i].X, pts[i].Y, pts[i].X, baseLine);
+					}
+				}
+			}
+
 			if (curve.InterpolationMethod != InterpolationMethod.None && (style & CurveStyles.Edge) == 0)
 				DrawingUtils.DrawPolyline(g, pen, line, 0, lineCount);
 
 			if (isTolerance && curve.IsFlipped)
 				DrawToleranceBand(yAxis, g, plotArea, pts, 0, count, curve.toleranceType, pen);
+		}
+
+		/// <summary>
+		/// The pixel row of the base line: the plot's bottom or top edge for BandFromBottom and
+		/// BandFromTop, otherwise BaseLineY on the curve's axis.
+		/// </summary>
+		private int BaseLinePixel(Curve curve, int yAxis, BoundingBox range)
+		{
+			if ((curve.Style & CurveStyles.BandFromBottom) != 0)
+				return plotArea.Bottom - 1;
+			if ((curve.Style & CurveStyles.BandFromTop) != 0)
+				return plotArea.Top;
+			if (YAxes[yAxis].ScaleType == ScaleType.Log && curve.BaseLineY <= 0.0)
+				return plotArea.Bottom - 1;
+			double x = XAxis.ScaleType == ScaleType.Log ? XAxis.To : 0.0;
+			return TransformPoint(x, curve.BaseLineY, yAxis, range).Y;
+		}
+
+		/// <summary>
+		/// A band: FilledBand fills it with a light grey pattern, Band draws its outline (its top is
+		/// the curve's line, drawn apart, unless it is a bar); the base line side is left out when
+		/// the bands are separated.
+		/// </summary>
+		private void DrawBand(Graphics g, Pen pen, CurveStyles style, Point[] band, int count, bool withTop)
+		{
+			if ((style & CurveStyles.FilledBand) != 0)
+			{
+				HatchBrush brush = new HatchBrush(HatchStyle.Percent50, Color.LightGray, Color.Transparent);
+				g.FillPolygon(brush, band);
+				brush.Dispose();
+			}
+			if ((style & CurveStyles.Band) != 0 || (style & (CurveStyles.FilledBand | CurveStyles.BandWidth)) == CurveStyles.BandWidth)
+			{
+				if (withTop)
+					DrawingUtils.DrawPolyline(g, pen, band, 0, count);
+				else
+				{
+					DrawingUtils.DrawSegment(g, pen, band[0], band[1]);
+					DrawingUtils.DrawSegment(g, pen, band[count - 2], band[count - 1]);
+				}
+				if ((style & CurveStyles.BandsSeparated) == 0)
+					DrawingUtils.DrawSegment(g, pen, band[count - 1], band[0]);
+			}
 		}
 
 		/// <summary>
@@ -251,9 +331,69 @@ namespace DynaPlot
 			pointPen.Dispose();
 		}
 
+		/// <summary>
+		/// Draws a marker at its position: its shape (or bitmap) with its pen, sized to the plot,
+		/// and its name as text at its TextPosition; its bounds (shape and text) are kept for
+		/// Markers.HitTest, and an active marker is framed.
+		/// </summary>
 		private void PaintMarker(Graphics graphics, Font font, Marker marker)
 		{
+			int x = XToPixel(marker.PositionX);
+			int y = YToPixel(marker.PositionY, marker.YAxis);
+			int size = marker.ScaleToPixels(Math.Min(plotArea.Width, plotArea.Height));
+			Pen pen = marker.PenStyle.CreatePen(Math.Min(ClientRectangle.Width, ClientRectangle.Height), 1.0, false);
+			Rectangle bounds = new Rectangle(x - size, y - size, 2 * size + 1, 2 * size + 1);
+
+			if (marker.Type == MarkerType.Bitmap)
+			{
+				marker.DrawImage(graphics, x, y);
+				Size imageSize = marker.GetImageSize();
+				if (!imageSize.IsEmpty)
+					bounds = new Rectangle(x - imageSize.Width / 2, y - imageSize.Height / 2, imageSize.Width, imageSize.Height);
+			}
+			else if (marker.Type == MarkerType.Vector)
+				PaintMarkerVector(graphics, pen, marker, x, y, size);
+			else
+				DrawMarker(graphics, pen, x, y, marker.Type, size);
+
+			TextDescriptor descriptor = marker.GetTextDescriptor();
+			string text = marker.Name;
+			if (font != null && descriptor.Visible && !string.IsNullOrEmpty(text))
+			{
+				Size textSize = Size.Ceiling(DrawingUtils.MeasureMultilineText(graphics, text, font));
+				MarkerPositions position = marker.TextPosition;
+				int gap = bounds.Width / 2 + 2;
+				// Centred on the point unless the flags move it to a side or a corner.
+				int left = x - textSize.Width / 2;
+				int top = y - textSize.Height / 2;
+				if ((position & MarkerPositions.Right) != 0)
+					left = x + gap;
+				else if ((position & MarkerPositions.Left) != 0)
+					left = x - gap - textSize.Width;
+				if ((position & MarkerPositions.Above) != 0)
+					top = y - gap - textSize.Height;
+				else if ((position & MarkerPositions.Below) != 0)
+					top = y + gap;
+				descriptor.Draw(left - descriptor.Location.X, top - descriptor.Location.Y, text, graphics);
+				graphics.CompositingMode = CompositingMode.SourceOver;
+				bounds = Rectangle.Union(bounds, new Rectangle(left, top, textSize.Width, textSize.Height));
+			}
+
+			if (marker.Active)
+			{
+				Pen frame = new Pen(pen.Color);
+				frame.DashStyle = DashStyle.Dot;
+				graphics.DrawRectangle(frame, Rectangle.Inflate(bounds, 2, 2));
+				frame.Dispose();
+			}
+			marker.bounds = bounds;
+			pen.Dispose();
 		}
+
+		/// <summary>
+		/// Draws a marker of type Vector; the vector drawing supplies it.
+		/// </summary>
+		partial void PaintMarkerVector(Graphics graphics, Pen pen, Marker marker, int x, int y, int size);
 		#endregion
 	}
 }
