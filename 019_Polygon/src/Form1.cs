@@ -154,8 +154,8 @@ namespace Polygon
             this.DynaPlot1.Chart.Border.ColorHighlight = System.Drawing.SystemColors.ActiveCaption;
             this.DynaPlot1.Chart.Border.MaxWidth = 4;
             this.DynaPlot1.Chart.Border.SizingFactor = 30;
-            this.DynaPlot1.Chart.Border.Type = DynaPlot.BorderType.SunkenBorder;
-            this.DynaPlot1.Chart.Border.TypeHighlight = DynaPlot.BorderType.SunkenBorder;
+            this.DynaPlot1.Chart.Border.Type = DynaPlot.BorderType.Sunken;
+            this.DynaPlot1.Chart.Border.TypeHighlight = DynaPlot.BorderType.Sunken;
             this.DynaPlot1.Chart.TextDescriptor.Cursor.SizingFactor = 20;
             this.DynaPlot1.Chart.TextDescriptor.Cursor.TextColor = System.Drawing.SystemColors.ActiveCaptionText;
             this.DynaPlot1.Chart.TextDescriptor.Legend.SizingFactor = 20;
@@ -179,15 +179,15 @@ namespace Polygon
             this.DynaPlot1.Chart.TextDescriptor.YText.Text = "YText";
             this.DynaPlot1.Chart.TextDescriptor.YUnit.SizingFactor = 20;
             this.DynaPlot1.Chart.TextDescriptor.YUnit.Text = "YUnit";
-            this.DynaPlot1.DataCurves.PenStyles.Add(new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0, 255, 0), DynaPlot.LineStyle.SolidLine, 1));
-            this.DynaPlot1.DataCurves.PenStyles.Add(new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0, 0, 255), DynaPlot.LineStyle.SolidLine, 1));
-            this.DynaPlot1.DataCurves.PenStyles.Add(new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(255, 255, 0), DynaPlot.LineStyle.SolidLine, 1));
-            this.DynaPlot1.DataCurves.PenStyles.Add(new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0, 255, 255), DynaPlot.LineStyle.SolidLine, 1));
-            this.DynaPlot1.DataCurves.PenStyles.Add(new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(128, 128, 0), DynaPlot.LineStyle.SolidLine, 1));
-            this.DynaPlot1.DataCurves.PenStyles.Add(new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(255, 0, 255), DynaPlot.LineStyle.SolidLine, 1));
-            this.DynaPlot1.DataCurves.PenStyles.Add(new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0, 192, 0), DynaPlot.LineStyle.SolidLine, 1));
-            this.DynaPlot1.DataCurves.PenStyles.Add(new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0, 0, 128), DynaPlot.LineStyle.SolidLine, 1));
-            this.DynaPlot1.DataCurves.PenStyles.Add(new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(128, 0, 128), DynaPlot.LineStyle.SolidLine, 1));
+            this.DynaPlot1.DataCurves.PenStyles.Add(new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0, 255, 0), DynaPlot.LineStyle.Solid, 1));
+            this.DynaPlot1.DataCurves.PenStyles.Add(new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0, 0, 255), DynaPlot.LineStyle.Solid, 1));
+            this.DynaPlot1.DataCurves.PenStyles.Add(new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(255, 255, 0), DynaPlot.LineStyle.Solid, 1));
+            this.DynaPlot1.DataCurves.PenStyles.Add(new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0, 255, 255), DynaPlot.LineStyle.Solid, 1));
+            this.DynaPlot1.DataCurves.PenStyles.Add(new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(128, 128, 0), DynaPlot.LineStyle.Solid, 1));
+            this.DynaPlot1.DataCurves.PenStyles.Add(new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(255, 0, 255), DynaPlot.LineStyle.Solid, 1));
+            this.DynaPlot1.DataCurves.PenStyles.Add(new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0, 192, 0), DynaPlot.LineStyle.Solid, 1));
+            this.DynaPlot1.DataCurves.PenStyles.Add(new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0, 0, 128), DynaPlot.LineStyle.Solid, 1));
+            this.DynaPlot1.DataCurves.PenStyles.Add(new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(128, 0, 128), DynaPlot.LineStyle.Solid, 1));
             this.DynaPlot1.Legend.EnableSelection = true;
             this.DynaPlot1.Location = new System.Drawing.Point(8, 16);
             this.DynaPlot1.Logo = "";
@@ -198,19 +198,19 @@ namespace Polygon
             this.DynaPlot1.Plot.Border.ColorHighlight = System.Drawing.Color.Blue;
             this.DynaPlot1.Plot.Border.MaxWidth = 4;
             this.DynaPlot1.Plot.Border.SizingFactor = 40;
-            this.DynaPlot1.Plot.Border.Type = DynaPlot.BorderType.SpecialSunkenBorder;
-            this.DynaPlot1.Plot.Border.TypeHighlight = DynaPlot.BorderType.SpecialSunkenBorder;
-            this.DynaPlot1.Plot.Pens.ActiveCursor = new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(255, 0, 0), DynaPlot.LineStyle.SolidLine, 1);
-            this.DynaPlot1.Plot.Pens.InactiveCursor = new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(255, 255, 255), DynaPlot.LineStyle.LongDash, 1);
-            this.DynaPlot1.Plot.Pens.XMajor = new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0, 128, 0), DynaPlot.LineStyle.SolidLine, 1);
-            this.DynaPlot1.Plot.Pens.XMinor = new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0, 128, 0), DynaPlot.LineStyle.ShortDash, 1);
-            this.DynaPlot1.Plot.Pens.Y1Major = new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0, 0, 192), DynaPlot.LineStyle.SolidLine, 1);
-            this.DynaPlot1.Plot.Pens.Y1Minor = new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0, 0, 192), DynaPlot.LineStyle.ShortDash, 1);
-            this.DynaPlot1.Plot.Pens.YMajor = new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0, 128, 0), DynaPlot.LineStyle.SolidLine, 1);
-            this.DynaPlot1.Plot.Pens.YMinor = new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0, 128, 0), DynaPlot.LineStyle.ShortDash, 1);
+            this.DynaPlot1.Plot.Border.Type = DynaPlot.BorderType.FrameIn;
+            this.DynaPlot1.Plot.Border.TypeHighlight = DynaPlot.BorderType.FrameIn;
+            this.DynaPlot1.Plot.Pens.ActiveCursor = new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(255, 0, 0), DynaPlot.LineStyle.Solid, 1);
+            this.DynaPlot1.Plot.Pens.InactiveCursor = new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(255, 255, 255), DynaPlot.LineStyle.Dash, 1);
+            this.DynaPlot1.Plot.Pens.XMajor = new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0, 128, 0), DynaPlot.LineStyle.Solid, 1);
+            this.DynaPlot1.Plot.Pens.XMinor = new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0, 128, 0), DynaPlot.LineStyle.Dash, 1);
+            this.DynaPlot1.Plot.Pens.Y1Major = new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0, 0, 192), DynaPlot.LineStyle.Solid, 1);
+            this.DynaPlot1.Plot.Pens.Y1Minor = new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0, 0, 192), DynaPlot.LineStyle.Dash, 1);
+            this.DynaPlot1.Plot.Pens.YMajor = new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0, 128, 0), DynaPlot.LineStyle.Solid, 1);
+            this.DynaPlot1.Plot.Pens.YMinor = new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0, 128, 0), DynaPlot.LineStyle.Dash, 1);
             this.DynaPlot1.Size = new System.Drawing.Size(416, 272);
             this.DynaPlot1.TabIndex = 2;
-            this.DynaPlot1.ToleranceCurves.PenStyles.Add(new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(255, 255, 0), DynaPlot.LineStyle.SolidLine, 1));
+            this.DynaPlot1.ToleranceCurves.PenStyles.Add(new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(255, 255, 0), DynaPlot.LineStyle.Solid, 1));
             //
             //Form1
             //
@@ -256,7 +256,7 @@ namespace Polygon
 			x[14] = x[0];
 			y[14] = y[0];
 			DataCurve = this.DynaPlot1.DataCurves.Add("Poly1", x, y, -1, false);
-			DataCurve.Curve.Style = DynaPlot.CurveStyles.Polygon;
+			DataCurve.Curve.Style = DynaPlot.CurveStyles.Filled;
 			// A range of ±100 leaves a margin around the ±75 vertical extent of the shape.
 			DynaPlot1.Axes.YAxis.From = -100.0;
 			DynaPlot1.Axes.YAxis.To = 100.0;

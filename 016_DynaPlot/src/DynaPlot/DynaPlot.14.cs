@@ -93,6 +93,7 @@ namespace DynaPlot
 				Layout2.Paint(g, 600);
 			}
 			Layout.Paint(g, 600);
+			DrawCurvesBehindGrid(g, false);
 
 			DrawGridAndTicks(g, size, tick, yShown);
 			DrawNumbers(g, tick, gap, yShown);

@@ -362,18 +362,19 @@ namespace DynaPlot
 			{
 				Size textSize = Size.Ceiling(DrawingUtils.MeasureMultilineText(graphics, text, font));
 				MarkerPositions position = marker.TextPosition;
-				int gap = bounds.Width / 2 + 2;
-				// Centred on the point unless the flags move it to a side or a corner.
+				int gap = marker.Type == MarkerType.Dot ? 2 : bounds.Width / 2 + 2;
+				// The flags name the side (or corner) of the text that sits at the marker, as a
+				// text anchor does: Right puts the text's right end at the marker, Above its top.
 				int left = x - textSize.Width / 2;
 				int top = y - textSize.Height / 2;
 				if ((position & MarkerPositions.Right) != 0)
-					left = x + gap;
-				else if ((position & MarkerPositions.Left) != 0)
 					left = x - gap - textSize.Width;
+				else if ((position & MarkerPositions.Left) != 0)
+					left = x + gap;
 				if ((position & MarkerPositions.Above) != 0)
-					top = y - gap - textSize.Height;
-				else if ((position & MarkerPositions.Below) != 0)
 					top = y + gap;
+				else if ((position & MarkerPositions.Below) != 0)
+					top = y - gap - textSize.Height;
 				descriptor.Draw(left - descriptor.Location.X, top - descriptor.Location.Y, text, graphics);
 				graphics.CompositingMode = CompositingMode.SourceOver;
 				bounds = Rectangle.Union(bounds, new Rectangle(left, top, textSize.Width, textSize.Height));
