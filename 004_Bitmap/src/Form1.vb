@@ -29,11 +29,11 @@ Friend Class Form1
         YMin = 0.14333
 
         DynaPlot1.Chart.TextDescriptor(DynaPlot.TextDescriptorId.XUnit).Text = "km"
-        DynaPlot1.Chart.TextDescriptor(DynaPlot.TextDescriptorId.Y1Unit).Text = "km"
+        DynaPlot1.Chart.TextDescriptor(DynaPlot.TextDescriptorId.YUnit).Text = "km"
         DynaPlot1.Plot.Pens.InactiveCursor.Color = Color.White
-        DynaPlot1.Axes.XAxis.ScaleType = DynaPlot.ScaleType.Linear
-        DynaPlot1.Axes.XAxis.GridType = DynaPlot.GridType.Grid
-        DynaPlot1.Axes.YAxis.GridType = DynaPlot.GridType.Grid
+        DynaPlot1.Axes.XAxis.ScaleType = DynaPlot.ScaleType.Lin
+        DynaPlot1.Axes.XAxis.GridType = DynaPlot.GridType.Normal
+        DynaPlot1.Axes.YAxis.GridType = DynaPlot.GridType.Normal
         DynaPlot1.Axes.YAxis.From = 0
         ' Setting this fires CheckStateChanged, so bitmap mode is switched on before the bitmap is
         ' added below.
@@ -83,7 +83,7 @@ Friend Class Form1
     End Sub
 
     Private Sub DynaPlot1_ExecutedUserAction(ByVal sender As System.Object, ByVal e As DynaPlot.ExecutedUserActionEventArgs) Handles DynaPlot1.ExecutedUserAction
-        If e.Action = DynaPlot.ActionType.SwitchBitmapMode Then
+        If e.Action = DynaPlot.ActionType.ToggleBitmapMode Then
             ' Changing the check box here fires CheckStateChanged, which writes the same state
             ' back to BitmapMode. No loop forms, because the event only fires when the state
             ' actually changes.

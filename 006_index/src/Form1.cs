@@ -50,7 +50,7 @@ namespace index
                 }
 
                 curvelist[I] = DynaPlot1.DataCurves.AddParametric("C" + I, 0d, 1d, Y);
-                curvelist[I].Curve.DisplayInLegend = LegendMode.AlwaysOn;
+                curvelist[I].Curve.DisplayInLegend = LegendMode.Display;
             }
             // Plot point markers
             for (short I = 0; I <= Nc - 1; I++)
@@ -68,7 +68,7 @@ namespace index
                 bitmaplist[I] = b;
             }
             // Plot user labels as annotation bar
-            DynaPlot1.Axes.XAxis.Annotation = AnnotationType.Labels;
+            DynaPlot1.Axes.XAxis.Annotation = AnnotationType.Custom;
             for (short I = 0; I <= Nc - 1; I++)
             {
                 // Labels go at X = 4*I+1, giving 1, 5, 9, 13, 17.

@@ -55,11 +55,11 @@ Partial Friend Class Form1
         DynaPlot1.Plot.Pens.InactiveCursor.Color = System.Drawing.Color.White
 
         ' without axes there is no scaling and ratio will be ignored.
-        DynaPlot1.Axes.XAxis.ScaleType = ScaleType.ScaleNoAxes
+        DynaPlot1.Axes.XAxis.ScaleType = ScaleType.Lin
 
         ' Turn off grid, not optimized for this kind of data
-        DynaPlot1.Axes.XAxis.GridType = GridType.GridNone
-        DynaPlot1.Axes.YAxis.GridType = GridType.GridNone
+        DynaPlot1.Axes.XAxis.GridType = GridType.None
+        DynaPlot1.Axes.YAxis.GridType = GridType.None
         ' The Y axis starts at the bitmap's lower edge, LL1Y.
         DynaPlot1.Axes.YAxis.From = 0.0
 
@@ -143,7 +143,7 @@ Partial Friend Class Form1
         ' This keeps the checkbox in step when bitmap mode is toggled inside the chart. Writing
         ' CheckState raises Check1_CheckStateChanged, which writes the same state back to the
         ' chart.
-        If e.Action = ActionType.bitmap_mode Then
+        If e.Action = ActionType.ToggleBitmapMode Then
             If DynaPlot1.Axes.BitmapMode.State = DragEnable Then
                 Check1.CheckState = 1
             Else

@@ -44,7 +44,7 @@ namespace DynaPlot
                     FileInfo file = new FileInfo(fileName);
                     if (file.Exists)
                     {   
-                        bitmap = new System.Drawing.Bitmap(fileName);
+                        bitmap = new System.Drawing.Bitmap(file.FullName);
                     }
                 }
             }
@@ -243,6 +243,8 @@ namespace DynaPlot
                     aBitmap.Index = oldindex-1;
                 }
             }
+
+            redrawHandler(false);
         }
 
 
@@ -252,6 +254,8 @@ namespace DynaPlot
         {
             while (List.Count > 0)
                 List.RemoveAt(0);
+
+            redrawHandler(false);
         }
         #endregion
 

@@ -87,17 +87,18 @@ namespace DynaPlot
    {
     DataBitmap b = dataBitmaps[i];
     Vector2D pos = b.GetResolution();
+    b.LoadBitmap();
     Size sz = b.GetBitmapSize();
 
     double scalex = b.ResolutionX;
     double scaley = b.ResolutionY;
 
-    // Pixel offsets and sizes become data units by dividing by the resolution; position 100 and
-    // width 200 at resolution 10 span 10 to 30.
-    double x0 = pos.X/scalex;
-    double y0 = pos.Y/scaley;
-    double x1 = (pos.X+sz.Width)/scalex;
-    double y1 = (pos.Y+sz.Height)/scaley;
+    // The position is in data units, as DrawBitmap places it; the pixel size becomes data units by
+    // dividing by the resolution: position 10 and width 200 at resolution 10 span 10 to 30.
+    double x0 = pos.X;
+    double y0 = pos.Y;
+    double x1 = pos.X+sz.Width/scalex;
+    double y1 = pos.Y+sz.Height/scaley;
 
     if (x0<minX)
      minX=x0;

@@ -31,8 +31,8 @@ namespace DynaPlot
 			plotProperties = new Properties(this);
 			actionController = new ActionState(this);
 
-			axisLabels = new Labels();
-			labelSets = new Labels[] { new Labels(), new Labels() };
+			axisLabels = new Labels(Context);
+			labelSets = new Labels[] { new Labels(Context), new Labels(Context) };
 			XAxis = new Axis(actionController, AxisType.X, axisLabels, this);
 			YAxes = new Axis[] { new Axis(actionController, AxisType.Y, labelSets[0], this), new Axis(actionController, AxisType.Y1, labelSets[1], this) };
 			XAxis.StringFrom = "-1.1";

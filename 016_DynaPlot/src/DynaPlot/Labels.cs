@@ -15,7 +15,12 @@ namespace DynaPlot;
 /// </remarks>
 public class Labels : CollectionBase
 {
-internal Labels() {}
+private DynaPlot.BoolChangedHandler redrawHandler;
+
+internal Labels(DynaPlot.BoolChangedHandler redrawHandler)
+{
+this.redrawHandler = redrawHandler;
+}
 
 /// <summary>
 /// Returns the Label at <paramref name="index"/>.
@@ -39,6 +44,7 @@ return l;
 /// <param name="l">The label to add to the collection.</param>
 internal void AddItem(Label l)
 {
+l.Index = List.Count;
 List.Add(l);
 }
 
@@ -54,7 +60,15 @@ MessageBox.Show( "Plot point number must be in range 0 to {0}" );
 return;
 }
 
+int removed = this[index].Index;
 List.RemoveAt(index);
+
+// Labels above the removed one move down by one, as in the other collections.
+foreach(Label l in List)
+if(l.Index > removed)
+l.Index--;
+
+redrawHandler(false);
 }
 
 /// <summary>

@@ -47,6 +47,7 @@ namespace DynaPlot
 			Marker marker = new Marker( dInitialX, dInitialY, color, inMarkerType, m_textDescriptor, m_redrawHandler );
 
 			RegisterMarker( marker );
+			m_redrawHandler( false );
 
 			return marker;
 		}
@@ -96,6 +97,8 @@ namespace DynaPlot
 					marker1.Index--;
 				}
 			}
+
+			m_redrawHandler( false );
 		}
 
 		/// <summary>
@@ -109,6 +112,8 @@ namespace DynaPlot
 
 			while ( base.List.Count > 0 )
 				base.List.RemoveAt( 0 );
+
+			m_redrawHandler( false );
 		}		
 
 		//==============================================================

@@ -1,0 +1,46 @@
+Public Class Form1Tests
+
+    ' The program loads ..\..\..\schwabing.png from its output folder, where run.sh starts it.
+    Private Shared Function ShowForm() As Global.Bitmap.Form1
+        Environment.CurrentDirectory = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../012_Bitmap/src/bin/Debug/net48")
+        Dim form As New Global.Bitmap.Form1()
+        form.Show()
+        Application.DoEvents()
+        Return form
+    End Function
+
+    <Fact>
+    Public Sub LoadAddsThePhotoInBitmapModeWithMetresOnBothAxes()
+        Using form = ShowForm()
+            Assert.Equal(1, form.DynaPlot1.DataBitmaps.Count)
+            Assert.Equal("Schwabing", form.DynaPlot1.DataBitmaps(0).Name)
+            Assert.True(form.DynaPlot1.Axes.BitmapMode.State)
+            Assert.True(form.Check1.Checked)
+            Assert.Equal("m", form.DynaPlot1.Chart.TextDescriptor(DynaPlot.TextDescriptorId.XUnit).Text)
+            Assert.Equal("m", form.DynaPlot1.Chart.TextDescriptor(DynaPlot.TextDescriptorId.YUnit).Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CheckboxSwitchesBitmapMode()
+        Using form = ShowForm()
+            ' CheckState as a click sets it: Mono's Checked setter raises no CheckStateChanged.
+            form.Check1.CheckState = CheckState.Unchecked
+            Assert.False(form.DynaPlot1.Axes.BitmapMode.State)
+            form.Check1.CheckState = CheckState.Checked
+            Assert.True(form.DynaPlot1.Axes.BitmapMode.State)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BitmapModeActionInTheChartKeepsTheCheckboxInStep()
+        Using form = ShowForm()
+            form.DynaPlot1.Action.CallActionFunction(DynaPlot.ActionType.ToggleBitmapMode)
+            Assert.False(form.DynaPlot1.Axes.BitmapMode.State)
+            Assert.False(form.Check1.Checked)
+            form.DynaPlot1.Action.CallActionFunction(DynaPlot.ActionType.ToggleBitmapMode)
+            Assert.True(form.Check1.Checked)
+        End Using
+    End Sub
+
+End Class
