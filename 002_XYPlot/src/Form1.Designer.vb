@@ -93,8 +93,8 @@ Partial Class Form1
     Me.DynaPlot1.Chart.Border.ColorHighlight = System.Drawing.SystemColors.ActiveCaption
     Me.DynaPlot1.Chart.Border.MaxWidth = 4
     Me.DynaPlot1.Chart.Border.SizingFactor = CType(30, Short)
-    Me.DynaPlot1.Chart.Border.Type = DynaPlot.BorderType.VGradientBorder
-    Me.DynaPlot1.Chart.Border.TypeHighlight = DynaPlot.BorderType.VGradientBorder
+    Me.DynaPlot1.Chart.Border.Type = DynaPlot.BorderType.Raised
+    Me.DynaPlot1.Chart.Border.TypeHighlight = DynaPlot.BorderType.Raised
     Me.DynaPlot1.Chart.TextDescriptor.Cursor.SizingFactor = 20
     Me.DynaPlot1.Chart.TextDescriptor.Cursor.TextColor = System.Drawing.SystemColors.ActiveCaptionText
     Me.DynaPlot1.Chart.TextDescriptor.Legend.SizingFactor = 20
@@ -137,8 +137,8 @@ Partial Class Form1
     Me.DynaPlot1.Plot.Border.ColorHighlight = System.Drawing.Color.Blue
     Me.DynaPlot1.Plot.Border.MaxWidth = 4
     Me.DynaPlot1.Plot.Border.SizingFactor = CType(40, Short)
-    Me.DynaPlot1.Plot.Border.Type = DynaPlot.BorderType.VUGradientBorder_NoShadow3DBackground
-    Me.DynaPlot1.Plot.Border.TypeHighlight = DynaPlot.BorderType.VUGradientBorder_NoShadow3DBackground
+    Me.DynaPlot1.Plot.Border.Type = DynaPlot.BorderType.Sunken
+    Me.DynaPlot1.Plot.Border.TypeHighlight = DynaPlot.BorderType.Sunken
     Me.DynaPlot1.Plot.Pens.ActiveCursor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Solid, 1)
     Me.DynaPlot1.Plot.Pens.InactiveCursor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer)), DynaPlot.LineStyle.Dash, 1)
     Me.DynaPlot1.Plot.Pens.XMajor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Solid, 1)
@@ -167,8 +167,8 @@ Partial Class Form1
     Me.DynaPlot2.Chart.Border.ColorHighlight = System.Drawing.SystemColors.ActiveCaption
     Me.DynaPlot2.Chart.Border.MaxWidth = 4
     Me.DynaPlot2.Chart.Border.SizingFactor = CType(30, Short)
-    Me.DynaPlot2.Chart.Border.Type = DynaPlot.BorderType.VGradientBorder
-    Me.DynaPlot2.Chart.Border.TypeHighlight = DynaPlot.BorderType.VGradientBorder
+    Me.DynaPlot2.Chart.Border.Type = DynaPlot.BorderType.Raised
+    Me.DynaPlot2.Chart.Border.TypeHighlight = DynaPlot.BorderType.Raised
     Me.DynaPlot2.Chart.TextDescriptor.Cursor.SizingFactor = 20
     Me.DynaPlot2.Chart.TextDescriptor.Cursor.TextColor = System.Drawing.SystemColors.ActiveCaptionText
     Me.DynaPlot2.Chart.TextDescriptor.Legend.SizingFactor = 20
@@ -211,8 +211,8 @@ Partial Class Form1
     Me.DynaPlot2.Plot.Border.ColorHighlight = System.Drawing.Color.Blue
     Me.DynaPlot2.Plot.Border.MaxWidth = 4
     Me.DynaPlot2.Plot.Border.SizingFactor = CType(40, Short)
-    Me.DynaPlot2.Plot.Border.Type = DynaPlot.BorderType.VUGradientBorder_NoShadow3DBackground
-    Me.DynaPlot2.Plot.Border.TypeHighlight = DynaPlot.BorderType.VUGradientBorder_NoShadow3DBackground
+    Me.DynaPlot2.Plot.Border.Type = DynaPlot.BorderType.Sunken
+    Me.DynaPlot2.Plot.Border.TypeHighlight = DynaPlot.BorderType.Sunken
     Me.DynaPlot2.Plot.Pens.ActiveCursor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Solid, 1)
     Me.DynaPlot2.Plot.Pens.InactiveCursor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer)), DynaPlot.LineStyle.Dash, 1)
     Me.DynaPlot2.Plot.Pens.XMajor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Solid, 1)
@@ -241,8 +241,8 @@ Partial Class Form1
     Me.DynaPlot3.Chart.Border.ColorHighlight = System.Drawing.SystemColors.ActiveCaption
     Me.DynaPlot3.Chart.Border.MaxWidth = 4
     Me.DynaPlot3.Chart.Border.SizingFactor = CType(30, Short)
-    Me.DynaPlot3.Chart.Border.Type = DynaPlot.BorderType.VGradientBorder
-    Me.DynaPlot3.Chart.Border.TypeHighlight = DynaPlot.BorderType.VGradientBorder
+    Me.DynaPlot3.Chart.Border.Type = DynaPlot.BorderType.Raised
+    Me.DynaPlot3.Chart.Border.TypeHighlight = DynaPlot.BorderType.Raised
     Me.DynaPlot3.Chart.TextDescriptor.Cursor.SizingFactor = 20
     Me.DynaPlot3.Chart.TextDescriptor.Cursor.TextColor = System.Drawing.SystemColors.ActiveCaptionText
     Me.DynaPlot3.Chart.TextDescriptor.Legend.SizingFactor = 20
@@ -285,8 +285,8 @@ Partial Class Form1
     Me.DynaPlot3.Plot.Border.ColorHighlight = System.Drawing.Color.Blue
     Me.DynaPlot3.Plot.Border.MaxWidth = 4
     Me.DynaPlot3.Plot.Border.SizingFactor = CType(40, Short)
-    Me.DynaPlot3.Plot.Border.Type = DynaPlot.BorderType.VUGradientBorder_NoShadow3DBackground
-    Me.DynaPlot3.Plot.Border.TypeHighlight = DynaPlot.BorderType.VUGradientBorder_NoShadow3DBackground
+    Me.DynaPlot3.Plot.Border.Type = DynaPlot.BorderType.Sunken
+    Me.DynaPlot3.Plot.Border.TypeHighlight = DynaPlot.BorderType.Sunken
     Me.DynaPlot3.Plot.Pens.ActiveCursor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Solid, 1)
     Me.DynaPlot3.Plot.Pens.InactiveCursor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer)), DynaPlot.LineStyle.Dash, 1)
     Me.DynaPlot3.Plot.Pens.XMajor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(0, Byte), Integer)), DynaPlot.LineStyle.Solid, 1)

@@ -45,13 +45,13 @@ Partial Friend Class Form1
     yOuterToleranceCurve(20) = yOuterToleranceCurve(0)
     xInnerToleranceCurve(20) = xInnerToleranceCurve(0)
     yInnerToleranceCurve(20) = yInnerToleranceCurve(0)
-    DynaPlot1.ToleranceCurves.Add("outer", xOuterToleranceCurve, yOuterToleranceCurve, , DynaPlot.ToleranceType.BothOutsideTolerance, True)
-    DynaPlot1.ToleranceCurves.Add("inner", xInnerToleranceCurve, yInnerToleranceCurve, , DynaPlot.ToleranceType.BothInsideTolerance, True)
+    DynaPlot1.ToleranceCurves.Add("outer", xOuterToleranceCurve, yOuterToleranceCurve, , DynaPlot.ToleranceType.Outer, True)
+    DynaPlot1.ToleranceCurves.Add("inner", xInnerToleranceCurve, yInnerToleranceCurve, , DynaPlot.ToleranceType.Inner, True)
 
     'Set titles and units
     DynaPlot1.Chart.TextDescriptor.Item(DynaPlot.TextDescriptorId.Title).Text = "Current vs. Voltage"
-    DynaPlot1.Chart.TextDescriptor.Item(DynaPlot.TextDescriptorId.XText).Text = "Voltage"
-    DynaPlot1.Chart.TextDescriptor.Item(DynaPlot.TextDescriptorId.YText).Text = "Current"
+    DynaPlot1.Chart.TextDescriptor.Item(DynaPlot.TextDescriptorId.X).Text = "Voltage"
+    DynaPlot1.Chart.TextDescriptor.Item(DynaPlot.TextDescriptorId.Y).Text = "Current"
     DynaPlot1.Chart.TextDescriptor.Item(DynaPlot.TextDescriptorId.XUnit).Text = "V"
     DynaPlot1.Chart.TextDescriptor.Item(DynaPlot.TextDescriptorId.YUnit).Text = "A"
     DynaPlot1.Axes.XAxis.From = -110
@@ -59,16 +59,16 @@ Partial Friend Class Form1
     DynaPlot1.Axes.YAxis.From = -11
     DynaPlot1.Axes.YAxis.To = 11
     DynaPlot2.Chart.TextDescriptor.Item(DynaPlot.TextDescriptorId.Title).Text = "Voltage vs. Time"
-    DynaPlot2.Chart.TextDescriptor.Item(DynaPlot.TextDescriptorId.XText).Text = "Time"
-    DynaPlot2.Chart.TextDescriptor.Item(DynaPlot.TextDescriptorId.YText).Text = "Voltage"
+    DynaPlot2.Chart.TextDescriptor.Item(DynaPlot.TextDescriptorId.X).Text = "Time"
+    DynaPlot2.Chart.TextDescriptor.Item(DynaPlot.TextDescriptorId.Y).Text = "Voltage"
     DynaPlot2.Chart.TextDescriptor.Item(DynaPlot.TextDescriptorId.XUnit).Text = "us"
     DynaPlot2.Chart.TextDescriptor.Item(DynaPlot.TextDescriptorId.YUnit).Text = "V"
     DynaPlot2.Axes.XAxis.To = 10
     DynaPlot2.Axes.YAxis.From = -110
     DynaPlot2.Axes.YAxis.To = 110
     DynaPlot3.Chart.TextDescriptor.Item(DynaPlot.TextDescriptorId.Title).Text = "Current vs. Time"
-    DynaPlot3.Chart.TextDescriptor.Item(DynaPlot.TextDescriptorId.XText).Text = "Time"
-    DynaPlot3.Chart.TextDescriptor.Item(DynaPlot.TextDescriptorId.YText).Text = "Current"
+    DynaPlot3.Chart.TextDescriptor.Item(DynaPlot.TextDescriptorId.X).Text = "Time"
+    DynaPlot3.Chart.TextDescriptor.Item(DynaPlot.TextDescriptorId.Y).Text = "Current"
     DynaPlot3.Chart.TextDescriptor.Item(DynaPlot.TextDescriptorId.XUnit).Text = "us"
     DynaPlot3.Chart.TextDescriptor.Item(DynaPlot.TextDescriptorId.YUnit).Text = "A"
     DynaPlot3.Axes.XAxis.To = 10
@@ -147,17 +147,17 @@ Partial Friend Class Form1
   'Inputs:  eventSender, eventArgs
   'Outputs: none
   '------------------------------------------------------------------------------
-  Private Sub DynaPlot1_ScaleChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+  Private Sub DynaPlot1_ScaleChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles DynaPlot1.ScaleChanged
     DynaPlot2.Axes.YAxis.From = DynaPlot1.Axes.XAxis.From
     DynaPlot2.Axes.YAxis.To = DynaPlot1.Axes.XAxis.To
     DynaPlot3.Axes.YAxis.From = DynaPlot1.Axes.YAxis.From
-    DynaPlot3.Axes.YAxis.To = DynaPlot1.Axes.XAxis.To
+    DynaPlot3.Axes.YAxis.To = DynaPlot1.Axes.YAxis.To
   End Sub
-  Private Sub DynaPlot2_ScaleChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+  Private Sub DynaPlot2_ScaleChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles DynaPlot2.ScaleChanged
     DynaPlot1.Axes.XAxis.From = DynaPlot2.Axes.YAxis.From
     DynaPlot1.Axes.XAxis.To = DynaPlot2.Axes.YAxis.To
   End Sub
-  Private Sub DynaPlot3_ScaleChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+  Private Sub DynaPlot3_ScaleChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles DynaPlot3.ScaleChanged
     DynaPlot1.Axes.YAxis.From = DynaPlot3.Axes.YAxis.From
     DynaPlot1.Axes.YAxis.To = DynaPlot3.Axes.YAxis.To
   End Sub

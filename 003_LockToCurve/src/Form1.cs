@@ -8,6 +8,7 @@ using System.ComponentModel;
 using System.Diagnostics;
 using System.Runtime.CompilerServices;
 using DynaPlot;
+using Label = System.Windows.Forms.Label;
 
 namespace LockToCurve
 {
@@ -268,8 +269,8 @@ namespace LockToCurve
 			this.DynaPlot1.Chart.Border.ColorHighlight = System.Drawing.SystemColors.ActiveCaption;
 			this.DynaPlot1.Chart.Border.MaxWidth = 4;
 			this.DynaPlot1.Chart.Border.SizingFactor = 30;
-			this.DynaPlot1.Chart.Border.Type = DynaPlot.BorderType.RoundedThreeD;
-			this.DynaPlot1.Chart.Border.TypeHighlight = DynaPlot.BorderType.RoundedThreeD;
+			this.DynaPlot1.Chart.Border.Type = DynaPlot.BorderType.Raised;
+			this.DynaPlot1.Chart.Border.TypeHighlight = DynaPlot.BorderType.Raised;
 			this.DynaPlot1.Chart.TextDescriptor.Cursor.SizingFactor = 20;
 			this.DynaPlot1.Chart.TextDescriptor.Cursor.TextColor = System.Drawing.SystemColors.ActiveCaptionText;
 			this.DynaPlot1.Chart.TextDescriptor.Legend.SizingFactor = 20;
@@ -312,10 +313,10 @@ namespace LockToCurve
 			this.DynaPlot1.Plot.Border.ColorHighlight = System.Drawing.Color.Blue;
 			this.DynaPlot1.Plot.Border.MaxWidth = 4;
 			this.DynaPlot1.Plot.Border.SizingFactor = 40;
-			this.DynaPlot1.Plot.Border.Type = DynaPlot.BorderType.RoundedSensken;
-			this.DynaPlot1.Plot.Border.TypeHighlight = DynaPlot.BorderType.RoundedSensken;
+			this.DynaPlot1.Plot.Border.Type = DynaPlot.BorderType.Sunken;
+			this.DynaPlot1.Plot.Border.TypeHighlight = DynaPlot.BorderType.Sunken;
 			this.DynaPlot1.Plot.Pens.ActiveCursor = new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(255, 0, 0), DynaPlot.LineStyle.Solid, 1);
-			this.DynaPlot1.Plot.Pens.InactiveCursor = new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(255, 255, 255), DynaPlot.LineStyle.Fine, 1);
+			this.DynaPlot1.Plot.Pens.InactiveCursor = new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(255, 255, 255), DynaPlot.LineStyle.Dot, 1);
 			this.DynaPlot1.Plot.Pens.XMajor = new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0, 128, 0), DynaPlot.LineStyle.Solid, 1);
 			this.DynaPlot1.Plot.Pens.XMinor = new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0, 128, 0), DynaPlot.LineStyle.Dash, 1);
 			this.DynaPlot1.Plot.Pens.Y1Major = new DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0, 0, 192), DynaPlot.LineStyle.Solid, 1);

@@ -179,15 +179,15 @@ namespace DynaPlot
     {
       set
       {
-        // The handler gets the new curve together with the current cursor lock; setting the same
-        // value again does not call it.
-        if (m_CurveLocked != value)
+        // The handler gets the new curve together with the active cursor's point lock; setting
+        // the same value again does not call it.
+        if (cursorStates[activeIndex].m_nLockedToCurve != value)
         {
-          m_LockCurveFn(value, m_CursorLocked);
+          m_LockCurveFn(value, cursorStates[activeIndex].m_nLockIndex);
           m_CurveLocked = value;
         }
       }
-      get { return m_CurveLocked; }
+      get { return cursorStates[activeIndex].m_nLockedToCurve; }
     }
 
     /// <summary>
@@ -199,15 +199,15 @@ namespace DynaPlot
     {
       set
       {
-        if (m_CursorLocked != value)
+        if (cursorStates[activeIndex].m_nLockIndex != value)
         {
           // Called with the current curve and the new cursor index, so a lock needs both LockCurve
           // and LockIndex set; -1 releases it.
-          m_LockCurveFn(m_CurveLocked, value);
+          m_LockCurveFn(cursorStates[activeIndex].m_nLockedToCurve, value);
           m_CursorLocked = value;
         }
       }
-      get { return m_CursorLocked; }
+      get { return cursorStates[activeIndex].m_nLockIndex; }
     }
 
 		/// <summary>

@@ -113,11 +113,12 @@ namespace DynaPlot
       Cursors.cursorStates[Cursors.activeIndex].m_OldY = y;
 
       // Events and panning fire only for real moves, not when the position is only being set.
+      // Linked charts follow first, so a CursorMoved handler reads their new positions.
       if (bMoveOnMouseMove)
       {
-        OnCursorMoved(x, y);
         PanXAxis(x);
         PanYAxis(y);
+        OnCursorMoved(x, y);
       }
 
       int clientX = XToPixel(x);
@@ -278,9 +279,9 @@ namespace DynaPlot
       OnCursorToggled();
       RefreshCursors();
 
-      OnCursorMoved(cursorXValues[Cursors.activeIndex], cursorYValues[Cursors.activeIndex]);
-      PanXAxis(cursorXValues[Cursors.activeIndex]);
-      PanYAxis(cursorYValues[Cursors.activeIndex]);
+      OnCursorMoved(Cursors.cursorStates[Cursors.activeIndex].m_OldX, Cursors.cursorStates[Cursors.activeIndex].m_OldY);
+      PanXAxis(Cursors.cursorStates[Cursors.activeIndex].m_OldX);
+      PanYAxis(Cursors.cursorStates[Cursors.activeIndex].m_OldY);
       return bRet;
     }
 
