@@ -87,8 +87,8 @@ Partial Class Form1
         Me.DynaPlot1.Chart.Border.ColorHighlight = System.Drawing.SystemColors.ActiveCaption
         Me.DynaPlot1.Chart.Border.MaxWidth = 4
         Me.DynaPlot1.Chart.Border.SizingFactor = 30
-        Me.DynaPlot1.Chart.Border.Type = DynaPlot.BorderType.Flat3D
-        Me.DynaPlot1.Chart.Border.TypeHighlight = DynaPlot.BorderType.Flat3D
+        Me.DynaPlot1.Chart.Border.Type = DynaPlot.BorderType.Plain
+        Me.DynaPlot1.Chart.Border.TypeHighlight = DynaPlot.BorderType.Plain
         Me.DynaPlot1.Chart.TextDescriptor.Cursor.SizingFactor = 20
         Me.DynaPlot1.Chart.TextDescriptor.Cursor.TextColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.DynaPlot1.Chart.TextDescriptor.Legend.SizingFactor = 20
@@ -112,15 +112,15 @@ Partial Class Form1
         Me.DynaPlot1.Chart.TextDescriptor.YText.Text = "YText"
         Me.DynaPlot1.Chart.TextDescriptor.YUnit.SizingFactor = 20
         Me.DynaPlot1.Chart.TextDescriptor.YUnit.Text = "YUnit"
-        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0,255,0), DynaPlot.LineStyle.Line0, 1))
-        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0,0,255), DynaPlot.LineStyle.Line0, 1))
-        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(255,255,0), DynaPlot.LineStyle.Line0, 1))
-        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0,255,255), DynaPlot.LineStyle.Line0, 1))
-        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(128,128,0), DynaPlot.LineStyle.Line0, 1))
-        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(255,0,255), DynaPlot.LineStyle.Line0, 1))
-        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0,192,0), DynaPlot.LineStyle.Line0, 1))
-        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0,0,128), DynaPlot.LineStyle.Line0, 1))
-        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(128,0,128), DynaPlot.LineStyle.Line0, 1))
+        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0,255,0), DynaPlot.LineStyle.Solid, 1))
+        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0,0,255), DynaPlot.LineStyle.Solid, 1))
+        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(255,255,0), DynaPlot.LineStyle.Solid, 1))
+        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0,255,255), DynaPlot.LineStyle.Solid, 1))
+        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(128,128,0), DynaPlot.LineStyle.Solid, 1))
+        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(255,0,255), DynaPlot.LineStyle.Solid, 1))
+        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0,192,0), DynaPlot.LineStyle.Solid, 1))
+        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0,0,128), DynaPlot.LineStyle.Solid, 1))
+        Me.DynaPlot1.DataCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(128,0,128), DynaPlot.LineStyle.Solid, 1))
         Me.DynaPlot1.Legend.EnableSelection = true
         Me.DynaPlot1.Logo = ""
         Me.DynaPlot1.Name = "DynaPlot1"
@@ -130,19 +130,19 @@ Partial Class Form1
         Me.DynaPlot1.Plot.Border.ColorHighlight = System.Drawing.Color.Blue
         Me.DynaPlot1.Plot.Border.MaxWidth = 4
         Me.DynaPlot1.Plot.Border.SizingFactor = 40
-        Me.DynaPlot1.Plot.Border.Type = DynaPlot.BorderType.Flat3D_Right
-        Me.DynaPlot1.Plot.Border.TypeHighlight = DynaPlot.BorderType.Flat3D_Right
-        Me.DynaPlot1.Plot.Pens.ActiveCursor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(255,0,0), DynaPlot.LineStyle.Line0, 1)
-        Me.DynaPlot1.Plot.Pens.InactiveCursor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(255,255,255), DynaPlot.LineStyle.Line2, 1)
-        Me.DynaPlot1.Plot.Pens.XMajor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0,128,0), DynaPlot.LineStyle.Line0, 1)
-        Me.DynaPlot1.Plot.Pens.XMinor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0,128,0), DynaPlot.LineStyle.Line1, 1)
-        Me.DynaPlot1.Plot.Pens.Y1Major = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0,0,192), DynaPlot.LineStyle.Line0, 1)
-        Me.DynaPlot1.Plot.Pens.Y1Minor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0,0,192), DynaPlot.LineStyle.Line1, 1)
-        Me.DynaPlot1.Plot.Pens.YMajor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0,128,0), DynaPlot.LineStyle.Line0, 1)
-        Me.DynaPlot1.Plot.Pens.YMinor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0,128,0), DynaPlot.LineStyle.Line1, 1)
+        Me.DynaPlot1.Plot.Border.Type = DynaPlot.BorderType.Plain
+        Me.DynaPlot1.Plot.Border.TypeHighlight = DynaPlot.BorderType.Plain
+        Me.DynaPlot1.Plot.Pens.ActiveCursor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(255,0,0), DynaPlot.LineStyle.Solid, 1)
+        Me.DynaPlot1.Plot.Pens.InactiveCursor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(255,255,255), DynaPlot.LineStyle.Dot, 1)
+        Me.DynaPlot1.Plot.Pens.XMajor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0,128,0), DynaPlot.LineStyle.Solid, 1)
+        Me.DynaPlot1.Plot.Pens.XMinor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0,128,0), DynaPlot.LineStyle.Dash, 1)
+        Me.DynaPlot1.Plot.Pens.Y1Major = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0,0,192), DynaPlot.LineStyle.Solid, 1)
+        Me.DynaPlot1.Plot.Pens.Y1Minor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0,0,192), DynaPlot.LineStyle.Dash, 1)
+        Me.DynaPlot1.Plot.Pens.YMajor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0,128,0), DynaPlot.LineStyle.Solid, 1)
+        Me.DynaPlot1.Plot.Pens.YMinor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0,128,0), DynaPlot.LineStyle.Dash, 1)
         Me.DynaPlot1.Size = New System.Drawing.Size(752, 344)
         Me.DynaPlot1.TabIndex = 2
-        Me.DynaPlot1.ToleranceCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(255,255,0), DynaPlot.LineStyle.Line0, 1))
+        Me.DynaPlot1.ToleranceCurves.PenStyles.Add(New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(255,255,0), DynaPlot.LineStyle.Solid, 1))
         '
         'Form1
         '

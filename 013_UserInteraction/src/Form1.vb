@@ -38,7 +38,7 @@ Friend Class Form1
 
         ' Add a parametric curve to plot
 		C0 = DynaPlot1.DataCurves.AddParametric("Curve1", 1, 0.06, X, -1).Curve
-		C0.PenStyle.Style = DynaPlot.LineStyle.Line9
+		C0.PenStyle.Style = DynaPlot.LineStyle.Dot5
 		C0.PenStyle.Width = 2
 
 		C1 = DynaPlot1.DataCurves.AddParametric("Curve2", 1, 0.06, Y, -1).Curve
