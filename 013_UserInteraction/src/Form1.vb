@@ -45,7 +45,7 @@ Friend Class Form1
 		C1.PenStyle.Width = 3
 
 		' Keyboard focus to DynaPlot1 needed for receiving keystrokes
-		DynaPlot1.Focus()
+		DynaPlot1.Select()
 
         ' The scaling and positioning of the Y1 Axes is done manually.
         ' So we have to change position and ranges before calling SetOriginalScale()

@@ -340,6 +340,11 @@ namespace DynaPlot
 
       public void ClearZoomStack()
       {
+        if (!owner.keepZoomStack)
+        {
+          owner.AxisSeries[0].Clear();
+          owner.AxisSeries[1].Clear();
+        }
       }//ClearZoomStack
 
       public void ScrollXY(AxisType axisType,double value)

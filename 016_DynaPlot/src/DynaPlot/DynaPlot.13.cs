@@ -76,6 +76,10 @@ namespace DynaPlot
 			KeyDown += HandleKeyDown;
 			KeyUp += HandleKeyUp;
 			MouseLeave += HandleMouseLeave;
+			MouseDown += HandleMouseDown;
+			MouseUp += HandleMouseUp;
+			MouseMove += HandleMouseMove;
+			MouseWheel += HandleMouseWheel;
 		}
 
 

@@ -85,6 +85,7 @@ namespace DynaPlot
 		private bool[] seriesVisible;
 		private int activeSeries;
 		private ArrayList[] AxisSeries;
+		private bool keepZoomStack;
 		private System.Drawing.Rectangle SelectionRect;
 		private bool isDragging;
 		private bool frameDrawn;

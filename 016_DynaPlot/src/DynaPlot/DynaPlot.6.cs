@@ -314,7 +314,7 @@ namespace DynaPlot
 					break;
 
 				case ActionType.ToggleYAxis:
-					TrySwitchActiveAxis(check_only);
+					ret = TrySwitchActiveAxis(check_only);
 					break;
 
 				case ActionType.ScrollCursorDownFast:

@@ -34,6 +34,8 @@ public class Action : System.Collections.DictionaryBase
 		// both axes.
 		SetActionEntry(UIMessage.KEYDOWN, true, false, false, Keys.Enter, ActionType.ExitKeyboardZoomBothAxes);
 		SetActionEntry(UIMessage.KEYDOWN, false, false, false, Keys.Escape, ActionType.CancelZoom);
+		// Escape also leaves the keyboard zoom; CancelZoom only ends a mouse drag.
+		AddActionEntry(UIMessage.KEYDOWN, false, false, false, Keys.Escape, ActionType.CancelKeyboardZoom);
 		
 		SetActionEntry(UIMessage.KEYDOWN, false, true, false, Keys.Left, ActionType.ScrollLeft);
 		SetActionEntry(UIMessage.KEYDOWN, true, true, false, Keys.Left, ActionType.ScrollLeft);
@@ -275,9 +277,9 @@ public class Axes
 	
 	public void ZoomIn(double x1, double y1, double x2, double y2)
 	{
-		// The plot takes both X limits first, then both Y limits, so the arguments are reordered
-		// here.
-		plot.SetScale(x1, x2, y1, y2, false);
+		// The plot takes left, top, right, bottom: (x1, y1) and (x2, y2) are the lower left and
+		// upper right corners.
+		plot.SetScale(x1, y2, x2, y1, false);
 	}
 	
 	

@@ -93,6 +93,8 @@ namespace DynaPlot
 
 		private void ApplyRange(BoundingBox vals, int nActiveYAx)
 		{
+			// The axis setters clear the zoom stack; a zoom step keeps the history it has pushed.
+			keepZoomStack = true;
 			this.XAxis.From = vals.left;
 			this.XAxis.To = vals.right;
 			this.YAxes[nActiveYAx].From = vals.bottom;
@@ -104,6 +106,7 @@ namespace DynaPlot
 			ZoomXAxis(this.XAxis.To);
 			ScrollAxis(this.YAxes[nActiveYAx].From, nActiveYAx);
 			ZoomAxis(this.YAxes[nActiveYAx].To, nActiveYAx);
+			keepZoomStack = false;
 
 			this.Invalidate();
 			return;

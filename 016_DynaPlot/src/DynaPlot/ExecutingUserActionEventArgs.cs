@@ -20,6 +20,10 @@ get
 {
 return action;
 }
+set
+{
+action = value;
+}
 }
 
 private ActionType action;
