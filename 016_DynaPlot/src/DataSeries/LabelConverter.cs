@@ -33,6 +33,10 @@ namespace DataSeries
 					{tickMark=DynaPlot.TickMark.Medium;}
 				if(parts[3]==DynaPlot.Text.TextShifter.ShiftCharacters("",1658157724))
 					{tickMark=DynaPlot.TickMark.Long;}
+				if(Enum.IsDefined(typeof(DynaPlot.GridLine),parts[2]))
+					{gridLine=(DynaPlot.GridLine)Enum.Parse(typeof(DynaPlot.GridLine),parts[2]);}
+				if(Enum.IsDefined(typeof(DynaPlot.TickMark),parts[3]))
+					{tickMark=(DynaPlot.TickMark)Enum.Parse(typeof(DynaPlot.TickMark),parts[3]);}
 				var labelText=parts[0].Trim();
 				var position=parts[1];
 				return new DynaPlot.Label(labelText,Convert.ToDouble(position,DrawingUtils.InvariantNumberFormat),gridLine,tickMark,Convert.ToBoolean(parts[4]));
@@ -49,7 +53,10 @@ namespace DataSeries
 				if(destinationType==typeof(string))
 				{
 					var label=(DynaPlot.Label)value;
-					return string.Format(DrawingUtils.InvariantNumberFormat,DynaPlot.Text.TextShifter.ShiftCharacters("",287777251),label.Text,label.Position.ToString(DrawingUtils.InvariantNumberFormat),label.Gridline.ToString(),label.TickMark.ToString(),label.Priority.ToString());}
+					var format=DynaPlot.Text.TextShifter.ShiftCharacters("",287777251);
+					var fields=new object[]{label.Text,label.Position.ToString(DrawingUtils.InvariantNumberFormat),label.Gridline.ToString(),label.TickMark.ToString(),label.Priority.ToString()};
+					// the fields in the order ConvertFrom splits them at ';' when the format is empty
+					return format.Length>0?string.Format(DrawingUtils.InvariantNumberFormat,format,fields):string.Join(";",fields);}
 				if(destinationType==typeof(System.ComponentModel.Design.Serialization.InstanceDescriptor))
 				{var label=(DynaPlot.Label)value;
 					var arguments=new object[5];
@@ -64,7 +71,7 @@ namespace DataSeries
 					arguments[3]=label.TickMark;
 					argumentTypes[4]=typeof(bool);
 					arguments[4]=label.Priority;
-					var constructor=typeof(DynaPlot.Label).GetConstructor(argumentTypes);
+					var constructor=typeof(DynaPlot.Label).GetConstructor(System.Reflection.BindingFlags.Instance|System.Reflection.BindingFlags.Public|System.Reflection.BindingFlags.NonPublic,null,argumentTypes,null);
 					var labelConstructor=constructor;
 					return new System.ComponentModel.Design.Serialization.InstanceDescriptor(labelConstructor,arguments);
 				}

@@ -22,7 +22,7 @@ namespace DataSeries
 
     private DynaPlot.LineStyle ParseLineStyle(string text)
     {
-      for( DynaPlot.LineStyle style=DynaPlot.LineStyle.Solid;style<=DynaPlot.LineStyle.DashDot;style++ )
+      for( DynaPlot.LineStyle style=DynaPlot.LineStyle.Solid;style<=DynaPlot.LineStyle.Dash5;style++ )
       {
         if( text==style.ToString() )
           return style;
@@ -77,6 +77,16 @@ namespace DataSeries
 			}
 			
 			return base.ConvertFrom(context, culture, value);
+		}
+
+		public override object ConvertTo(ITypeDescriptorContext context, CultureInfo culture, object value, Type destinationType)
+		{
+			if (value is DynaPlot.PenStyle && destinationType == typeof(string))
+			{
+				DynaPlot.PenStyle pen = (DynaPlot.PenStyle) value;
+				return FormatPenStyle(pen.Color, pen.Style, pen.Width);
+			}
+			return base.ConvertTo(context, culture, value, destinationType);
 		}
 
 		public override bool GetCreateInstanceSupported(ITypeDescriptorContext context)

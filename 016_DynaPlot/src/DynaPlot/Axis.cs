@@ -289,11 +289,11 @@ namespace DynaPlot
     /// </summary>
     public int PixelCoordinate(double x)
     {
-      // Unlike PhysicalCoordinate, every non-X axis maps through Y scale index 0.
+      // Like PhysicalCoordinate, any axis other than X or Y maps through the second Y scale.
       if (m_AxisNo == AxisType.X)
         return m_Chart.LogCoordinateX(x);
       else
-        return m_Chart.LogCoordinateY(x, 0);
+        return m_Chart.LogCoordinateY(x, m_AxisNo == AxisType.Y ? 0 : 1);
     }
 
 

@@ -146,7 +146,7 @@ namespace DynaPlot
 				return;
 
 			if (axis.Annotation == AnnotationType.DateTime)
-				n = GenerateDateTicks(axis.From, axis.To, 0, pixels, pixelsPerTick, reversed, ticks);
+				n = GenerateDateTicks(axis.From, axis.To, 0, pixels, pixelsPerTick, false, ticks);
 			else if (log)
 				n = GenerateDecadeTicks(axis.From, axis.To, ticks);
 			else
@@ -158,7 +158,7 @@ namespace DynaPlot
 			else if (log)
 				format = FormatTickLabel(DrawingUtils.minF(axis.From, axis.To), DrawingUtils.maxF(axis.From, axis.To), true);
 			else
-				format = FormatTickLabelWithPrecision(axis.From, axis.To, false, n);
+				format = FormatTickLabelWithPrecision(axis.From, axis.To, false, DrawingUtils.maxint(1, n - 1));
 			if (axisIndex < 0)
 				UnitSymbol = format;
 			else

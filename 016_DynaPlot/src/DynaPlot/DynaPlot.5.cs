@@ -233,16 +233,16 @@ namespace DynaPlot
 			{
 				// force ticks syncronized with start of year
 				ldTick = AddYears(ldTick * ldUnit, 0);
-				if (ldTick < ldFromUnits)
+				if (ldTick < adFrom)
 				{
-					ldTick = AddMonths(ldTick, (int)ldStep);
+					ldTick = AddYears(ldTick, (int)ldStep);
 				}
-				for (lnLoop = 0; lnLoop < lnTicks; lnLoop++)
+				for (lnLoop = 0; lnLoop < lnTicks && ldTick <= adTo; lnLoop++)
 				{
 					adTicks[lnLoop] = ldTick;
 					ldTick = AddYears(ldTick, (int)ldStep);
 				}
-				return lnTicks;
+				return lnLoop;
 			}
 
 			if (lnTimeOrder == 1)
@@ -261,22 +261,22 @@ namespace DynaPlot
 				{
 					ldTick = AddMonths(ldTick * ldUnit, 0);
 				}
-				if (ldTick < ldFromUnits)
+				if (ldTick < adFrom)
 				{
 					ldTick = AddMonths(ldTick, (int)ldStep);
 				}
-				for (lnLoop = 0; lnLoop < lnTicks; lnLoop++)
+				for (lnLoop = 0; lnLoop < lnTicks && ldTick <= adTo; lnLoop++)
 				{
 					adTicks[lnLoop] = ldTick;
 					ldTick = AddMonths(ldTick, (int)ldStep);
 				}
-				return lnTicks;
+				return lnLoop;
 			}
 
 			if (ldStep >= 1 &&
 				new DateTime((long)(ldFromUnits * ldUnit * OneDayTicks)).Month != new DateTime((long)(ldToUnits * ldUnit * OneDayTicks)).Month)
 			{
-				ldTick = AddMonths(ldFromUnits, 1);
+				ldTick = AddMonths(adFrom, 1) / ldUnit;
 				while (ldTick > ldFromUnits)
 				{
 					ldTick = ldTick - ldStep;
@@ -288,12 +288,12 @@ namespace DynaPlot
 			}
 
 			// store ticks rounded to whole seconds
-			for (lnLoop = 0; lnLoop < lnTicks; lnLoop++)
+			for (lnLoop = 0; lnLoop < lnTicks && ldTick + lnLoop * ldStep <= ldToUnits; lnLoop++)
 			{
 				adTicks[lnLoop] = Math.Floor((ldTick + lnLoop * ldStep) * ldUnit / ldTimeInDays[5] + 0.5) * ldTimeInDays[5];
 			}
 
-			return lnTicks;
+			return lnLoop;
 		}
 
 		/// <summary>

@@ -15,7 +15,25 @@ public class Exception : ApplicationException
 /// <returns>An error message string.</returns>
 public static string ErrorMessage( ErrorCode ErrorCode )
 {
-return messages[(int) ErrorCode];
+return MessageFor(ErrorCode);
+}
+
+/// <summary>
+/// The name of the code in words ("IllegalScaleValues" gives "Illegal scale values"); the
+/// messages table below does not follow the order of ErrorCode.
+/// </summary>
+private static string MessageFor( ErrorCode ErrorCode )
+{
+string name = ErrorCode.ToString();
+System.Text.StringBuilder text = new System.Text.StringBuilder();
+for (int i = 0; i < name.Length; i++)
+{
+if (i > 0 && char.IsUpper(name[i]))
+text.Append(' ').Append(char.ToLowerInvariant(name[i]));
+else
+text.Append(name[i]);
+}
+return text.ToString();
 }
 
 /// <summary>
@@ -23,7 +41,7 @@ return messages[(int) ErrorCode];
 /// </summary>
 /// <param name="ErrorCode">The error code.</param>
 public Exception(ErrorCode ErrorCode)
-: base( messages[(int) ErrorCode] )
+: base( MessageFor(ErrorCode) )
 {
 this.code = ErrorCode;
 }

@@ -7,7 +7,7 @@ namespace DynaPlot
 /// Represents an x-axis label.
 /// </summary>
 /// <remarks>A Label object represents an x-axis property on a tick-mark of the axis.  Use any of the <see cref="IntPlot.StringLabel"/> or <see cref="IntPlot.TimeLabel"/> properties to get to a collection of these objects.</remarks>
-[TypeConverter(typeof(PenStyleConverter))]
+[TypeConverter(typeof(LabelConverter))]
 public class Label {
 
 /// <summary>

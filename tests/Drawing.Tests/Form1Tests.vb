@@ -1,0 +1,22 @@
+Public Class Form1Tests
+
+    <Fact>
+    Public Sub DrawEventDrawsAMagentaBoxInTheFiftyPixelTopMargin()
+        Using form As New Global.Drawing.Form1()
+            form.Show()
+            Application.DoEvents()
+            Dim chart = form.DynaPlot1.Chart
+            Dim top = chart.OuterBoundary(DynaPlot.Edge.Top)
+            Assert.Equal(50, chart.InnerBoundary(DynaPlot.Edge.Top) - top)
+            ' Print paints the frame and raises DrawEvent with the same Graphics.
+            Using picture As New Bitmap(form.DynaPlot1.Width, form.DynaPlot1.Height), g = Graphics.FromImage(picture)
+                form.DynaPlot1.Print(g)
+                Dim boxEdge = picture.GetPixel(chart.InnerBoundary(DynaPlot.Edge.Left) + 3, top)
+                Assert.Equal(Color.Magenta.ToArgb(), boxEdge.ToArgb())
+                Dim lineStart = picture.GetPixel(form.DynaPlot1.Axes.XAxis.PixelCoordinate(5), form.DynaPlot1.Axes.YAxis.PixelCoordinate(0))
+                Assert.Equal(Color.Magenta.ToArgb(), lineStart.ToArgb())
+            End Using
+        End Using
+    End Sub
+
+End Class

@@ -1,0 +1,172 @@
+using System;
+using System.Collections;
+using System.ComponentModel;
+using System.Drawing;
+using System.Linq;
+using System.Reflection;
+using DataSeries;
+using Xunit;
+
+namespace DynaPlot.Tests
+{
+	public class LayoutTests
+	{
+		// Paints the chart once into a bitmap, as Print does for a printer.
+		private static void Paint(DynaPlot plot)
+		{
+			using (var bitmap = new Bitmap(plot.Width, plot.Height))
+			using (var g = Graphics.FromImage(bitmap))
+				plot.Print(g);
+		}
+
+		private static DynaPlot NewPlot(int width = 600, int height = 400)
+		{
+			var plot = new DynaPlot();
+			plot.Size = new Size(width, height);
+			return plot;
+		}
+
+		private static ErrorCode ErrorOf(Action<DynaPlot> setup)
+		{
+			var plot = NewPlot();
+			ErrorCode code = ErrorCode.NoError;
+			plot.ErrorEvent += (s, e) => code = e.Code;
+			setup(plot);
+			Paint(plot);
+			return code;
+		}
+
+		private static double Days(DateTime t) => t.Ticks / (double)TimeSpan.TicksPerDay;
+
+		[Fact]
+		public void DrawPlotReportsTheFirstFailingRangeCheckWithItsMessage()
+		{
+			// a zero range is found before a bad date range, a log range with a non-positive end too
+			Assert.Equal(ErrorCode.IllegalScaleValues, ErrorOf(p =>
+			{
+				p.Axes.XAxis.From = 5; p.Axes.XAxis.To = 5;
+				p.Axes.XAxis.Annotation = AnnotationType.DateTime;
+			}));
+			Assert.Equal(ErrorCode.IllegalScaleValues, ErrorOf(p =>
+			{
+				p.Axes.XAxis.ScaleType = ScaleType.Log; p.Axes.XAxis.From = 0; p.Axes.XAxis.To = 10;
+				p.Axes.YAxis.Annotation = AnnotationType.DateTime; p.Axes.YAxis.From = -5;
+			}));
+			Assert.Equal(ErrorCode.IllegalTimeScaleValues, ErrorOf(p =>
+			{
+				p.Axes.YAxis.Annotation = AnnotationType.DateTime; p.Axes.YAxis.From = -5;
+			}));
+			Assert.Equal(ErrorCode.NoError, ErrorOf(p => { }));
+			Assert.Equal("Illegal scale values", Exception.ErrorMessage(ErrorCode.IllegalScaleValues));
+			Assert.Equal("Illegal time scale values", new Exception(ErrorCode.IllegalTimeScaleValues).Message);
+		}
+
+		[Fact]
+		public void AutoAnnotationPutsFormattedLabelsOnRoundStepsEitherWay()
+		{
+			var plot = NewPlot();
+			plot.Axes.XAxis.From = 0; plot.Axes.XAxis.To = 20;
+			plot.Axes.YAxis.From = 1; plot.Axes.YAxis.To = 0;
+			Paint(plot);
+			var x = plot.Axes.XAxis.Labels.Cast<Label>().ToList();
+			Assert.Equal(new[] { "0", "5", "10", "15", "20" }, x.Select(l => l.Text));
+			var y = plot.Axes.YAxis.Labels.Cast<Label>().ToList();
+			Assert.Equal(new[] { "1.0", "0.9", "0.8" }, y.Take(3).Select(l => l.Text));
+			Assert.Equal("0.0", y.Last().Text);
+
+			// custom labels stay as the program set them
+			plot.Axes.XAxis.Annotation = AnnotationType.Custom;
+			plot.Axes.XAxis.Labels.Clear();
+			plot.Axes.XAxis.Labels.Add("One", 3);
+			Paint(plot);
+			Assert.Equal("One", plot.Axes.XAxis.Labels[0].Text);
+			Assert.Equal(1, plot.Axes.XAxis.Labels.Count);
+		}
+
+		[Theory]
+		[InlineData("2020-01-03T07:00", "2020-01-30T18:00", "day")]
+		[InlineData("2020-01-15", "2020-11-15", "month")]
+		[InlineData("2000-06-01", "2020-06-01", "year")]
+		public void DateTicksFallOnWholeUnitsInsideTheRange(string from, string to, string unit)
+		{
+			var plot = NewPlot();
+			plot.Axes.XAxis.Annotation = AnnotationType.DateTime;
+			plot.Axes.XAxis.TimeFormat = "d";
+			plot.Axes.XAxis.From = Days(DateTime.Parse(from));
+			plot.Axes.XAxis.To = Days(DateTime.Parse(to));
+			Paint(plot);
+			var ticks = plot.Axes.XAxis.Labels.Cast<Label>()
+				.Select(l => new DateTime((long)Math.Round(l.Position * TimeSpan.TicksPerDay))).ToList();
+			Assert.InRange(ticks.Count, 3, 12);
+			foreach (var t in ticks)
+			{
+				Assert.InRange(t, DateTime.Parse(from), DateTime.Parse(to));
+				Assert.Equal(TimeSpan.Zero, t.TimeOfDay);
+				if (unit != "day") Assert.Equal(1, t.Day);
+				if (unit == "year") Assert.Equal(1, t.Month);
+			}
+			Assert.Equal(ticks.OrderBy(t => t), ticks);
+		}
+
+		[Fact]
+		public void LabelsSortByPositionAndPriorityLabelsArePlacedFirst()
+		{
+			var plot = NewPlot();
+			var labels = plot.Axes.XAxis.Labels;
+			plot.Axes.XAxis.Annotation = AnnotationType.Custom;
+			plot.Axes.XAxis.From = 0; plot.Axes.XAxis.To = 15;
+			labels.Clear();
+			for (double f = 15; f >= 0; f -= 0.125)
+				labels.Add(f.ToString(System.Globalization.CultureInfo.InvariantCulture), f).Priority = f == Math.Floor(f);
+			labels.Sort(SortingOrder.Ascending);
+			Assert.Equal(0.0, labels[0].Position);
+			Assert.Equal(15.0, labels[labels.Count - 1].Position);
+			labels.Sort(SortingOrder.Descending);
+			Assert.Equal(15.0, labels[0].Position);
+
+			// a wide ordinary label just left of a priority label would take its place if placed first
+			labels.Clear();
+			labels.Add("wide ordinary label", 4.9);
+			labels.Add("5", 5).Priority = true;
+			Paint(plot);
+			var placed = new ArrayList();
+			var place = typeof(DynaPlot).GetMethod("PlaceXLabels", BindingFlags.Instance | BindingFlags.NonPublic);
+			using (var bitmap = new Bitmap(10, 10))
+			using (var g = Graphics.FromImage(bitmap))
+				place.Invoke(plot, new object[] { g, new PixelRange(0, plot.Width), placed });
+			var placedPositions = placed.Cast<int>().Select(i => labels[i].Position).ToList();
+			Assert.Equal(new[] { 5.0 }, placedPositions);
+		}
+
+		[Fact]
+		public void LabelAndPenStyleConvertersRoundTripThroughText()
+		{
+			var plot = NewPlot();
+			var label = plot.Axes.XAxis.Labels.Add("Ten", 10.5);
+			label.Gridline = GridLine.Major; label.TickMark = TickMark.Long; label.Priority = true;
+			var converter = TypeDescriptor.GetConverter(typeof(Label));
+			var back = (Label)converter.ConvertFromInvariantString(converter.ConvertToInvariantString(label));
+			Assert.Equal(("Ten", 10.5, GridLine.Major, TickMark.Long, true),
+				(back.Text, back.Position, back.Gridline, back.TickMark, back.Priority));
+
+			var pen = new PenStyle(Color.FromArgb(1, 2, 3), LineStyle.Dash5, 3);
+			var penConverter = TypeDescriptor.GetConverter(typeof(PenStyle));
+			var penBack = (PenStyle)penConverter.ConvertFromInvariantString(penConverter.ConvertToInvariantString(pen));
+			Assert.Equal((Color.FromArgb(1, 2, 3).ToArgb(), LineStyle.Dash5, 3), (penBack.Color.ToArgb(), penBack.Style, penBack.Width));
+		}
+
+		[Fact]
+		public void AxisCoordinatesMapEachYAxisOntoThePlotAndBack()
+		{
+			var plot = NewPlot();
+			plot.Axes.YAxis.From = 0; plot.Axes.YAxis.To = 10;
+			plot.Axes.Y1Axis.From = 0; plot.Axes.Y1Axis.To = 1000;
+			Paint(plot);
+			Assert.Equal(plot.Axes.YAxis.PixelCoordinate(10), plot.Axes.Y1Axis.PixelCoordinate(1000));
+			Assert.True(plot.Axes.YAxis.PixelCoordinate(0) > plot.Axes.YAxis.PixelCoordinate(10));
+			int pixel = plot.Axes.Y1Axis.PixelCoordinate(500);
+			Assert.InRange(plot.Axes.Y1Axis.PhysicalCoordinate(pixel), 490, 510);
+			Assert.InRange(plot.Axes.XAxis.PhysicalCoordinate(plot.Axes.XAxis.PixelCoordinate(7)), 6.8, 7.2);
+		}
+	}
+}

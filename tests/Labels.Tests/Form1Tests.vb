@@ -1,0 +1,52 @@
+Public Class Form1Tests
+
+    ' Picks a method in the combo, lets the chart paint and returns the texts of the X labels.
+    Private Shared Function Pick(form As Labels.Form1, method As String) As List(Of String)
+        form.MethodCombo.SelectedIndex = form.MethodCombo.Items.IndexOf(method)
+        form.DynaPlot1.Refresh()
+        Application.DoEvents()
+        Dim texts As New List(Of String)
+        For i = 0 To form.DynaPlot1.Axes.XAxis.Labels.Count - 1
+            texts.Add(form.DynaPlot1.Axes.XAxis.Labels(i).Text)
+        Next
+        Return texts
+    End Function
+
+    <Fact>
+    Public Sub TheComboPutsEachAnnotationMethodOnTheXAxis()
+        Using form As New Labels.Form1()
+            form.Show()
+            Application.DoEvents()
+            Assert.Equal(14, form.MethodCombo.Items.Count)
+            Assert.Contains("100", Pick(form, "Auto"))
+            Assert.Contains("1.5k", Pick(form, "Engineering"))
+            Assert.Equal(DynaPlot.AnnotationType.Engineering, form.DynaPlot1.Axes.XAxis.Annotation)
+            Assert.Equal({"One", "Two", "Three", "Four"}, Pick(form, "Arbitrary Text").ToArray())
+            Assert.Contains("0xC0", Pick(form, "Hex numbers"))
+            Dim times = Pick(form, "Time")
+            Assert.True(times.Count >= 3)
+            Assert.All(times, Sub(t) Assert.Matches("^\d\d:\d\d:\d\d$", t))
+            Assert.All(Pick(form, "Date/Time"), Sub(t) Assert.Contains(vbCr, t))
+            Assert.Equal(201, Pick(form, "Ruler").Count)
+            Assert.Equal(DynaPlot.TickMark.Long, form.DynaPlot1.Axes.XAxis.Labels(0).TickMark)
+            Assert.Contains("150" & vbCrLf & "one hundred" & vbCrLf & "and fifty", Pick(form, "Multiline"))
+            Dim custom = Pick(form, "Custom Priority")
+            Assert.Equal(121, custom.Count)
+            Assert.True(form.DynaPlot1.Axes.XAxis.Labels(8).Priority)
+            Assert.False(form.DynaPlot1.Axes.XAxis.Labels(9).Priority)
+            Assert.Equal("Custom Priority", form.DynaPlot1.Chart.TextDescriptor(DynaPlot.TextDescriptorId.X).Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheCheckboxCentresTheXLabels()
+        Using form As New Labels.Form1()
+            form.Show()
+            Application.DoEvents()
+            Assert.True(form.DynaPlot1.Axes.XAxis.LabelsCenterAligned)
+            form.CheckCenterAligned.Checked = False
+            Assert.False(form.DynaPlot1.Axes.XAxis.LabelsCenterAligned)
+        End Using
+    End Sub
+
+End Class
