@@ -426,6 +426,8 @@ namespace DynaPlot
 				RefreshAllCurves();
 			else
 				RefreshCurve(curve);
+			// Locked cursors stay on their points of the changed data.
+			RefreshCursors();
 			base.Invalidate();
 		}
 
