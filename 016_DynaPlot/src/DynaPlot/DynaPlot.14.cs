@@ -88,7 +88,7 @@ namespace DynaPlot
 			{
 				Layout2.Bounds = inner;
 				Layout2.SetLeftAnchor(PlotCell.AnchorMode.RRW, gap, PlotCell.SizeUnit.PIXEL, legendRect.Width - gap, PlotCell.SizeUnit.PIXEL);
-				Layout2.SetTopAnchor(PlotCell.AnchorMode.LLW, Layout.GetTop(), PlotCell.SizeUnit.PIXEL, legendRect.Height, PlotCell.SizeUnit.PIXEL);
+				Layout2.SetTopAnchor(PlotCell.AnchorMode.LLW, Layout.GetTop() - inner.Top, PlotCell.SizeUnit.PIXEL, legendRect.Height, PlotCell.SizeUnit.PIXEL);
 				Layout2.fallbackColor = Chart.Background.Color;
 				Layout2.Paint(g, 600);
 			}
