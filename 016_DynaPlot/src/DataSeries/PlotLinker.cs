@@ -158,6 +158,7 @@ namespace DataSeries {
                            DynaPlot.Edge edge,
                            int value) {
       plot.Chart.MarginWidth[edge] = value;
+      plot.Invalidate();
     }
 
     private void SetAxisFrom(DynaPlot.DynaPlot plot,

@@ -122,7 +122,7 @@ namespace DynaPlot
 
     private void ApplyAxisEdge(Edge edge,int value)
 		{
-			if (edge==Edge.Bottom || edge==Edge.Right)
+			if (edge==Edge.Left || edge==Edge.Right)
 			{
 				DataSeries.PlotLinker xLink=XAxis.Link;
 				if (xLink!=null)

@@ -101,7 +101,7 @@ namespace DynaPlot
 
 			// titles and units
 			if (caption.Height > 0)
-				DrawSideLabel(g, inner.Top + gap / 2, plotArea.Left, plotArea.Right);
+				DrawSideLabel(g, inner.Top + gap / 2, inner.Left, inner.Right);
 			if (xText.Height > 0)
 				DrawTopLabel(g, inner.Bottom - gap);
 			if (xUnit.Height > 0)
