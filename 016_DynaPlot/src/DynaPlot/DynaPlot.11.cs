@@ -290,6 +290,8 @@ namespace DynaPlot
     if (new FileInfo(fileName).Exists)
     {
       FileStream stream=new FileStream(fileName,FileMode.Open);
+      using (stream)
+      {
       BinaryReader reader=new BinaryReader(stream);
       string signature=reader.ReadString();
       if (signature==DynaPlot.SkinSignature)
@@ -308,6 +310,7 @@ namespace DynaPlot
         throw new Exception(ErrorCode.BadFileFormat);
       }
       stream.Close();
+      }
       Invalidate();
       }
       else

@@ -293,6 +293,7 @@ namespace DynaPlot
 			    new System.Drawing.Text.InstalledFontCollection();
 			System.Drawing.FontFamily[] families = installedFonts.Families;
 			int familyCount = families.Length;
+			fontNameComboBox.Items.Clear();
 			for (int i = 0; i < familyCount; i++)
 			{
 				fontNameComboBox.Items.Add(families[i].Name);
@@ -565,8 +566,9 @@ namespace DynaPlot
 			annotationComboBox.SelectedIndex = (int)currentAxis.Annotation;
 			scaleTypeComboBox.SelectedIndex = (int)currentAxis.ScaleType;
 			gridTypeComboBox.SelectedIndex = (int)currentAxis.GridType;
-			timeFormatTextBox.Text = currentAxis.TimeFormat.Replace(
-			                             "\n", TextShifter.ShiftCharacters("", 661260471));
+			string lineBreakMark = TextShifter.ShiftCharacters("", 661260471);
+			timeFormatTextBox.Text = (lineBreakMark.Length == 0) ? currentAxis.TimeFormat : currentAxis.TimeFormat.Replace(
+			                             "\n", lineBreakMark);
 			UpdateRange();
 		}
 
@@ -593,8 +595,9 @@ namespace DynaPlot
 			currentAxis.LabelsCenterAligned = labelsCenterAlignedCheckBox.Checked;
 			currentAxis.TickMarks = tickMarksCheckBox.Checked;
 			currentAxis.GridType = (GridType)gridTypeComboBox.SelectedIndex;
-			currentAxis.TimeFormat = timeFormatTextBox.Text.Replace(
-			                             TextShifter.ShiftCharacters("", 544701744), "\n");
+			string lineBreakMark = TextShifter.ShiftCharacters("", 544701744);
+			currentAxis.TimeFormat = (lineBreakMark.Length == 0) ? timeFormatTextBox.Text : timeFormatTextBox.Text.Replace(
+			                             lineBreakMark, "\n");
 		}
 
 		private void UpdateRange()
@@ -1079,7 +1082,7 @@ namespace DynaPlot
 				labelPositionTextBox.Text = (string)labelPositionsListBox.Items[selectedLabelIndex];
 				labelTextTextBox.Text = (string)labelTextsListBox.Items[selectedLabelIndex];
 				string priorityText = PriorityToString((bool)labelPrioritiesListBox.Items[selectedLabelIndex]);
-				labelPriorityCheckBox.Checked = StringToPriority(priorityText);
+				labelPriorityCheckBox.Checked = (priorityText.Length == 0) ? (bool)labelPrioritiesListBox.Items[selectedLabelIndex] : StringToPriority(priorityText);
 				foundIndex = labelGridLineComboBox.FindString(
 				    labelGridLinesListBox.Items[selectedLabelIndex].ToString(), 0);
 				labelGridLineComboBox.SelectedIndex = foundIndex;
@@ -1102,7 +1105,7 @@ namespace DynaPlot
 			labelPositionsListBox.Items.Add(position);
 			labelGridLinesListBox.Items.Add(ParseGridLine(gridLine));
 			labelTickMarksListBox.Items.Add(ParseTickMark(tickMark));
-			labelPrioritiesListBox.Items.Add(StringToPriority(priority));
+			labelPrioritiesListBox.Items.Add((priority.Length == 0) ? labelPriorityCheckBox.Checked : StringToPriority(priority));
 			selectedLabelIndex = labelTextsListBox.Items.Count - 1;
 			SelectLabelRow();
 		}
@@ -1126,7 +1129,7 @@ namespace DynaPlot
 			labelPositionsListBox.Items.Insert(selectedLabelIndex, position);
 			labelGridLinesListBox.Items.Insert(selectedLabelIndex, ParseGridLine(gridLine));
 			labelTickMarksListBox.Items.Insert(selectedLabelIndex, ParseTickMark(tickMark));
-			labelPrioritiesListBox.Items.Insert(selectedLabelIndex, StringToPriority(priority));
+			labelPrioritiesListBox.Items.Insert(selectedLabelIndex, (priority.Length == 0) ? labelPriorityCheckBox.Checked : StringToPriority(priority));
 			SelectLabelRow();
 		}
 
@@ -1198,6 +1201,8 @@ namespace DynaPlot
 		{
 			dataCurveStyleComboBox.Items.Clear();
 			toleranceCurveStyleComboBox.Items.Clear();
+			dataCurveWidthComboBox.Items.Clear();
+			toleranceCurveWidthComboBox.Items.Clear();
 			for (LineStyle style = LineStyle.Solid; (int)style <= 13; style++)
 			{
 				dataCurveStyleComboBox.Items.Add(style.ToString());
@@ -1381,8 +1386,8 @@ namespace DynaPlot
 		{
 			string helpFile = TextShifter.ShiftCharacters("", 1893231580);
 			int topic = tabControl.SelectedIndex + 1;
-			System.IO.FileInfo helpFileInfo = new System.IO.FileInfo(helpFile);
-			if (!helpFileInfo.Exists)
+			System.IO.FileInfo helpFileInfo = (helpFile.Length == 0) ? null : new System.IO.FileInfo(helpFile);
+			if (helpFileInfo == null || !helpFileInfo.Exists)
 			{
 				string directory = Assembly.GetAssembly(this.GetType()).Location;
 				int lastSlash = directory.LastIndexOf("\\");
@@ -1395,15 +1400,15 @@ namespace DynaPlot
 					directory = "";
 				}
 				helpFile = directory + TextShifter.ShiftCharacters("", 469777896);
-				helpFileInfo = new System.IO.FileInfo(helpFile);
-				if (!helpFileInfo.Exists)
+				helpFileInfo = (helpFile.Length == 0) ? null : new System.IO.FileInfo(helpFile);
+				if (helpFileInfo == null || !helpFileInfo.Exists)
 				{
 					helpFile = ReadHelpFilePath();
 					if (helpFile != null && helpFile.Length != 0)
 					{
 						helpFileInfo = new System.IO.FileInfo(helpFile);
 					}
-					if (!helpFileInfo.Exists)
+					if (helpFileInfo == null || !helpFileInfo.Exists)
 					{
 						openFileDialog.Title = TextShifter.ShiftCharacters("", 2050092262);
 						openFileDialog.FileName = TextShifter.ShiftCharacters("", 1380897314);
@@ -1429,7 +1434,7 @@ namespace DynaPlot
 			if (helpFile != null && helpFile.Length > 0)
 			{
 				System.Windows.Forms.Help.ShowHelp(this, helpFile,
-				                                   (System.Windows.Forms.HelpNavigator)15, topic);
+				                                   System.Windows.Forms.HelpNavigator.TopicId, topic);
 			}
 		}
 
