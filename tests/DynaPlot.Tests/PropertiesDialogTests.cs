@@ -32,7 +32,7 @@ namespace DynaPlot.Tests
 			return (T)form.Controls.Find(name, true)[0];
 		}
 
-		// A chart on a shown form, with a two-line time format and one label of priority.
+		// A chart on a shown form, with a two-line time format and one custom label of priority.
 		static DynaPlot ShownChart(Form form)
 		{
 			var plot = new DynaPlot { Dock = DockStyle.Fill };
@@ -40,6 +40,8 @@ namespace DynaPlot.Tests
 			form.Show();
 			plot.Plot.Background.Color = Color.Navy;
 			plot.Axes.XAxis.TimeFormat = "d\nT";
+			plot.Axes.XAxis.Annotation = AnnotationType.Custom;
+			plot.Axes.XAxis.Labels.Clear();
 			plot.Axes.XAxis.Labels.Add("mark", 5.0).Priority = true;
 			return plot;
 		}
