@@ -1,4 +1,7 @@
+using System;
 using System.Collections.Generic;
+using System.Drawing;
+using System.IO;
 using System.Windows.Forms;
 using Xunit;
 using ChartControl = DynaPlot.DynaPlot;
@@ -92,6 +95,91 @@ namespace DynaPlot.Tests
 			Assert.Equal(new[] { -1.1, 21, 7, 9 }, Range(chart, chart.Axes.Y1Axis));
 			chart.DispatchUserMessage(UIMessage.KEYDOWN, Keys.A);
 			Assert.Equal(new[] { 1.0, 11, -2, 4 }, Range(chart, chart.Axes.YAxis));
+		}
+	
+
+		static ChartControl Shown(Form form)
+		{
+			var chart = new ChartControl { Dock = DockStyle.Fill };
+			form.ClientSize = new Size(600, 400);
+			form.Controls.Add(chart);
+			form.Show();
+			chart.Axes.XAxis.From = 0;
+			chart.Axes.XAxis.To = 40;
+			chart.Axes.YAxis.From = chart.Axes.Y1Axis.From = 0;
+			chart.Axes.YAxis.To = chart.Axes.Y1Axis.To = 40;
+			chart.Refresh();
+			return chart;
+		}
+
+		static void Near(double[] expected, double[] actual)
+		{
+			for (int i = 0; i < expected.Length; i++)
+				Assert.InRange(actual[i], expected[i] - 0.2, expected[i] + 0.2);
+		}
+
+		static void Drag(ChartControl chart, double x1, double y1, double x2, double y2, Keys modifiers)
+		{
+			var a = new Point(chart.Axes.XAxis.PixelCoordinate(x1), chart.Axes.YAxis.PixelCoordinate(y1));
+			var b = new Point(chart.Axes.XAxis.PixelCoordinate(x2), chart.Axes.YAxis.PixelCoordinate(y2));
+			chart.DispatchMouseMessage(UIMessage.LBUTTONDOWN, a, modifiers);
+			chart.DispatchMouseMessage(UIMessage.MOUSEMOVE, b, modifiers | Keys.LButton);
+			chart.DispatchMouseMessage(UIMessage.LBUTTONUP, b, modifiers);
+		}
+
+		[Fact]
+		public void ControlDragZoomsToTheFrameAndControlShiftDragZoomsBothYAxes()
+		{
+			using (var form = new Form())
+			{
+				var chart = Shown(form);
+				Drag(chart, 10, 30, 20, 20, Keys.Control);
+				Near(new double[] { 10, 20, 20, 30, 0, 40 }, new[] { chart.Axes.XAxis.From, chart.Axes.XAxis.To,
+					chart.Axes.YAxis.From, chart.Axes.YAxis.To, chart.Axes.Y1Axis.From, chart.Axes.Y1Axis.To });
+				Assert.True(chart.Axes.ZoomOut());
+				Drag(chart, 10, 30, 20, 20, Keys.Control | Keys.Shift);
+				Near(new double[] { 10, 20, 20, 30, 20, 30 }, new[] { chart.Axes.XAxis.From, chart.Axes.XAxis.To,
+					chart.Axes.YAxis.From, chart.Axes.YAxis.To, chart.Axes.Y1Axis.From, chart.Axes.Y1Axis.To });
+				Assert.True(chart.Axes.ZoomOut());
+				Assert.Equal(new double[] { 0, 40, 0, 40 }, Range(chart, chart.Axes.Y1Axis));
+				Assert.False(chart.Axes.CanZoomOut());
+			}
+		}
+
+		[Fact]
+		public void ControlArrowsScrollTheActiveAxisByAStepAndControlShiftBothYAxes()
+		{
+			using (var form = new Form())
+			{
+				var chart = Shown(form);
+				chart.DispatchUserMessage(UIMessage.KEYDOWN, Keys.Control | Keys.Right);
+				Assert.InRange(chart.Axes.XAxis.From, 0.8, 1.0);
+				Assert.Equal(40, chart.Axes.XAxis.To - chart.Axes.XAxis.From, 6);
+				chart.DispatchUserMessage(UIMessage.KEYDOWN, Keys.Control | Keys.Home);
+				Assert.InRange(chart.Axes.XAxis.From, -20, -18);
+				chart.DispatchUserMessage(UIMessage.KEYDOWN, Keys.Control | Keys.Up);
+				Assert.InRange(chart.Axes.YAxis.From, 0.8, 1.0);
+				Assert.Equal(0, chart.Axes.Y1Axis.From);
+				chart.DispatchUserMessage(UIMessage.KEYDOWN, Keys.Control | Keys.Shift | Keys.Down);
+				Assert.Equal(0, chart.Axes.YAxis.From, 6);
+				Assert.InRange(chart.Axes.Y1Axis.From, -1.0, -0.8);
+			}
+		}
+
+		[Fact]
+		public void TheCopyKeyRendersTheChartAndToFileWritesIt()
+		{
+			using (var form = new Form())
+			{
+				var chart = Shown(form);
+				// Mono's clipboard holds no images: this checks that the copy renders without error.
+				Assert.True(chart.DispatchUserMessage(UIMessage.KEYDOWN, Keys.I));
+				string file = Path.Combine(Path.GetTempPath(), Guid.NewGuid() + ".png");
+				chart.ToFile(file, ChartControl.ImageFormat.Png);
+				using (var image = Image.FromFile(file))
+					Assert.Equal(chart.ClientSize, image.Size);
+				File.Delete(file);
+			}
 		}
 	}
 }
