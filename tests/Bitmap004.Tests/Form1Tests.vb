@@ -22,6 +22,23 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub TheMapIsDrawnAtItsPixelSizeFromTheDataOriginInBitmapMode()
+        Using form = ShowForm()
+            Dim chart = form.DynaPlot1
+            Dim image As New Drawing.Bitmap(IO.Path.GetFullPath("../../../europe.png"))
+            Dim frame As New Drawing.Bitmap(chart.Width, chart.Height)
+            Using g = Drawing.Graphics.FromImage(frame)
+                chart.Print(g)
+            End Using
+            ' its lower left corner sits at data (0, 0)
+            Dim x0 = chart.Axes.XAxis.PixelCoordinate(0), y0 = chart.Axes.YAxis.PixelCoordinate(0)
+            Dim colour = image.GetPixel(0, 0).ToArgb()
+            Assert.Equal(colour, frame.GetPixel(x0 + 2, y0 - 2).ToArgb())
+            Assert.NotEqual(colour, frame.GetPixel(x0 - 3, y0 - 2).ToArgb())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CheckboxSwitchesBitmapMode()
         Using form = ShowForm()
             ' CheckState as a click sets it: Mono's Checked setter raises no CheckStateChanged.
