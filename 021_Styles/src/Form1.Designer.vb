@@ -356,8 +356,8 @@ Partial Friend Class Form1
 		Me.DynaPlot1.Chart.Border.ColorHighlight = System.Drawing.SystemColors.ActiveCaption
 		Me.DynaPlot1.Chart.Border.MaxWidth = 4
 		Me.DynaPlot1.Chart.Border.SizingFactor = 30
-		Me.DynaPlot1.Chart.Border.Type = DynaPlot.BorderType.BOX_BORDER
-		Me.DynaPlot1.Chart.Border.TypeHighlight = DynaPlot.BorderType.BOX_BORDER
+		Me.DynaPlot1.Chart.Border.Type = DynaPlot.BorderType.Plain
+		Me.DynaPlot1.Chart.Border.TypeHighlight = DynaPlot.BorderType.Plain
 		Me.DynaPlot1.Chart.TextDescriptor.Cursor.SizingFactor = 20
 		Me.DynaPlot1.Chart.TextDescriptor.Cursor.TextColor = System.Drawing.SystemColors.ActiveCaptionText
 		Me.DynaPlot1.Chart.TextDescriptor.Legend.SizingFactor = 20
@@ -400,8 +400,8 @@ Partial Friend Class Form1
 		Me.DynaPlot1.Plot.Border.ColorHighlight = System.Drawing.Color.Blue
 		Me.DynaPlot1.Plot.Border.MaxWidth = 4
 		Me.DynaPlot1.Plot.Border.SizingFactor = 40
-		Me.DynaPlot1.Plot.Border.Type = DynaPlot.BorderType.SIMPLE_BORDER
-		Me.DynaPlot1.Plot.Border.TypeHighlight = DynaPlot.BorderType.SIMPLE_BORDER
+		Me.DynaPlot1.Plot.Border.Type = DynaPlot.BorderType.Plain
+		Me.DynaPlot1.Plot.Border.TypeHighlight = DynaPlot.BorderType.Plain
 		Me.DynaPlot1.Plot.Pens.ActiveCursor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(255, 0, 0), DynaPlot.LineStyle.SOLID, 1)
 		Me.DynaPlot1.Plot.Pens.InactiveCursor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(255, 255, 255), DynaPlot.LineStyle.DOT, 1)
 		Me.DynaPlot1.Plot.Pens.XMajor = New DynaPlot.PenStyle(System.Drawing.Color.FromArgb(0, 128, 0), DynaPlot.LineStyle.SOLID, 1)

@@ -29,7 +29,7 @@ Partial Friend Class Form1
 
 		' A log axis needs a positive start. The range 0.5 to 11000 encloses the data, which
 		' runs from 1 to 10000.
-		DynaPlot1.Axes.XAxis.ScaleType = ScaleType.LOG_SCALE
+		DynaPlot1.Axes.XAxis.ScaleType = ScaleType.Log
 
 		DynaPlot1.Axes.XAxis.From = 0.5
 		DynaPlot1.Axes.XAxis.To = 11000
@@ -46,62 +46,62 @@ Partial Friend Class Form1
 		' range.
 		Tx(1) = 10000 * 2
 
-		T = DynaPlot1.ToleranceCurves.Add("TC1", Tx, Ty, -1, ToleranceType.MIN_TOLERANCE, True, True)
+		T = DynaPlot1.ToleranceCurves.Add("TC1", Tx, Ty, -1, ToleranceType.Lower, True, True)
 		T.Decoration = False
 
 		'-------------------------------------------------------------------------------------------------
 		Combo2.Items.Insert(0, "None")
-		Pointstyles(0) = PointStyle.POINT_NONE
+		Pointstyles(0) = PointStyle.None
 
 		Combo2.Items.Insert(1, "Dot")
-		Pointstyles(1) = PointStyle.POINT_DOT
+		Pointstyles(1) = PointStyle.Dot
 
 		Combo2.Items.Insert(2, "Bullet")
-		Pointstyles(2) = PointStyle.POINT_BULLET
+		Pointstyles(2) = PointStyle.Bullet
 
 		Combo2.Items.Insert(3, "Cross")
-		Pointstyles(3) = PointStyle.POINT_X
+		Pointstyles(3) = PointStyle.Cross
 
 		Combo2.Items.Insert(4, "Box")
-		Pointstyles(4) = PointStyle.POINT_BOX
+		Pointstyles(4) = PointStyle.Box
 
 		Combo2.Items.Insert(5, "Triangle")
-		Pointstyles(5) = PointStyle.POINT_TRIANGLE
+		Pointstyles(5) = PointStyle.Triangle
 
 		Combo2.Items.Insert(6, "Inverted triangle")
-		Pointstyles(6) = PointStyle.POINT_INV_TRIANGLE
+		Pointstyles(6) = PointStyle.InvertedTriangle
 
 		Combo2.Items.Insert(7, "Diamond")
-		Pointstyles(7) = PointStyle.POINT_DIAMOND
+		Pointstyles(7) = PointStyle.Diamond
 
 		Combo2.Items.Insert(8, "Star")
-		Pointstyles(8) = PointStyle.POINT_STAR
+		Pointstyles(8) = PointStyle.Star
 
 		Combo2.Items.Insert(9, "Vert. Line")
-		Pointstyles(9) = PointStyle.POINT_VLINE
+		Pointstyles(9) = PointStyle.VerticalLine
 
 		Combo2.Items.Insert(10, "Horiz. Line")
-		Pointstyles(10) = PointStyle.POINT_HLINE
+		Pointstyles(10) = PointStyle.HorizontalLine
 
 		Combo2.Items.Insert(11, "Circle")
-		Pointstyles(11) = PointStyle.POINT_CIRCLE
+		Pointstyles(11) = PointStyle.Circle
 
 		Combo2.Items.Insert(12, "Square")
-		Pointstyles(12) = PointStyle.POINT_SQUARE
+		Pointstyles(12) = PointStyle.Square
 
 		Combo2.Items.Insert(13, "Bitmap")
-		Pointstyles(13) = PointStyle.POINT_BITMAP
+		Pointstyles(13) = PointStyle.Bitmap
 
 		'-------------------------------------------------------------------------------------------------
 
 		Combo3.Items.Insert(0, "None")
-		Interpolmethods(0) = InterpolationMethod.INTERPOLATION_NONE
+		Interpolmethods(0) = InterpolationMethod.None
 
 		Combo3.Items.Insert(1, "Line")
-		Interpolmethods(1) = InterpolationMethod.INTERPOLATION_LINE
+		Interpolmethods(1) = InterpolationMethod.Line
 
 		Combo3.Items.Insert(2, "Step")
-		Interpolmethods(2) = InterpolationMethod.INTERPOLATION_STEP
+		Interpolmethods(2) = InterpolationMethod.Step
 
 		'-------------------------------------------------------------------------------------------------
 		' initialising data
@@ -244,26 +244,26 @@ Partial Friend Class Form1
 		' chosen, neither SPEC flag is set.
 		Dim Style As CurveStyles = 0
 		If CBool(_Check1_0.CheckState) Then
-			Style = Style Or CurveStyles.CURVE
+			Style = Style Or CurveStyles.Band
 		End If
 		If CBool(_Check1_1.CheckState) Then
-			Style = Style Or CurveStyles.BAND
+			Style = Style Or CurveStyles.FilledBand
 		End If
 		If CBool(_Check1_2.CheckState) Then
 			Style = Style Or CurveStyles.EDGE
 		End If
 		If CBool(_Check1_3.CheckState) Then
-			Style = Style Or CurveStyles.TOLERANCE_BANDS_SEPARATED
+			Style = Style Or CurveStyles.BandsSeparated
 		End If
 		If CBool(_Check1_4.CheckState) Then
-			Style = Style Or CurveStyles.TOLERANCE_FIXED_BANDWIDTH
+			Style = Style Or CurveStyles.BandWidth
 		End If
 
 		If _Option1_1.Checked Then
-			Style = Style Or CurveStyles.SPEC_FROM_BOTTOM_LINE
+			Style = Style Or CurveStyles.BandFromBottom
 		End If
 		If _Option1_2.Checked Then
-			Style = Style Or CurveStyles.SPEC_FROM_TOP_LINE
+			Style = Style Or CurveStyles.BandFromTop
 		End If
 
 		' Replaces the whole style, including the BAND style set when the curve was created.
@@ -376,10 +376,10 @@ Partial Friend Class Form1
 		Linestyles(2) = LineStyle.DOT
 
 		Combo.Items.Add("Dash-Dot")
-		Linestyles(3) = LineStyle.DASH_DOT
+		Linestyles(3) = LineStyle.DashDot
 
 		Combo.Items.Add("Dash-Dot-Dot")
-		Linestyles(4) = LineStyle.DASH_DOT_DOT
+		Linestyles(4) = LineStyle.DashDotDot
 
 		Combo.Items.Add("Invisible")
 		Linestyles(5) = LineStyle.INVISIBLE

@@ -1185,7 +1185,7 @@ namespace DynaPlot
 				FileInfo info = new FileInfo(this.bitmapPath);
 				if (info.Exists)
 				{
-					this.bitmapImage = new System.Drawing.Bitmap(this.bitmapPath);
+					this.bitmapImage = new System.Drawing.Bitmap(info.FullName);
 				}
 			}
 			if (this.bitmapImage != null)
