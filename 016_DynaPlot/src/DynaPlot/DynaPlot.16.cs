@@ -56,12 +56,16 @@ namespace DynaPlot
 			string[] lines = new string[0];
 			if (cursorSet.ShownCount > 0)
 			{
-				Graphics canvas = g ?? CreateGraphics();
 				// Measuring asks for the texts (raising NeedCursorText and NeedCursorDeltaText)
 				// and leaves them in axisNames; before the first layout there is no font yet.
 				int textLines = 3;
 				if (InfoText.Font != null)
+				{
+					Graphics canvas = g ?? CreateGraphics();
 					textLines = MeasureLegendColumns(plotArea, canvas);
+					if (g == null)
+						canvas.Dispose();
+				}
 				else
 				{
 					FilterAxisLabels(0);
@@ -71,8 +75,6 @@ namespace DynaPlot
 						FilterAxisLabels(2);
 					}
 				}
-				if (g == null)
-					canvas.Dispose();
 				if (cursorSet.ShownCount == 1)
 					lines = new string[] { axisNames[0] };
 				else if (textLines == 1)
@@ -94,8 +96,11 @@ namespace DynaPlot
 			if (!InfoText.Visible || InfoText.Font == null)
 				return;
 			int lineHeight = (int)DrawingUtils.MeasureMultilineText(g, "X", InfoText.Font).Height;
+			Region clip = g.Clip;
+			g.SetClip(plotArea, System.Drawing.Drawing2D.CombineMode.Intersect);
 			for (int i = 0; i < cursorLabelLines.Length; i++)
 				InfoText.Draw(plotArea.Left + 4, plotArea.Top + 2 + i * lineHeight, cursorLabelLines[i], g);
+			g.Clip = clip;
 		}
 
 		/// <summary>
