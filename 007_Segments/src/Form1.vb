@@ -70,11 +70,11 @@ Friend Class Form1
 		With LastPointCurve
             .PointStyle = DynaPlot.PointStyle.Star
             With .Segments.Add(System.Drawing.Color.Red, 2, DynaPlot.TransitionControl.LastPoint, 0, 0)
-				.Style = DynaPlot.LineStyle.DotLine
+				.Style = DynaPlot.LineStyle.Dot
 			End With
 
 			With .Segments.Add(System.Drawing.Color.Blue, 2, DynaPlot.TransitionControl.LastPoint, 0, 0)
-				.Style = DynaPlot.LineStyle.DashDotLine
+				.Style = DynaPlot.LineStyle.DashDot
 			End With
 			.Segments.Add(System.Drawing.Color.Lime, 2, DynaPlot.TransitionControl.LastPoint, 0, 0)
 			.Segments.Add(System.Drawing.Color.Yellow, 2, DynaPlot.TransitionControl.LastPoint, 0, 0)
@@ -84,52 +84,52 @@ Friend Class Form1
 
 		With HalfwayCurve
 			.PointStyle = DynaPlot.PointStyle.Star
-			.Segments.Add(System.Drawing.Color.Blue, 2, DynaPlot.TransitionControl.HalfWay, 0, 0)
-			.Segments.Add(System.Drawing.Color.Red, 2, DynaPlot.TransitionControl.HalfWay, 0, 0)
-			.Segments.Add(System.Drawing.Color.Blue, 2, DynaPlot.TransitionControl.HalfWay, 0, 0)
-			.Segments.Add(System.Drawing.Color.Red, 2, DynaPlot.TransitionControl.HalfWay, 0, 0)
-			.Segments.Add(System.Drawing.Color.Blue, 4, DynaPlot.TransitionControl.HalfWay, 0, 0)
-			.Segments.Add(System.Drawing.Color.Red, 2, DynaPlot.TransitionControl.HalfWay, 0, 0)
+			.Segments.Add(System.Drawing.Color.Blue, 2, DynaPlot.TransitionControl.HalfwayPoint, 0, 0)
+			.Segments.Add(System.Drawing.Color.Red, 2, DynaPlot.TransitionControl.HalfwayPoint, 0, 0)
+			.Segments.Add(System.Drawing.Color.Blue, 2, DynaPlot.TransitionControl.HalfwayPoint, 0, 0)
+			.Segments.Add(System.Drawing.Color.Red, 2, DynaPlot.TransitionControl.HalfwayPoint, 0, 0)
+			.Segments.Add(System.Drawing.Color.Blue, 4, DynaPlot.TransitionControl.HalfwayPoint, 0, 0)
+			.Segments.Add(System.Drawing.Color.Red, 2, DynaPlot.TransitionControl.HalfwayPoint, 0, 0)
 		End With
 
 		With NextSegmentCurve
 			.PointStyle = DynaPlot.PointStyle.Star
-			.Segments.Add(System.Drawing.Color.Yellow, 2, DynaPlot.TransitionControl.NextSegment, 0, 0)
-			.Segments.Add(System.Drawing.Color.Red, 2, DynaPlot.TransitionControl.NextSegment, 0, 0)
-			.Segments.Add(System.Drawing.Color.Yellow, 2, DynaPlot.TransitionControl.NextSegment, 0, 0)
-			.Segments.Add(System.Drawing.Color.Red, 2, DynaPlot.TransitionControl.NextSegment, 0, 0)
-			.Segments.Add(System.Drawing.Color.Yellow, 4, DynaPlot.TransitionControl.NextSegment, 0, 0)
-			.Segments.Add(System.Drawing.Color.Red, 2, DynaPlot.TransitionControl.NextSegment, 0, 0)
+			.Segments.Add(System.Drawing.Color.Yellow, 2, DynaPlot.TransitionControl.LastPoint, 0, 0)
+			.Segments.Add(System.Drawing.Color.Red, 2, DynaPlot.TransitionControl.LastPoint, 0, 0)
+			.Segments.Add(System.Drawing.Color.Yellow, 2, DynaPlot.TransitionControl.LastPoint, 0, 0)
+			.Segments.Add(System.Drawing.Color.Red, 2, DynaPlot.TransitionControl.LastPoint, 0, 0)
+			.Segments.Add(System.Drawing.Color.Yellow, 4, DynaPlot.TransitionControl.LastPoint, 0, 0)
+			.Segments.Add(System.Drawing.Color.Red, 2, DynaPlot.TransitionControl.LastPoint, 0, 0)
 		End With
 
 		With ExplicitCurve
             .PointStyle = DynaPlot.PointStyle.Star
-            .Segments.Add(System.Drawing.Color.Yellow, 2, DynaPlot.TransitionControl.Specified, 2.25, 3.5)
-            .Segments.Add(System.Drawing.Color.Red, 2, DynaPlot.TransitionControl.Specified, 4.75, 3.5)
-            .Segments.Add(System.Drawing.Color.Yellow, 2, DynaPlot.TransitionControl.Specified, 6.75, 5)
-            .Segments.Add(System.Drawing.Color.Red, 2, DynaPlot.TransitionControl.Specified, 8.25, 8.5)
-            .Segments.Add(System.Drawing.Color.Yellow, 4, DynaPlot.TransitionControl.Specified, 12.5, 6)
-            .Segments.Add(System.Drawing.Color.Red, 2, DynaPlot.TransitionControl.Specified, 14.5, 6)
+            .Segments.Add(System.Drawing.Color.Yellow, 2, DynaPlot.TransitionControl.ExplicitPoint, 2.25, 3.5)
+            .Segments.Add(System.Drawing.Color.Red, 2, DynaPlot.TransitionControl.ExplicitPoint, 4.75, 3.5)
+            .Segments.Add(System.Drawing.Color.Yellow, 2, DynaPlot.TransitionControl.ExplicitPoint, 6.75, 5)
+            .Segments.Add(System.Drawing.Color.Red, 2, DynaPlot.TransitionControl.ExplicitPoint, 8.25, 8.5)
+            .Segments.Add(System.Drawing.Color.Yellow, 4, DynaPlot.TransitionControl.ExplicitPoint, 12.5, 6)
+            .Segments.Add(System.Drawing.Color.Red, 2, DynaPlot.TransitionControl.ExplicitPoint, 14.5, 6)
         End With
 
 		With InvisibleCurve
             .PointStyle = DynaPlot.PointStyle.Star
 
-            With .Segments.Add(System.Drawing.Color.Cyan, 2, DynaPlot.TransitionControl.NextSegment, 0, 0)
-                .Style = DynaPlot.LineStyle.LongDashedLine
+            With .Segments.Add(System.Drawing.Color.Cyan, 2, DynaPlot.TransitionControl.LastPoint, 0, 0)
+                .Style = DynaPlot.LineStyle.Dash
             End With
 
             ' Segments alternate between cyan and the curve's own pen colour.
             .Segments.Add(.PenStyle.Color, 2, DynaPlot.TransitionControl.LastPoint, 0, 0)
 
-            With .Segments.Add(System.Drawing.Color.Cyan, 2, DynaPlot.TransitionControl.NextSegment, 0, 0)
-                .Style = DynaPlot.LineStyle.LongDashedLine
+            With .Segments.Add(System.Drawing.Color.Cyan, 2, DynaPlot.TransitionControl.LastPoint, 0, 0)
+                .Style = DynaPlot.LineStyle.Dash
             End With
 
             .Segments.Add(.PenStyle.Color, 2, DynaPlot.TransitionControl.LastPoint, 0, 0)
 
-            With .Segments.Add(System.Drawing.Color.Cyan, 4, DynaPlot.TransitionControl.NextSegment, 0, 0)
-                .Style = DynaPlot.LineStyle.LongDashedLine
+            With .Segments.Add(System.Drawing.Color.Cyan, 4, DynaPlot.TransitionControl.LastPoint, 0, 0)
+                .Style = DynaPlot.LineStyle.Dash
             End With
 
             .Segments.Add(.PenStyle.Color, -1, DynaPlot.TransitionControl.LastPoint, 0, 0)
@@ -164,9 +164,9 @@ Friend Class Form1
 	Private Sub LogXCheck_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles LogXCheck.CheckStateChanged
 		
 		If LogXCheck.CheckState = CheckState.Checked Then
-			DynaPlot1.Axes.XAxis.ScaleType = DynaPlot.ScaleType.Logarithmic
+			DynaPlot1.Axes.XAxis.ScaleType = DynaPlot.ScaleType.Log
 		Else
-			DynaPlot1.Axes.XAxis.ScaleType = DynaPlot.ScaleType.Normal
+			DynaPlot1.Axes.XAxis.ScaleType = DynaPlot.ScaleType.Lin
 		End If
 		
 	End Sub

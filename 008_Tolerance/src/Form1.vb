@@ -58,8 +58,8 @@ Partial Friend Class Form1
         TlY(4) = -yu1
         TlY(5) = -xu1
 
-        Tu = DynaPlot1.ToleranceCurves.Add("upper", TuX, TuY, -1, ToleranceType.ttUpper, True, False)
-		Tl = DynaPlot1.ToleranceCurves.Add("lower", TlX, TlY, -1, ToleranceType.ttLower, True, True)
+        Tu = DynaPlot1.ToleranceCurves.Add("upper", TuX, TuY, -1, ToleranceType.Upper, True, False)
+		Tl = DynaPlot1.ToleranceCurves.Add("lower", TlX, TlY, -1, ToleranceType.Lower, True, True)
         go = True
 
         GetNewData()

@@ -47,17 +47,17 @@ Partial Friend Class Form1
         ' while their OffsetY values match.
         DataCurve.Curve.OffsetY = -50
         ToleranceCurves = DataCurve.ToleranceCurves
-        Curve = ToleranceCurves.Add("T1lo", t, U2, -1, DynaPlot.ToleranceType.Minus, True, True).Curve
+        Curve = ToleranceCurves.Add("T1lo", t, U2, -1, DynaPlot.ToleranceType.Lower, True, True).Curve
         Curve.OffsetY = -50
 
-        Curve = ToleranceCurves.Add("T1hi", t, U1, -1, DynaPlot.ToleranceType.Plus, True, True).Curve
+        Curve = ToleranceCurves.Add("T1hi", t, U1, -1, DynaPlot.ToleranceType.Upper, True, True).Curve
         Curve.OffsetY = -50
 
 
         ToleranceCurves = DynaPlot1.ToleranceCurves
-        Curve = ToleranceCurves.Add("T2lo", t, V1, -1, DynaPlot.ToleranceType.Minus, True, True).Curve
+        Curve = ToleranceCurves.Add("T2lo", t, V1, -1, DynaPlot.ToleranceType.Lower, True, True).Curve
         Curve.OffsetY = 50
-        Curve = ToleranceCurves.Add("T2hi", t, U0, -1, DynaPlot.ToleranceType.Plus, True, True).Curve
+        Curve = ToleranceCurves.Add("T2hi", t, U0, -1, DynaPlot.ToleranceType.Upper, True, True).Curve
         Curve.OffsetY = 50
 
         DataCurve = DynaPlot1.DataCurves.AddParametric("two", 0, 1, V2, -1)

@@ -84,14 +84,14 @@ Partial Friend Class Form1
         TlX(0) = 0.02 : TlX(1) = 0.25 : TlX(2) = 0.3 : TlX(3) = 0.7 : TlX(4) = 0.75 : TlX(5) = 0.98
         TlY(0) = -cc : TlY(1) = -dd : TlY(2) = bb : TlY(3) = bb : TlY(4) = -dd : TlY(5) = -cc
 
-        Tu = DynaPlot1.ToleranceCurves.Add("upper", TuX, TuY, -1, ToleranceType.UpperTolerance, True, False)
+        Tu = DynaPlot1.ToleranceCurves.Add("upper", TuX, TuY, -1, ToleranceType.Upper, True, False)
         Tu.Decoration = False
-        Tu.Curve.Style = CurveStyles.InvisibleLine
+        Tu.Curve.Style = CurveStyles.Edge
         Tu.Curve.PenStyle.Color = System.Drawing.Color.Aqua
         Tu.Curve.DrawBehindGrid = True
-        Tl = DynaPlot1.ToleranceCurves.Add("lower", TlX, TlY, -1, ToleranceType.LowerTolerance, True, True)
+        Tl = DynaPlot1.ToleranceCurves.Add("lower", TlX, TlY, -1, ToleranceType.Lower, True, True)
         Tl.Decoration = False
-        Tl.Curve.Style = 10
+        Tl.Curve.Style = CurveStyles.FilledBand Or CurveStyles.BandFromBottom
         Tl.Curve.PenStyle.Color = System.Drawing.Color.Aqua
         Tl.Curve.DrawBehindGrid = True
 

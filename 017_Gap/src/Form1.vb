@@ -35,11 +35,12 @@ Friend Class Form1
             C = .Curve()
         End With
         With C
-            .PointStyle = PointStyle.Plus
-            .Segments.Add(Color.Cyan, 19, TransitionControl.Normal, 0, 0)
-            SInvisible = .Segments.Add(Color.Red, 0, TransitionControl.Invisible, 0, 0)
+            .PointStyle = PointStyle.Cross
+            .Segments.Add(Color.Cyan, 11, TransitionControl.LastPoint, 0, 0)
+            ' The gap segment holds point 11, so the line over the jump from point 10 takes its pen.
+            SInvisible = .Segments.Add(Color.Red, 1, TransitionControl.LastPoint, 0, 0)
             SInvisible.Style = LineStyle.Invisible
-            .Segments.Add(Color.Cyan, -1, TransitionControl.Normal, 0, 0)
+            .Segments.Add(Color.Cyan, -1, TransitionControl.LastPoint, 0, 0)
         End With
         ' The height change raises Resize, which lays out the chart and button.
         SetBounds(Left, Top, Width, Height - 1)

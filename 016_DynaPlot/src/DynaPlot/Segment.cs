@@ -37,7 +37,7 @@ namespace DynaPlot
 			set
 			{
 				transitionControl = value;
-				changedHandler.Invoke(false);
+				changedHandler.Invoke(true);
 			}
 		}
 
@@ -47,7 +47,7 @@ namespace DynaPlot
 			set 
 			{
 				transitionPointX = value;
-				changedHandler.Invoke(false);
+				changedHandler.Invoke(true);
 			}
 		}
 
@@ -57,7 +57,7 @@ namespace DynaPlot
 			set
 			{
 				transitionPointY = value;
-				changedHandler.Invoke(false);
+				changedHandler.Invoke(true);
 			}
 		}
 
@@ -67,7 +67,7 @@ namespace DynaPlot
 			set 
 			{
 				color = value;
-				changedHandler.Invoke(false);
+				changedHandler.Invoke(true);
 			}
 		}
 
@@ -89,7 +89,7 @@ namespace DynaPlot
 		internal void  RestoreStyle()
 		{
 			style = savedStyle;
-			changedHandler.Invoke(false);
+			changedHandler.Invoke(true);
 		}
 	}
 }

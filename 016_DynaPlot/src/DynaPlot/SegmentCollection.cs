@@ -29,6 +29,8 @@ namespace DynaPlot
 			else
 			{
 				List.RemoveAt(index);
+				if (curveHandler != null)
+					curveHandler.Invoke(curve);
 			}
 		}
 
@@ -36,6 +38,8 @@ namespace DynaPlot
 		{
 			while (List.Count > 0)
 				List.RemoveAt(0);
+			if (curveHandler != null)
+				curveHandler.Invoke(curve);
 		}
 
 		public Segment Add(Color color, int size, TransitionControl transitionControl, double x, double y)

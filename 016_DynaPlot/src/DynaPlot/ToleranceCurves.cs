@@ -74,6 +74,9 @@ namespace DynaPlot
 				throw new Exception(ErrorCode.EmptyCurvesNotAllowed);
 			ToleranceCurve tcNew = new ToleranceCurve(dpToBeNotified, axParentAxes, 
 				paParentPlotArea, sTitle, dblXA, dblY0A, iPointCount, ps, psInconsistentPen);
+			// The tolerance test reads every limit as edges between points, so it needs two.
+			if(tcNew.Curve.GetCount() < 2)
+				throw new Exception(ErrorCode.AtLeastTwoPoints);
 			tcNew.Type = tolType;
 			if(bToleranceTestEnabled)
 				{tcNew.ToleranceTestEnabled = tolType != ToleranceType.None;}
