@@ -123,7 +123,10 @@ namespace DynaPlot
 					if (t < tracks.Count - 1)
 					{
 						endsInJoin = true;
-						endJoin = TransformPoint(track.Minimum, track.Maximum, yAxis, range);
+						// The join is in the curve's own values; its offsets move it as they move the points.
+						double joinX = curve.OffsetX == 0.0 ? track.Minimum : xScale == ScaleType.Lin ? track.Minimum + curve.OffsetX : track.Minimum * curve.OffsetX;
+						double joinY = curve.OffsetY == 0.0 ? track.Maximum : yScale == ScaleType.Lin ? track.Maximum + curve.OffsetY : track.Maximum * curve.OffsetY;
+						endJoin = TransformPoint(joinX, joinY, yAxis, range);
 					}
 				}
 				Pen pen = penStyle.CreatePen(thickness, scale, false);
