@@ -38,8 +38,7 @@ namespace DynaPlot
 			XAxis.StringFrom = "-1.1";
 			XAxis.StringTo = "21";
 			YAxes[0].StringFrom = YAxes[1].StringFrom = "-1.1";
-			// Axis.StringTo declares 21 as its default, and the samples' designer code leaves out a To equal to it.
-			YAxes[0].StringTo = YAxes[1].StringTo = "21";
+			YAxes[0].StringTo = YAxes[1].StringTo = "1.1";
 			ActiveAxis = new ActiveYAxis(Context);
 			AutoScaleSwitch = new ToggleSwitch(false, SetSwitchState);
 			legendSwitch = new ToggleSwitch(false, SetSwitchState);
