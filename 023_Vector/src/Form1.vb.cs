@@ -234,8 +234,8 @@ internal partial class Form1 : System.Windows.Forms.Form
 		DynaPlot1.Chart.Border.ColorHighlight = System.Drawing.SystemColors.ActiveCaption;
 		DynaPlot1.Chart.Border.MaxWidth = 4;
 		DynaPlot1.Chart.Border.SizingFactor = 30;
-		DynaPlot1.Chart.Border.Type = DynaPlot.BorderType._3dLowered;
-		DynaPlot1.Chart.Border.TypeHighlight = DynaPlot.BorderType._3dLowered;
+		DynaPlot1.Chart.Border.Type = DynaPlot.BorderType.Sunken;
+		DynaPlot1.Chart.Border.TypeHighlight = DynaPlot.BorderType.Sunken;
 		DynaPlot1.Chart.TextDescriptor.Cursor.SizingFactor = 20;
 		DynaPlot1.Chart.TextDescriptor.Cursor.TextColor = System.Drawing.SystemColors.ActiveCaptionText;
 		DynaPlot1.Chart.TextDescriptor.Legend.SizingFactor = 20;
@@ -269,8 +269,8 @@ internal partial class Form1 : System.Windows.Forms.Form
 		DynaPlot1.Plot.Border.ColorHighlight = System.Drawing.Color.Blue;
 		DynaPlot1.Plot.Border.MaxWidth = 4;
 		DynaPlot1.Plot.Border.SizingFactor = 40;
-		DynaPlot1.Plot.Border.Type = DynaPlot.BorderType.User1;
-		DynaPlot1.Plot.Border.TypeHighlight = DynaPlot.BorderType.User1;
+		DynaPlot1.Plot.Border.Type = DynaPlot.BorderType.Plain;
+		DynaPlot1.Plot.Border.TypeHighlight = DynaPlot.BorderType.Plain;
 		DynaPlot1.Size = new System.Drawing.Size(416, 328);
 		DynaPlot1.TabIndex = 5;
 		// 

@@ -102,7 +102,7 @@ partial class Form1
 			{
 				// Builds a 10 by 10 grid at multiples of d, so both coordinates run from 1.3 to
 				// 13.0.
-				m = DynaPlot1.Markers.Add(row * d, col * d, System.Drawing.Color.Blue, DynaPlot.MarkerType.VectorPoint);
+				m = DynaPlot1.Markers.Add(row * d, col * d, System.Drawing.Color.Blue, DynaPlot.MarkerType.Vector);
 				m.Vector.Length = 1.0d;
 				row = checked(row + 1);
 			}
@@ -123,8 +123,8 @@ partial class Form1
 		DynaPlot1.Chart.TextDescriptor[DynaPlot.TextDescriptorId.Title].Visible = false;
 		DynaPlot1.Chart.TextDescriptor[DynaPlot.TextDescriptorId.XUnit].Visible = false;
 		DynaPlot1.Chart.TextDescriptor[DynaPlot.TextDescriptorId.YUnit].Visible = false;
-		DynaPlot1.Chart.TextDescriptor[DynaPlot.TextDescriptorId.XText].Visible = false;
-		DynaPlot1.Chart.TextDescriptor[DynaPlot.TextDescriptorId.YText].Visible = false;
+		DynaPlot1.Chart.TextDescriptor[DynaPlot.TextDescriptorId.X].Visible = false;
+		DynaPlot1.Chart.TextDescriptor[DynaPlot.TextDescriptorId.Y].Visible = false;
 
 		// From here on, combo and checkbox changes reach the markers.
 		m_bLoading = false;

@@ -6,7 +6,7 @@ internal partial class MyApplication : global::Microsoft.VisualBasic.Application
 {
     [global::System.Diagnostics.DebuggerNonUserCodeAttribute]
     public MyApplication()
-        : base(global::Microsoft.VisualBasic.ApplicationServices.AuthenticationMode.Windows)
+        : base()
     {
     }
 }
