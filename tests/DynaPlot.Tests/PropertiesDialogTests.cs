@@ -107,7 +107,12 @@ namespace DynaPlot.Tests
 				version = Find<System.Windows.Forms.Label>(about, "lblVersionNumber").Text;
 				Find<Button>(about, "cobButton1").PerformClick();
 			});
-			new DynaPlot().AboutBox();
+			using (var form = new Form())
+			{
+				DynaPlot plot = ShownChart(form);
+				plot.AboutBox();
+				Assert.True(form.Enabled);
+			}
 			Assert.EndsWith(typeof(DynaPlot).Assembly.GetName().Version.ToString(), version);
 
 			using (var notice = new AboutForm("notice"))

@@ -145,6 +145,7 @@ namespace DataSeries
 			// 
 			// cobButton1
 			// 
+			this.cobButton1.DialogResult = System.Windows.Forms.DialogResult.OK;
 			this.cobButton1.Location = new System.Drawing.Point(296, 224);
 			this.cobButton1.Name = "cobButton1";
 			this.cobButton1.Size = new System.Drawing.Size(88, 24);
