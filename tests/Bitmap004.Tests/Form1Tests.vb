@@ -9,6 +9,12 @@ Public Class Form1Tests
         Return form
     End Function
 
+    ' A key as the focused chart receives it: WM_KEYDOWN through PreProcessMessage.
+    Private Shared Sub Press(chart As Control, key As Keys)
+        Dim msg = Message.Create(chart.Handle, &H100, New IntPtr(key), IntPtr.Zero)
+        chart.PreProcessMessage(msg)
+    End Sub
+
     <Fact>
     Public Sub LoadAddsTheMapInBitmapModeWithKmOnBothAxes()
         Using form = ShowForm()
@@ -50,13 +56,27 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub BitmapModeActionInTheChartKeepsTheCheckboxInStep()
+    Public Sub TheBKeyInTheChartSwitchesBitmapModeAndTheCheckboxFollows()
         Using form = ShowForm()
-            form.DynaPlot1.Action.CallActionFunction(DynaPlot.ActionType.ToggleBitmapMode)
+            Press(form.DynaPlot1, Keys.B)
             Assert.False(form.DynaPlot1.Axes.BitmapMode.State)
             Assert.False(form.Check1.Checked)
-            form.DynaPlot1.Action.CallActionFunction(DynaPlot.ActionType.ToggleBitmapMode)
+            Press(form.DynaPlot1, Keys.B)
             Assert.True(form.Check1.Checked)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheCursorDeltaTextGivesTheDistanceBetweenTheCursorsInKm()
+        Using form = ShowForm()
+            Dim chart = form.DynaPlot1
+            Dim text As String = Nothing
+            AddHandler chart.NeedCursorDeltaText, Sub(s, e) text = e.CursorText
+            chart.Cursors.Enable.State = True
+            chart.Cursors.Move(0, 0)
+            Press(chart, Keys.Tab)
+            chart.Cursors.Move(3, 0.4)
+            Assert.Equal("Distance =" & CStr(Math.Sqrt(3 * 3 + 0.4 * 0.4)) & " km", text)
         End Using
     End Sub
 

@@ -70,6 +70,17 @@ namespace DynaPlot.Tests
 			}
 		}
 
+		[Fact]
+		public void AutoScaleFitsTheAxesToTheImagesDataRectangleBeforeItWasDrawn()
+		{
+			using (var form = new Form())
+			{
+				DynaPlot chart = ChartWithImage(form);
+				chart.Axes.AutoScale();
+				Assert.Equal(new[] { 20.0, 40, 30, 60 }, new[] { chart.Axes.XAxis.From, chart.Axes.XAxis.To, chart.Axes.YAxis.From, chart.Axes.YAxis.To });
+			}
+		}
+
 		static bool Redraws(DynaPlot chart, System.Action change)
 		{
 			bool painted = false;
