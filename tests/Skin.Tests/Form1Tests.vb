@@ -19,7 +19,7 @@ Public Class Form1Tests
     End Function
 
     <Fact>
-    Public Sub LoadSavesThreeSkinsRestoresTheFirstAndAddsTwoCurves()
+    Public Sub LoadSavesThreeSkinsRestoresTheFirstAddsTwoCurvesAndAutoscales()
         Using form = ShownForm()
             Dim plot = form.DynaPlot1
             Assert.NotEqual(IO.File.ReadAllBytes("..\..\..\skin1.skn"), IO.File.ReadAllBytes("..\..\..\skin2.skn"))
@@ -31,6 +31,11 @@ Public Class Form1Tests
             Assert.Equal(400, plot.DataCurves(1).Curve.Length)
             Assert.Equal(Argb(Color.FromArgb(0, 255, 0)), Argb(plot.DataCurves(0).Curve.PenStyle.Color))
             Assert.True(plot.Legend.Show.State)
+            ' Autoscaled to the curves: X from 0 by 0.06 for 400 points, Y within ±94.93.
+            Assert.Equal(0.0, plot.Axes.XAxis.From, 6)
+            Assert.Equal(23.94, plot.Axes.XAxis.To, 6)
+            Assert.Equal(-94.934, plot.Axes.YAxis.From, 3)
+            Assert.Equal(94.935, plot.Axes.YAxis.To, 3)
         End Using
     End Sub
 
