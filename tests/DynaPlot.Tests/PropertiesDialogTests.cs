@@ -77,7 +77,7 @@ namespace DynaPlot.Tests
 		}
 
 		[Fact]
-		public void ApplyWritesAtOnceAndCancelLeavesTheChartAsItWas()
+		public void ApplyWritesAtOnceAnAddedLabelTooAndCancelLeavesTheChartAsItWas()
 		{
 			using (var form = new Form())
 			{
@@ -85,8 +85,14 @@ namespace DynaPlot.Tests
 				var dialog = new PropertiesEditorDialog(null, plot.Properties);
 				dialog.Show();
 				Find<TextBox>(dialog, "xMajorWidthTextBox").Text = "3";
+				Find<TabControl>(dialog, "tabControl").SelectedIndex = 5;
+				Find<TextBox>(dialog, "labelTextTextBox").Text = "added";
+				Find<TextBox>(dialog, "labelPositionTextBox").Text = "7.5";
+				Find<Button>(dialog, "button8").PerformClick();
 				Find<Button>(dialog, "button3").PerformClick();
 				Assert.Equal(3, plot.Plot.Pens.XMajor.Width);
+				Assert.Equal(7.5, plot.Axes.XAxis.Labels[1].Position);
+				Assert.True(plot.Axes.XAxis.Labels[1].Priority);
 
 				Find<TextBox>(dialog, "xMajorWidthTextBox").Text = "7";
 				Find<Button>(dialog, "plotBackgroundColorButton").BackColor = Color.Red;
