@@ -56,7 +56,7 @@ public void RemoveAt(int index)
 int count = Count;
 if(index < 0 || index > (count-1))
 {
-MessageBox.Show( "Plot point number must be in range 0 to {0}" );
+MessageBox.Show( string.Format("Plot point number must be in range 0 to {0}", count-1) );
 return;
 }
 
