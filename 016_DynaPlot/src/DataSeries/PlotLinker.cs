@@ -84,7 +84,7 @@ namespace DataSeries {
       // Empty slots are reused before the list grows, keeping indices already given to other axes
       // unchanged.
       for (int i = 0; i < bindings.Count; i++) {
-        if (bindings[i] != null) {
+        if (bindings[i].IsInitialized) {
           continue;
         }
         slot = i;
@@ -101,14 +101,17 @@ namespace DataSeries {
       axis.SetLink(this, slot);
 
       // The edges across the linked axis are set to a minimal margin. UpdateMargins later raises
-      // them to the widest value in the group.
+      // them to the widest value in the group; the group's widths are forgotten, so that the
+      // next value reported is passed on to every chart, this one included.
       if (primaryAxis == DynaPlot.AxisType.X) {
         SetMargin(plot, DynaPlot.Edge.Left, 1);
         SetMargin(plot, DynaPlot.Edge.Right, 1);
+        marginWidths[(int) DynaPlot.Edge.Left] = marginWidths[(int) DynaPlot.Edge.Right] = 0;
       }
       else {
         SetMargin(plot, DynaPlot.Edge.Bottom, 1);
         SetMargin(plot, DynaPlot.Edge.Top, 1);
+        marginWidths[(int) DynaPlot.Edge.Bottom] = marginWidths[(int) DynaPlot.Edge.Top] = 0;
       }
 
       // The new axis takes the range of the first slot's chart, which is the anchor whenever the
