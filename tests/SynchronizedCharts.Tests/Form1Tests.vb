@@ -9,6 +9,11 @@ Public Class Form1Tests
         Return form
     End Function
 
+    Private Shared Sub Press(chart As Control, key As Keys)
+        Dim msg = Message.Create(chart.Handle, &H100, New IntPtr(key), IntPtr.Zero)
+        chart.PreProcessMessage(msg)
+    End Sub
+
     Private Shared Sub AssertSameRange(expected As DynaPlot.Axis, actual As DynaPlot.Axis)
         Assert.Equal(expected.From, actual.From)
         Assert.Equal(expected.To, actual.To)
@@ -43,6 +48,19 @@ Public Class Form1Tests
             AssertSameRange(form.DynaPlot1.Axes.XAxis, form.DynaPlot2.Axes.XAxis)
             AssertSameRange(form.DynaPlot1.Axes.XAxis, form.DynaPlot5.Axes.XAxis)
             AssertSameRange(form.DynaPlot1.Axes.YAxis, form.DynaPlot3.Axes.YAxis)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheCursorSwitchedOnAndMovedInOneChartFollowsInTheChartsLinkedByX()
+        Using form = ShowForm()
+            Press(form.DynaPlot1, Keys.C)
+            Press(form.DynaPlot1, Keys.Right)
+            Press(form.DynaPlot1, Keys.Right)
+            Assert.True(form.DynaPlot2.Cursors.Enable.State)
+            Assert.NotEqual(0.0, form.DynaPlot1.Cursors.PositionX)
+            Assert.Equal(form.DynaPlot1.Cursors.PositionX, form.DynaPlot2.Cursors.PositionX)
+            Assert.Equal(form.DynaPlot1.Cursors.PositionX, form.DynaPlot5.Cursors.PositionX)
         End Using
     End Sub
 
