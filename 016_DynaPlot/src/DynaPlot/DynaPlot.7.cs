@@ -210,7 +210,8 @@ namespace DynaPlot
 					if (position > bottom) continue;
 
 					text = labels[label].Text;
-					width = title.MeasureRotatedWidth(text, graphics);
+					// the extent along the vertical axis
+					width = title.MeasureRotatedHeight(text, graphics);
 
 					//see if the label fits into the current label space or one of the following
 					while (true)

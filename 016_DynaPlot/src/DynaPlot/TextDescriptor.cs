@@ -543,6 +543,15 @@ namespace DynaPlot
 		}
 		
 		/// <summary>
+		/// Height of text after rotation, |sin|·width + |cos|·height: the extent along a vertical axis.
+		/// </summary>
+		internal int MeasureRotatedHeight(string strTemp, System.Drawing.Graphics objGraphics)
+		{
+			System.Drawing.SizeF rctBoundary = DrawingUtils.MeasureMultilineText(objGraphics, strTemp, mobjFont);
+			return (int)(rctBoundary.Width*Math.Abs(mdblymultiplier) + rctBoundary.Height*Math.Abs(mdblxmultiplier));
+		}
+		
+		/// <summary>
 		/// Measures the three sample strings, keeps the largest width and height in szPotential,
 		/// then rotates that box to get the framing polygon and its bounding rectangle. mobjFont
 		/// must already be built by UpdateFont.
