@@ -168,5 +168,37 @@ namespace DynaPlot.Tests
 			Assert.InRange(plot.Axes.Y1Axis.PhysicalCoordinate(pixel), 490, 510);
 			Assert.InRange(plot.Axes.XAxis.PhysicalCoordinate(plot.Axes.XAxis.PixelCoordinate(7)), 6.8, 7.2);
 		}
+
+		[Fact]
+		public void LegendListsTheShownCurvesAndReportsTheEntryUnderTheMouse()
+		{
+			var plot = NewPlot();
+			double[] x = { 0, 10, 20 }, y = { 0, 0.5, 1 };
+			plot.DataCurves.Add("hidden", x, y).Curve.DisplayInLegend = LegendMode.NoDisplay;
+			plot.DataCurves.Add("shown", x, y);
+			plot.ToleranceCurves.Add("limit", x, y).Curve.DisplayInLegend = LegendMode.Selectable;
+			plot.Legend.Show.State = true;
+			Paint(plot);
+
+			// the legend column lies right of the plot
+			var hits = new System.Collections.Generic.List<(LegendItemType, int)>();
+			var where = new System.Collections.Generic.Dictionary<LegendItemType, Point>();
+			for (int py = 0; py < plot.Height; py++)
+				for (int px = plot.Width / 2; px < plot.Width; px += 4)
+				{
+					var type = plot.Legend.HitTest(px, py, out int index);
+					if (type != LegendItemType.None && !hits.Contains((type, index)))
+					{
+						hits.Add((type, index));
+						where[type] = new Point(px, py);
+					}
+				}
+			Assert.Equal(new[] { (LegendItemType.DataCurve, 1), (LegendItemType.ToleranceCurve, 0) }, hits);
+
+			var entered = new System.Collections.Generic.List<(int, LegendItemType)>();
+			plot.EnterLegendRectangle += (s, e) => entered.Add((e.Index, e.ItemType));
+			plot.DispatchMouseMessage(UIMessage.MOUSEMOVE, where[LegendItemType.ToleranceCurve], System.Windows.Forms.Keys.None);
+			Assert.Equal(new[] { (0, LegendItemType.ToleranceCurve) }, entered);
+		}
 	}
 }
