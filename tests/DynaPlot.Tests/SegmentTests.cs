@@ -36,10 +36,11 @@ namespace DynaPlot.Tests
 			Assert.Equal("2@2;20 2@4;40 2@5;50", Tracks(Segmented(chart, TransitionControl.LastPoint)));
 			Assert.Equal("2@2.5;25 2@4.5;45 2@5;50", Tracks(Segmented(chart, TransitionControl.HalfwayPoint)));
 			Assert.Equal("2@2.5;35 2@4.5;15 2@5;50", Tracks(Segmented(chart, TransitionControl.ExplicitPoint)));
+			// Switching the axis to log moves the halfway join to the geometric mean.
+			Curve halfway = chart.DataCurves[1].Curve;
 			chart.Axes.XAxis.From = 0.5;
 			chart.Axes.XAxis.ScaleType = ScaleType.Log;
-			Curve onLog = Segmented(chart, TransitionControl.HalfwayPoint);
-			Assert.Equal(System.Math.Sqrt(6), onLog.pointSet[0].Minimum, 12);
+			Assert.Equal(System.Math.Sqrt(6), halfway.pointSet[0].Minimum, 12);
 		}
 
 		[Fact]

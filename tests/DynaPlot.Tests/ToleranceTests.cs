@@ -1,3 +1,4 @@
+using System.Drawing;
 using System.Windows.Forms;
 using DataSeries;
 using Xunit;
@@ -107,6 +108,32 @@ namespace DynaPlot.Tests
 			var chart = new DynaPlot();
 			var error = Assert.Throws<Exception>(() => chart.ToleranceCurves.Add("one point", new double[] { 1 }, new double[] { 1 }, -1, ToleranceType.Upper, true, true));
 			Assert.Equal(Exception.ErrorMessage(ErrorCode.AtLeastTwoPoints), error.Message);
+		}
+	
+		[Fact]
+		public void APartOutOfToleranceBetweenTwoPointsIsDrawnWithTheOutOfBoundsPenAndTheLineGoesOn()
+		{
+			using (var form = new Form())
+			{
+				var chart = new DynaPlot { Size = new Size(400, 300) };
+				form.Controls.Add(chart);
+				chart.Axes.XAxis.From = chart.Axes.YAxis.From = 0;
+				chart.Axes.XAxis.To = 9;
+				chart.Axes.YAxis.To = 10;
+				// The limit dips to 3 between x 4.4 and 4.6, so the flat curve at 5 crosses it twice between its
+				// points 4 and 5: an empty out-of-tolerance track lies between the two crossings.
+				ToleranceCurve limit = chart.ToleranceCurves.Add("limit", new double[] { 0, 4.4, 4.5, 4.6, 9 }, new double[] { 8, 8, 3, 8, 8 }, -1, ToleranceType.Upper, true, true);
+				limit.Decoration = false;
+				limit.Curve.PenStyle.Color = Color.Blue;
+				DataCurve curve = chart.DataCurves.Add("flat", X, new double[] { 5, 5, 5, 5, 5, 5, 5, 5, 5, 5 }, -1, true);
+				Assert.Equal(new[] { 5, 0, 5 }, Counts(curve.Curve.pointSet));
+				var frame = new Bitmap(chart.Width, chart.Height);
+				using (Graphics g = Graphics.FromImage(frame))
+					chart.Print(g);
+				int y = chart.Axes.YAxis.PixelCoordinate(5);
+				Assert.Equal(chart.DataCurves.OutOfBoundsPen.Color.ToArgb(), frame.GetPixel(chart.Axes.XAxis.PixelCoordinate(4.5), y).ToArgb());
+				Assert.Equal(curve.Curve.PenStyle.Color.ToArgb(), frame.GetPixel(chart.Axes.XAxis.PixelCoordinate(4.8), y).ToArgb());
+			}
 		}
 	}
 }

@@ -424,6 +424,8 @@ namespace DynaPlot
             }//if
           }//for
         }//if
+        // Transition points and tolerance crossings depend on the scale types, so the tracks are built anew.
+        owner.UpdateCurve(null);
       }//ScaleChanged
     }//ActionState
 

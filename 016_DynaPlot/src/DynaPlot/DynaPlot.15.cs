@@ -133,7 +133,7 @@ namespace DynaPlot
 
 				Point[] trackPoints = new Point[size + 2];
 				int m = 0;
-				if (hasJoin && size > 0)
+				if (hasJoin)
 					trackPoints[m++] = join;
 				int firstPoint = m;
 				for (int i = 0; i < size; i++)
@@ -146,8 +146,9 @@ namespace DynaPlot
 				pen.Dispose();
 
 				start += size;
-				// A track without points (a curve that starts out of tolerance) hands on no join.
-				hasJoin = endsInJoin && size > 0;
+				// A track without points hands on its join only where it had one to start from: not at the
+				// start of a curve that starts out of tolerance, but between two crossings of one line.
+				hasJoin = endsInJoin && (size > 0 || hasJoin);
 				join = endJoin;
 			}
 		}
