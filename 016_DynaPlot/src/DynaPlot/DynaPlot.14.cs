@@ -109,7 +109,7 @@ namespace DynaPlot
 			if (yText[0].Width > 0)
 				DrawLeftLabels(g, inner.Left + gap, 0);
 			if (yText[1].Width > 0)
-				DrawLeftLabels(g, inner.Right - legendRect.Width - gap - yText[1].Width, 1);
+				DrawLeftLabels(g, inner.Right - legendRect.Width - gap - ScaleTexts[1].Location.X, 1);
 			if (yUnit[0].Height > 0)
 				DrawBottomLabels(g, inner.Top + gap / 2, inner.Left + gap, 0);
 			if (yUnit[1].Height > 0)

@@ -220,9 +220,10 @@ namespace DynaPlot
 				str = line;
 				width = ScaleTexts[index].MeasureRotatedWidth( str, graphics );
 				DataSeries.DrawingUtils.MeasureMultilineText( graphics, str, ScaleTexts[index].Font );
-				// The sign of the cosine decides on which side of the axis text grows, so xpos
-				// moves by one text height to the right or to the left per line.
-				if ( ScaleTexts[index].IsCosPositive() )
+				// The sign of the sine (the cosine is about zero at both 90 and -90 degrees)
+				// decides which way the text runs, so xpos moves by one text height to the
+				// right or to the left per line.
+				if ( ScaleTexts[index].IsSinPositive() )
 				{
 					ScaleTexts[index].Draw( xpos, ( ystart + ytrack + width +
 						ScaleTexts[index].GetFramingRect().Height ) / 2, str, graphics );
