@@ -160,5 +160,32 @@ namespace DynaPlot.Tests
 				Assert.Equal(-1, chart.Markers.HitTest(x - 25, y));
 			}
 		}
+
+		[Fact]
+		public void AFlashingCurveBlinksBetweenTwoDashPatterns()
+		{
+			using (var form = new System.Windows.Forms.Form { Size = new Size(450, 350) })
+			using (var chart = NewChart())
+			{
+				form.Controls.Add(chart);
+				Curve curve = AddCurve(chart, new[] { 1.0, 9 }, new[] { -1.0, 1 }, Color.Red);
+				form.Show();
+				int paints = 0;
+				var seen = new System.Collections.Generic.HashSet<LineStyle>();
+				chart.Paint += (s, e) => { paints++; seen.Add(curve.PenStyle.Style); };
+				curve.Flashing = true;
+				var until = System.DateTime.Now.AddSeconds(1);
+				while (System.DateTime.Now < until)
+				{
+					System.Windows.Forms.Application.DoEvents();
+					System.Threading.Thread.Sleep(5);
+				}
+				curve.Flashing = false;
+				Assert.True(paints > 3, "paints: " + paints);
+				Assert.Contains(LineStyle.Dash, seen);
+				Assert.Contains(LineStyle.Dot5, seen);
+				Assert.Equal(LineStyle.Solid, curve.PenStyle.Style);
+			}
+		}
 	}
 }
