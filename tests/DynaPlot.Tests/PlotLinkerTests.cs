@@ -27,6 +27,19 @@ namespace DynaPlot.Tests
 		}
 
 		[Fact]
+		public void UnlinkingOneOfTwoLinkedAxesOfAChartLeavesTheOtherLinked()
+		{
+			DynaPlot a = new DynaPlot(), b = new DynaPlot();
+			a.Axes.Y1Axis.Synchronize(b.Axes.YAxis, true);
+			a.Axes.Y1Axis.Synchronize(b.Axes.Y1Axis, true);
+			a.Axes.Y1Axis.Synchronize(b.Axes.Y1Axis, false);
+			double from = b.Axes.Y1Axis.From;
+			a.Axes.Y1Axis.Scroll(3);
+			Assert.Equal(a.Axes.Y1Axis.From, b.Axes.YAxis.From);
+			Assert.Equal(from, b.Axes.Y1Axis.From);
+		}
+
+		[Fact]
 		public void ChartsWithLinkedXAxesLineUpTheirPlotsWhateverTheWidthOfTheirYNumbers()
 		{
 			using (var form = new Form { ClientSize = new System.Drawing.Size(400, 400) })

@@ -131,7 +131,8 @@ namespace DataSeries {
       for (int i = 0; i < bindings.Count; i++) {
         if (bindings[i].IsInitialized &&
             ReferenceEquals(bindings[i].Plot, plot) &&
-            bindings[i].PrimaryAxisType == primaryAxis) {
+            bindings[i].PrimaryAxisType == primaryAxis &&
+            bindings[i].SecondaryAxisType == secondaryAxis) {
           bindings[i].IsInitialized = false;
           break;
         }
