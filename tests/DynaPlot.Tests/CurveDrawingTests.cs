@@ -187,5 +187,26 @@ namespace DynaPlot.Tests
 				Assert.Equal(LineStyle.Solid, curve.PenStyle.Style);
 			}
 		}
+
+		[Fact]
+		public void AnActiveMarkerFollowsALeftDrag()
+		{
+			using (var form = new System.Windows.Forms.Form { Size = new Size(450, 350) })
+			using (var chart = NewChart())
+			{
+				form.Controls.Add(chart);
+				Marker marker = chart.Markers.Add(5, 0, Color.Red, MarkerType.Box);
+				marker.Active = true;
+				form.Show();
+				System.Windows.Forms.Application.DoEvents();
+				var onMouseMove = typeof(System.Windows.Forms.Control).GetMethod("OnMouseMove", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic);
+				void Move(int px, int py) => onMouseMove.Invoke(chart, new object[] { new System.Windows.Forms.MouseEventArgs(System.Windows.Forms.MouseButtons.Left, 0, px, py, 0) });
+				int x = chart.Axes.XAxis.PixelCoordinate(5), y = chart.Axes.YAxis.PixelCoordinate(0);
+				Move(x, y);
+				Move(chart.Axes.XAxis.PixelCoordinate(7), chart.Axes.YAxis.PixelCoordinate(1));
+				Assert.Equal(7, marker.PositionX, 1);
+				Assert.Equal(1, marker.PositionY, 1);
+			}
+		}
 	}
 }
