@@ -39,6 +39,41 @@ namespace DynaPlot.Tests
 		}
 
 		[Fact]
+		public void AVectorMarkerOnTheChartRunsFromItsPositionByItsXAndYInAxisUnits()
+		{
+			var chart = new DynaPlot { Size = new Size(400, 300) };
+			chart.Axes.XAxis.From = chart.Axes.YAxis.From = 0;
+			chart.Axes.XAxis.To = chart.Axes.YAxis.To = 10;
+			chart.Axes.XAxis.GridType = chart.Axes.YAxis.GridType = GridType.None;
+			Marker marker = chart.Markers.Add(5, 5, Color.Red, MarkerType.Vector);
+			marker.Vector.Angle = 0;
+			marker.Vector.Length = 2;
+			Assert.Equal(new[] { true, false }, Render(chart, 6, 5, 4, 5));
+			marker.Vector.Tangent = true;
+			Assert.Equal(new[] { true, false }, Render(chart, 5, 6, 6, 5));
+		}
+
+		// Paints the chart and tells for each (x, y) in axis units whether the marker's red is
+		// within a pixel of it.
+		static bool[] Render(DynaPlot chart, params double[] points)
+		{
+			using (var image = new Bitmap(chart.Width, chart.Height))
+			{
+				using (Graphics g = Graphics.FromImage(image))
+					chart.Print(g);
+				var drawn = new bool[points.Length / 2];
+				for (int i = 0; i < drawn.Length; i++)
+				{
+					int px = chart.Axes.XAxis.PixelCoordinate(points[2 * i]), py = chart.Axes.YAxis.PixelCoordinate(points[2 * i + 1]);
+					for (int dx = -1; dx <= 1; dx++)
+						for (int dy = -1; dy <= 1; dy++)
+							drawn[i] |= image.GetPixel(px + dx, py + dy).ToArgb() == Color.Red.ToArgb();
+				}
+				return drawn;
+			}
+		}
+
+		[Fact]
 		public void TangentTurnsTheVectorAQuarterTurnAboutTheMarkersPoint()
 		{
 			// On screen y grows downwards, so the turned vector runs from (50, 50) up to (50, 20).
