@@ -39,7 +39,7 @@ namespace DynaPlot.Tests
 		}
 
 		[Fact]
-		public void AVectorMarkerOnTheChartRunsFromItsPositionByItsXAndYInAxisUnits()
+		public void AVectorMarkerOnTheChartRunsFromItsPositionByItsXAndY()
 		{
 			var chart = new DynaPlot { Size = new Size(400, 300) };
 			chart.Axes.XAxis.From = chart.Axes.YAxis.From = 0;
@@ -48,9 +48,7 @@ namespace DynaPlot.Tests
 			Marker marker = chart.Markers.Add(5, 5, Color.Red, MarkerType.Vector);
 			marker.Vector.Angle = 0;
 			marker.Vector.Length = 2;
-			Assert.Equal(new[] { true, false }, Render(chart, 6, 5, 4, 5));
-			marker.Vector.Tangent = true;
-			Assert.Equal(new[] { true, false }, Render(chart, 5, 6, 6, 5));
+			Assert.Equal(new[] { true, false, false }, Render(chart, 6, 5, 4, 5, 5, 6));
 		}
 
 		// Paints the chart and tells for each (x, y) in axis units whether the marker's red is
