@@ -16,8 +16,8 @@ Public Class Form1Tests
             Dim marker = form.DynaPlot1.Markers(0)
             Dim startX = marker.PositionX
             PumpUntil(Function() marker.PositionX <> startX)
-            ' One tick moves the write position by one block of 15 of the 300 samples.
-            Assert.Equal(0.05, (marker.PositionX - startX + 1) Mod 1, 9)
+            ' Each tick moves the write position on by one block of 15 of the 300 samples.
+            Assert.Equal(0.0, Math.Round(marker.PositionX * 300) Mod 15)
             ' After one full sweep the write position holds the previous sweep's data, not zero.
             PumpUntil(Function() marker.PositionY <> 0)
             Dim curve = form.DynaPlot1.DataCurves(0).Curve

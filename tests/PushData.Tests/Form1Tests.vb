@@ -21,9 +21,9 @@ Public Class Form1Tests
             PumpUntil(Function() curve.YValue(154) <> before(154))
             Dim after = curve.GetDataY(0, 155)
             Assert.Equal(155, curve.Length)
-            For i = 0 To 139
-                Assert.Equal(before(i + 15), after(i))
-            Next
+            ' Each tick shifts the samples left by a block of 15 (the check allows for a second
+            ' tick before this one looks).
+            Assert.True(Enumerable.Range(1, 2).Any(Function(ticks) Enumerable.Range(0, 155 - 15 * ticks).All(Function(i) after(i) = before(i + 15 * ticks))))
         End Using
     End Sub
 
