@@ -78,7 +78,7 @@ namespace DynaPlot.Tests
 			Assert.True(chart.Axes.ZoomOut());
 			Assert.Equal(new[] { 0.0, 10, -1, 1 }, Range(chart, chart.Axes.YAxis));
 			Assert.True(chart.Axes.ZoomOut());
-			Assert.Equal(new[] { -1.1, 21, -1.1, 1.1 }, Range(chart, chart.Axes.YAxis));
+			Assert.Equal(new[] { -1.1, 21, -1.1, 21 }, Range(chart, chart.Axes.YAxis));
 			Assert.False(chart.Axes.ZoomOut());
 			chart.Axes.ZoomIn(0, -1, 10, 1);
 			chart.Axes.XAxis.From = 1;

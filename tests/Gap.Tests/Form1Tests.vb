@@ -29,9 +29,6 @@ Public Class Form1Tests
         Using form As New Gap.Form1()
             form.Show()
             Dim chart = form.DynaPlot1
-            ' The designer code leaves out YAxis.To as equal to the default Axis.StringTo declares (21);
-            ' the control starts it at 1.1, which would leave the curve (y 0..20) above the plot.
-            chart.Axes.YAxis.To = 21
             Dim gapSegment = chart.DataCurves(0).Curve.Segments(1)
             ' The line over the jump runs from point 10 (x 10) to point 11 (x 16), both at y 20.
             Dim style = gapSegment.Style

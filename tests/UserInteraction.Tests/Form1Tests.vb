@@ -24,7 +24,7 @@ Public Class Form1Tests
             Assert.Equal(1 + 399 * 0.06, chart.Axes.XAxis.To, 6)
             Assert.Equal({y.Min(), y.Max()}, Range(chart.Axes.YAxis))
             Press(chart, Keys.O)
-            Assert.Equal({-11.0, 21.0, -100.0, 1.1}, {chart.Axes.XAxis.From, chart.Axes.XAxis.To, chart.Axes.YAxis.From, chart.Axes.YAxis.To})
+            Assert.Equal({-11.0, 21.0, -100.0, 21.0}, {chart.Axes.XAxis.From, chart.Axes.XAxis.To, chart.Axes.YAxis.From, chart.Axes.YAxis.To})
             GetType(Control).GetMethod("OnMouseWheel", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(chart, {New MouseEventArgs(MouseButtons.None, 0, 100, 100, 120)})
             Assert.True(chart.Axes.YAxis.From > -100.0)
             Assert.Equal(-11.0, chart.Axes.XAxis.From)

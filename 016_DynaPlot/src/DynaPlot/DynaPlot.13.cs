@@ -35,10 +35,9 @@ namespace DynaPlot
 			labelSets = new Labels[] { new Labels(Context), new Labels(Context) };
 			XAxis = new Axis(actionController, AxisType.X, axisLabels, this);
 			YAxes = new Axis[] { new Axis(actionController, AxisType.Y, labelSets[0], this), new Axis(actionController, AxisType.Y1, labelSets[1], this) };
-			XAxis.StringFrom = "-1.1";
-			XAxis.StringTo = "21";
-			YAxes[0].StringFrom = YAxes[1].StringFrom = "-1.1";
-			YAxes[0].StringTo = YAxes[1].StringTo = "1.1";
+			// The defaults that Axis.StringFrom/StringTo declare, which designer code leaves out.
+			XAxis.StringFrom = YAxes[0].StringFrom = YAxes[1].StringFrom = "-1.1";
+			XAxis.StringTo = YAxes[0].StringTo = YAxes[1].StringTo = "21";
 			ActiveAxis = new ActiveYAxis(Context);
 			AutoScaleSwitch = new ToggleSwitch(false, SetSwitchState);
 			legendSwitch = new ToggleSwitch(false, SetSwitchState);
