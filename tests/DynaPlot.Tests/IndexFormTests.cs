@@ -33,8 +33,8 @@ namespace DynaPlot.Tests
 				Assert.Equal("C0 C1 C2 C3 C4", Names(chart.DataCurves.Count, i => chart.DataCurves[i], c => c.Curve.Name));
 				Assert.Equal("0 1 2 3 4", Names(chart.Markers.Count, i => chart.Markers[i], m => m.Name));
 				Assert.Equal("B0 B1 B2 B3 B4", Names(chart.DataBitmaps.Count, i => chart.DataBitmaps[i], b => b.Name));
-				// the labels the program adds follow those the chart made for the axis before Load
-				Assert.Equal("0@1 1@5 2@9 3@13 4@17", Names(5, i => labels[labels.Count - 5 + i], l => l.Text + "@" + l.Position));
+				// the Custom axis shows the program's labels only, not those the chart made before Load
+				Assert.Equal("0@1 1@5 2@9 3@13 4@17", Names(labels.Count, i => labels[i], l => l.Text + "@" + l.Position));
 			}
 		}
 
@@ -54,7 +54,7 @@ namespace DynaPlot.Tests
 				Assert.Equal("C0 C2 C4", Names(chart.DataCurves.Count, i => chart.DataCurves[i], c => c.Curve.Name));
 				Assert.Equal("0 2 4", Names(chart.Markers.Count, i => chart.Markers[i], m => m.Name));
 				Assert.Equal("B0 B2 B4", Names(chart.DataBitmaps.Count, i => chart.DataBitmaps[i], b => b.Name));
-				Assert.Equal("0 2 4", Names(3, i => labels[labels.Count - 3 + i], l => l.Text));
+				Assert.Equal("0 2 4", Names(labels.Count, i => labels[i], l => l.Text));
 				// every item's Index is its position again
 				Assert.Equal("0 1 2", Names(chart.DataCurves.Count, i => chart.DataCurves[i], c => c.Index.ToString()));
 				Assert.Equal("0 1 2", Names(chart.Markers.Count, i => chart.Markers[i], m => m.Index.ToString()));

@@ -140,7 +140,13 @@ namespace DynaPlot
 			bool reversed = axis.From > axis.To;
 
 			if (axis.Annotation == AnnotationType.Custom)
+			{
+				// Labels generated before the switch to Custom go; the program's own labels stay.
+				for (int k = labels.Count - 1; k >= 0; k--)
+					if (labels[k].Generated)
+						labels.RemoveAt(k);
 				return;
+			}
 			labels.Clear();
 			if (axis.Annotation == AnnotationType.None)
 				return;
@@ -167,7 +173,9 @@ namespace DynaPlot
 			for (int i = 0; i < n && i < MaxTickCount; i++)
 			{
 				string text = (axisIndex < 0) ? FormatXLabel(ticks[i]) : FormatYLabel(ticks[i], axisIndex, false);
-				labels.AddItem(new Label(text, ticks[i], GridLine.Major, TickMark.Medium, false));
+				Label label = new Label(text, ticks[i], GridLine.Major, TickMark.Medium, false);
+				label.Generated = true;
+				labels.AddItem(label);
 			}
 		}
 

@@ -133,5 +133,10 @@ private bool center = false;
 private GridLine gridline = GridLine.None;
 private bool highPriority = false;
 private int index = 0;
+
+/// <summary>
+/// Set on the labels that the chart generates for the Auto, DateTime and Engineering annotations.
+/// </summary>
+internal bool Generated;
 }
 }
