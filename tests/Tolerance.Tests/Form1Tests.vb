@@ -37,7 +37,7 @@ Public Class Form1Tests
         Return True
     End Function
 
-    Private Shared Function NextSignal(form As Tolerance.Form1) As Double()
+    Private Shared Function NextSignal(form As Form1) As Double()
         Dim signal = form.DynaPlot1.DataCurves(0).Curve
         Dim before = signal.GetDataY(0, signal.Length)
         PumpUntil(Function() signal.YValue(1) <> before(1))
@@ -47,7 +47,7 @@ Public Class Form1Tests
     <Fact>
     Public Sub EachNewSignalIsJudgedPassOrFailAgainstTheMasks()
         Rnd(-1) : Randomize(8)
-        Using form As New Tolerance.Form1()
+        Using form As New Form1()
             form.Show()
             Assert.Equal(500, form.Timer1.Interval)
             form.Timer1.Interval = 20
@@ -65,7 +65,7 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub TheFloatingMaskFollowsTheSignal()
-        Using form As New Tolerance.Form1()
+        Using form As New Form1()
             form.Show()
             form.Timer1.Interval = 20
             Dim upper = form.DynaPlot1.ToleranceCurves(0).Curve, lower = form.DynaPlot1.ToleranceCurves(1).Curve
@@ -83,7 +83,7 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub TheButtonStopsAndRestartsTheRun()
-        Using form As New Tolerance.Form1()
+        Using form As New Form1()
             form.Show()
             form.Timer1.Interval = 20
             NextSignal(form)
