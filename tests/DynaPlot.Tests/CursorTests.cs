@@ -105,6 +105,12 @@ namespace DynaPlot.Tests
 				chart.Cursors.LockIndex = 2;
 				Assert.Equal(1, chart.Cursors.LockCurve);
 				Assert.Equal(2.2, chart.Cursors.PositionX, 9);
+				// A second cursor shown beside a released one has no curve: the arrows leave it.
+				chart.Cursors.LockCurve = -1;
+				chart.Action.CallActionFunction(ActionType.ToggleCursors);
+				double x = chart.Cursors.PositionX;
+				chart.Action.CallActionFunction(ActionType.ScrollCursorRight);
+				Assert.Equal(x, chart.Cursors.PositionX);
 			}
 		}
 

@@ -211,7 +211,7 @@ namespace DynaPlot
       // where it is.
       nCurve = Cursors.cursorStates[Cursors.activeIndex].m_nLockedToCurve;
       nIndex = Cursors.cursorStates[Cursors.activeIndex].m_nLockIndex;
-      if (Curves.Count <= nCurve)
+      if (nCurve < 0 || Curves.Count <= nCurve)
         return true;
       if (nIndex < 0)
         return true;
