@@ -4,7 +4,7 @@ set -e
 cd "$(dirname "$0")"
 bash install.sh
 dotnet build DynaPlot.sln -nologo -v q
-runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
+runner=$(ls "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 assemblies=$(ls tests/*/bin/Debug/net48/*.Tests.dll)
 export MONO_IOMAP=all
 results=$(mktemp -d)
