@@ -1,8 +1,10 @@
+' 004 and 012 do the same jobs with their own image and unit: each test project compiles this file
+' with a Sample module of its own that names the sample's folder, image, bitmap name and unit.
 Public Class Form1Tests
 
-    ' The program loads ..\..\..\europe.png from its output folder, where run.sh starts it.
+    ' The program loads its ..\..\..\ image from its output folder, where run.sh starts it.
     Private Shared Function ShowForm() As Global.Bitmap.Form1
-        Environment.CurrentDirectory = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../004_Bitmap/src/bin/Debug/net48")
+        Environment.CurrentDirectory = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../" & Sample.Folder & "/src/bin/Debug/net48")
         Dim form As New Global.Bitmap.Form1()
         form.Show()
         Application.DoEvents()
@@ -16,22 +18,22 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub LoadAddsTheMapInBitmapModeWithKmOnBothAxes()
+    Public Sub LoadAddsTheImageInBitmapModeWithTheUnitOnBothAxes()
         Using form = ShowForm()
             Assert.Equal(1, form.DynaPlot1.DataBitmaps.Count)
-            Assert.Equal("Europe", form.DynaPlot1.DataBitmaps(0).Name)
+            Assert.Equal(Sample.BitmapName, form.DynaPlot1.DataBitmaps(0).Name)
             Assert.True(form.DynaPlot1.Axes.BitmapMode.State)
             Assert.True(form.Check1.Checked)
-            Assert.Equal("km", form.DynaPlot1.Chart.TextDescriptor(DynaPlot.TextDescriptorId.XUnit).Text)
-            Assert.Equal("km", form.DynaPlot1.Chart.TextDescriptor(DynaPlot.TextDescriptorId.YUnit).Text)
+            Assert.Equal(Sample.Unit, form.DynaPlot1.Chart.TextDescriptor(DynaPlot.TextDescriptorId.XUnit).Text)
+            Assert.Equal(Sample.Unit, form.DynaPlot1.Chart.TextDescriptor(DynaPlot.TextDescriptorId.YUnit).Text)
         End Using
     End Sub
 
     <Fact>
-    Public Sub TheMapIsDrawnAtItsPixelSizeFromTheDataOriginInBitmapMode()
+    Public Sub TheImageIsDrawnAtItsPixelSizeFromTheDataOriginInBitmapMode()
         Using form = ShowForm()
             Dim chart = form.DynaPlot1
-            Dim image As New Drawing.Bitmap(IO.Path.GetFullPath("../../../europe.png"))
+            Dim image As New Drawing.Bitmap(IO.Path.GetFullPath("../../../" & Sample.Image))
             Dim frame As New Drawing.Bitmap(chart.Width, chart.Height)
             Using g = Drawing.Graphics.FromImage(frame)
                 chart.Print(g)
@@ -67,7 +69,7 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub TheCursorDeltaTextGivesTheDistanceBetweenTheCursorsInKm()
+    Public Sub TheCursorDeltaTextGivesTheDistanceBetweenTheCursorsInTheUnit()
         Using form = ShowForm()
             Dim chart = form.DynaPlot1
             Dim text As String = Nothing
@@ -76,7 +78,7 @@ Public Class Form1Tests
             chart.Cursors.Move(0, 0)
             Press(chart, Keys.Tab)
             chart.Cursors.Move(3, 0.4)
-            Assert.Equal("Distance =" & CStr(Math.Sqrt(3 * 3 + 0.4 * 0.4)) & " km", text)
+            Assert.Equal("Distance =" & CStr(Math.Sqrt(3 * 3 + 0.4 * 0.4)) & " " & Sample.Unit, text)
         End Using
     End Sub
 

@@ -1,0 +1,3 @@
+Module Sample
+    Public Const Folder = "004_Bitmap", Image = "europe.png", BitmapName = "Europe", Unit = "km"
+End Module
