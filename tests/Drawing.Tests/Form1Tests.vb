@@ -19,4 +19,22 @@ Public Class Form1Tests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub MovingTheCursorLeavesTheDrawEventLineOnTheScreen()
+        Using form As New Global.Drawing.Form1()
+            form.Show()
+            Dim plot = form.DynaPlot1
+            plot.Action.CallActionFunction(DynaPlot.ActionType.CursorOnOff)
+            Application.DoEvents()
+            Dim x = plot.Axes.XAxis.PixelCoordinate(5), y = plot.Axes.YAxis.PixelCoordinate(0)
+            ' A click in the plot moves the cursor; only the cursor overlay reaches the screen.
+            GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(plot, {New MouseEventArgs(MouseButtons.Left, 1, x - 40, y - 20, 0)})
+            Assert.NotEqual(0.0, plot.Cursors.PositionX)
+            Using shot As New Bitmap(1, 1), g = Graphics.FromImage(shot)
+                g.CopyFromScreen(plot.PointToScreen(New Point(x, y)), Point.Empty, shot.Size)
+                Assert.Equal(Color.Magenta.ToArgb(), shot.GetPixel(0, 0).ToArgb())
+            End Using
+        End Using
+    End Sub
+
 End Class

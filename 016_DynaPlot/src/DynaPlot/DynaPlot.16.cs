@@ -104,8 +104,8 @@ namespace DynaPlot
 		}
 
 		/// <summary>
-		/// Puts the plot image back on the screen with the listed cursor shapes and the read-out
-		/// over it.
+		/// Puts the plot image back on the screen with the listed cursor shapes, the read-out and
+		/// what a DrawEvent handler draws over it, in the order of a paint.
 		/// </summary>
 		private void ShowCursorOverlay()
 		{
@@ -120,6 +120,7 @@ namespace DynaPlot
 					using (Pen pen = new Pen(Color.FromArgb(shape.argb)))
 						DrawMarker(frameGraphics, pen, shape.x, shape.y, (MarkerType)Enum.Parse(typeof(MarkerType), shape.type.ToString()), shape.size);
 				DrawCursorLabels(frameGraphics);
+				OnDraw(frameGraphics);
 				screen.DrawImage(frame, plotArea, plotArea, GraphicsUnit.Pixel);
 			}
 		}
