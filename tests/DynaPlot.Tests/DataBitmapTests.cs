@@ -39,6 +39,28 @@ namespace DynaPlot.Tests
 		}
 
 		[Fact]
+		public void ALogoIsDrawnAtTheTopRightOfThePlotCellUntilItIsSetEmpty()
+		{
+			string file = Path.Combine(Path.GetTempPath(), "logo-orange.bmp");
+			using (var image = new Bitmap(12, 8))
+			{
+				using (Graphics g = Graphics.FromImage(image))
+					g.Clear(Color.Orange);
+				image.Save(file);
+			}
+			using (var form = new Form())
+			{
+				var chart = new DynaPlot { Size = new Size(400, 300) };
+				form.Controls.Add(chart);
+				chart.Logo = file;
+				Rectangle cell = chart.Layout.Bounds;
+				Assert.Equal(Color.Orange.ToArgb(), Print(chart).GetPixel(cell.Right - 12, cell.Top + 7).ToArgb());
+				chart.Logo = "";
+				Assert.NotEqual(Color.Orange.ToArgb(), Print(chart).GetPixel(cell.Right - 12, cell.Top + 7).ToArgb());
+			}
+		}
+
+		[Fact]
 		public void InNormalModeTheImageCoversItsDataRectangle()
 		{
 			using (var form = new Form())

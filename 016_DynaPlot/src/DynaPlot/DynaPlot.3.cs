@@ -166,6 +166,7 @@ namespace DynaPlot
       set 
       { 
         footer = value;
+        isDrawing = footer.Length > 0;
         if ( footer.Length > 0 )
         {
           FileInfo fileInfo = new FileInfo( footer );
