@@ -81,4 +81,19 @@ Public Class Form1Tests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub AfterSynchronisationIsCheckedAgainTheOriginalScaleOfChart1ReachesTheLinkedCharts()
+        Using form = ShowForm()
+            Press(form.DynaPlot1, Keys.O)
+            form.CheckSync.CheckState = CheckState.Unchecked
+            form.DynaPlot1.Axes.ZoomIn(100, -4, 300, 4)
+            form.CheckSync.CheckState = CheckState.Checked
+            Press(form.DynaPlot1, Keys.O)
+            Assert.Equal(0.0, form.DynaPlot1.Axes.XAxis.From)
+            AssertSameRange(form.DynaPlot1.Axes.XAxis, form.DynaPlot2.Axes.XAxis)
+            AssertSameRange(form.DynaPlot1.Axes.XAxis, form.DynaPlot5.Axes.XAxis)
+            AssertSameRange(form.DynaPlot1.Axes.YAxis, form.DynaPlot3.Axes.YAxis)
+        End Using
+    End Sub
+
 End Class

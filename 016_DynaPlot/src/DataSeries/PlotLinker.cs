@@ -102,7 +102,10 @@ namespace DataSeries {
 
       // The edges across the linked axis are set to a minimal margin. UpdateMargins later raises
       // them to the widest value in the group; the group's widths are forgotten, so that the
-      // next value reported is passed on to every chart, this one included.
+      // next value reported is passed on to every chart, this one included. So are the last
+      // ranges sent, which may have changed while the axes were unlinked.
+      for (int i = 0; i < lastAxisFrom.Length; i++)
+        lastAxisFrom[i] = lastAxisTo[i] = -1.23E-121;
       if (primaryAxis == DynaPlot.AxisType.X) {
         SetMargin(plot, DynaPlot.Edge.Left, 1);
         SetMargin(plot, DynaPlot.Edge.Right, 1);
