@@ -49,4 +49,24 @@ Public Class Form1Tests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub EachTimeLabelShowsTheWholeSecondOfItsTick()
+        Using form As New Labels.Form1()
+            form.Show()
+            Application.DoEvents()
+            Pick(form, "Time")
+            ' The window the combo sets, moved to a fixed ten minutes from 13:58:00.
+            Dim axis = form.DynaPlot1.Axes.XAxis
+            axis.From = New DateTime(2026, 12, 15, 13, 58, 0).Ticks / TimeSpan.TicksPerDay
+            axis.To = axis.From + 10 / (24 * 60)
+            form.DynaPlot1.Refresh()
+            Application.DoEvents()
+            Assert.True(axis.Labels.Count >= 3)
+            For i = 0 To axis.Labels.Count - 1
+                Dim second = Math.Round(axis.Labels(i).Position * 24 * 3600) * TimeSpan.TicksPerSecond
+                Assert.Equal(New DateTime(CLng(second)).ToString("T", Globalization.CultureInfo.InvariantCulture), axis.Labels(i).Text)
+            Next
+        End Using
+    End Sub
+
 End Class

@@ -437,7 +437,7 @@ namespace DynaPlot
 			if (XAxis.Annotation == AnnotationType.DateTime)
 			{
 				ArrayList itemsList = new ArrayList();
-				DateTime dt = new DateTime((long)Math.Round(val * OneDayTicks));
+				DateTime dt = new DateTime((long)Math.Round(val * OneDayTicks / TimeSpan.TicksPerMillisecond) * TimeSpan.TicksPerMillisecond);
 				char[] splitString = new char[]{'\n', '\r', '\0'};
 				DrawingUtils.SplitIntoList(XAxis.TimeFormat, itemsList, splitString);
 
@@ -483,7 +483,7 @@ namespace DynaPlot
 			if (YAxes[aiAxisIndex].Annotation == AnnotationType.DateTime)
 			{
 				ArrayList itemsList = new ArrayList();
-				DateTime dt = new DateTime((long)Math.Round(val * OneDayTicks));
+				DateTime dt = new DateTime((long)Math.Round(val * OneDayTicks / TimeSpan.TicksPerMillisecond) * TimeSpan.TicksPerMillisecond);
 				char[] splitString = new char[]{'\n', '\r', '\0'};
 				DrawingUtils.SplitIntoList(YAxes[aiAxisIndex].TimeFormat, itemsList, splitString);
 
