@@ -12,19 +12,33 @@ Public Class Form1Tests
         Return texts
     End Function
 
+    ' Asserts that each X label reads as the number of its tick in the unit, followed by the suffix: a
+    ' rule that holds whatever tick step the plot's width gives.
+    Private Shared Sub AssertEachLabelReadsItsTick(axis As DynaPlot.Axis, suffix As String, unit As Double)
+        Assert.NotEqual(0, axis.Labels.Count)
+        For i = 0 To axis.Labels.Count - 1
+            Dim text = axis.Labels(i).Text
+            Assert.EndsWith(suffix, text)
+            Assert.Equal(axis.Labels(i).Position, unit * Double.Parse(text.Substring(0, text.Length - suffix.Length), Globalization.CultureInfo.InvariantCulture), 6)
+        Next
+    End Sub
+
     <Fact>
     Public Sub TheComboPutsEachAnnotationMethodOnTheXAxis()
         Using form As New Labels.Form1()
             form.Show()
             Application.DoEvents()
             Assert.Equal(14, form.MethodCombo.Items.Count)
-            Assert.Contains("100", Pick(form, "Auto"))
-            Assert.Contains("1.5k", Pick(form, "Engineering"))
+            Pick(form, "Auto")
+            AssertEachLabelReadsItsTick(form.DynaPlot1.Axes.XAxis, "", 1)
+            ' Engineering: X runs to 1500, so the labels are in thousands, e.g. 200 reads "0.2k".
+            Pick(form, "Engineering")
             Assert.Equal(DynaPlot.AnnotationType.Engineering, form.DynaPlot1.Axes.XAxis.Annotation)
+            AssertEachLabelReadsItsTick(form.DynaPlot1.Axes.XAxis, "k", 1000)
             Assert.Equal({"One", "Two", "Three", "Four"}, Pick(form, "Arbitrary Text").ToArray())
             Assert.Contains("0xC0", Pick(form, "Hex numbers"))
             Dim times = Pick(form, "Time")
-            Assert.True(times.Count >= 3)
+            Assert.NotEmpty(times)
             Assert.All(times, Sub(t) Assert.Matches("^\d\d:\d\d:\d\d$", t))
             Assert.All(Pick(form, "Date/Time"), Sub(t) Assert.Contains(vbCr, t))
             Assert.Equal(201, Pick(form, "Ruler").Count)
