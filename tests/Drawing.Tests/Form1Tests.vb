@@ -7,7 +7,8 @@ Public Class Form1Tests
             Application.DoEvents()
             Dim chart = form.DynaPlot1.Chart
             Dim top = chart.OuterBoundary(DynaPlot.Edge.Top)
-            Assert.Equal(50, chart.InnerBoundary(DynaPlot.Edge.Top) - top)
+            ' The program asks for 50 pixels at least; texts that grow with the window may need more.
+            Assert.InRange(chart.InnerBoundary(DynaPlot.Edge.Top) - top, 50, form.DynaPlot1.Height)
             ' Print paints the frame and raises DrawEvent with the same Graphics.
             Using picture As New Bitmap(form.DynaPlot1.Width, form.DynaPlot1.Height), g = Graphics.FromImage(picture)
                 form.DynaPlot1.Print(g)

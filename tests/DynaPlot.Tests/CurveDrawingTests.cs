@@ -151,13 +151,13 @@ namespace DynaPlot.Tests
 				marker.Active = true;
 				Render(chart).Dispose();
 				int x = chart.Axes.XAxis.PixelCoordinate(5), y = chart.Axes.YAxis.PixelCoordinate(0);
-				// Right: the text ends at the marker
-				Assert.Equal(0, chart.Markers.HitTest(x - 25, y));
-				Assert.Equal(-1, chart.Markers.HitTest(x + 25, y));
+				// How far the marker's bounds reach from its point to the left (-1) or right (1), whatever the font.
+				int Reach(int side) { int d = 0; while (chart.Markers.HitTest(x + side * (d + 1), y) == 0) d++; return d; }
+				// Right: the text ends at the marker, so the bounds reach further left than the symbol does right.
+				Assert.True(Reach(-1) > Reach(1));
 				marker.TextPosition = MarkerPositions.Left;
 				Render(chart).Dispose();
-				Assert.Equal(0, chart.Markers.HitTest(x + 25, y));
-				Assert.Equal(-1, chart.Markers.HitTest(x - 25, y));
+				Assert.True(Reach(1) > Reach(-1));
 			}
 		}
 

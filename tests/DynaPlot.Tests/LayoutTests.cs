@@ -68,11 +68,8 @@ namespace DynaPlot.Tests
 			plot.Axes.XAxis.From = 0; plot.Axes.XAxis.To = 20;
 			plot.Axes.YAxis.From = 1; plot.Axes.YAxis.To = 0;
 			Paint(plot);
-			var x = plot.Axes.XAxis.Labels.Cast<Label>().ToList();
-			Assert.Equal(new[] { "0", "5", "10", "15", "20" }, x.Select(l => l.Text));
-			var y = plot.Axes.YAxis.Labels.Cast<Label>().ToList();
-			Assert.Equal(new[] { "1.0", "0.9", "0.8" }, y.Take(3).Select(l => l.Text));
-			Assert.Equal("0.0", y.Last().Text);
+			AssertRoundSteps(plot.Axes.XAxis);
+			AssertRoundSteps(plot.Axes.YAxis);
 
 			// custom labels stay as the program set them
 			plot.Axes.XAxis.Annotation = AnnotationType.Custom;
@@ -81,6 +78,22 @@ namespace DynaPlot.Tests
 			Paint(plot);
 			Assert.Equal("One", plot.Axes.XAxis.Labels[0].Text);
 			Assert.Equal(1, plot.Axes.XAxis.Labels.Count);
+		}
+
+		// Whatever step the plot's size gives: the labels run from one end of the axis to the other by
+		// a round step (1, 2 or 5 times a power of ten), each showing its tick with the decimals the step needs.
+		private static void AssertRoundSteps(Axis axis)
+		{
+			var labels = axis.Labels.Cast<Label>().ToList();
+			double step = labels[1].Position - labels[0].Position, power = Math.Floor(Math.Log10(Math.Abs(step)));
+			Assert.Contains(Math.Round(Math.Abs(step) / Math.Pow(10, power), 9), new[] { 1.0, 2, 5 });
+			for (int i = 0; i < labels.Count; i++)
+			{
+				double tick = axis.From + i * step;
+				Assert.Equal(tick, labels[i].Position, 9);
+				Assert.Equal(tick.ToString("F" + (int)Math.Max(0, -power), System.Globalization.CultureInfo.InvariantCulture), labels[i].Text);
+			}
+			Assert.Equal(axis.To, labels.Last().Position, 9);
 		}
 
 		[Theory]

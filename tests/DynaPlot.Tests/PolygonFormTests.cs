@@ -1,4 +1,5 @@
 using System.Drawing;
+using System.Linq;
 using System.Windows.Forms;
 using Xunit;
 
@@ -41,12 +42,14 @@ namespace DynaPlot.Tests
 				Application.DoEvents();
 				DynaPlot chart = form.DynaPlot1;
 				int fill = chart.DataCurves[0].Curve.PenStyle.Color.ToArgb();
-				// the grid line at x = 10 runs through the middle of the ellipse
-				Assert.Equal(fill, ColourAt(chart, 10, 25));
+				// a grid line through the middle of the ellipse (x 3 to 17), wherever the tick step puts it;
+				// ticks lie at least a tenth of the X range (-11 to 21) apart, so one unit beside it is off the grid
+				double grid = chart.Axes.XAxis.Labels.Cast<Label>().Select(l => l.Position).First(p => p > 5 && p < 15);
+				Assert.Equal(fill, ColourAt(chart, grid, 25));
 				form.DrawBehindGrid.CheckState = CheckState.Checked;
 				Assert.True(chart.DataCurves[0].Curve.DrawBehindGrid);
-				Assert.NotEqual(fill, ColourAt(chart, 10, 25));
-				Assert.Equal(fill, ColourAt(chart, 11, 25));
+				Assert.NotEqual(fill, ColourAt(chart, grid, 25));
+				Assert.Equal(fill, ColourAt(chart, grid + 1, 25));
 			}
 		}
 	}
