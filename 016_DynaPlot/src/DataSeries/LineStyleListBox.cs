@@ -112,10 +112,10 @@ namespace DataSeries {
 			if (Items.Count == 0) return;
 
 			Items.RemoveAt(index);
-			// When the removed item was the last, currentIndex is set to the new count, one past
-			// the end.
-			if (index == Items.Count) currentIndex = index;
-			SelectItem(currentIndex);
+			// When the removed item was the last, the item before it becomes current (none when
+			// the list is empty).
+			if (index == Items.Count) SelectItem(index - 1);
+			else SelectItem(currentIndex);
 			this.Refresh();
 		} // Delete
 
