@@ -32,6 +32,17 @@ namespace DynaPlot.Tests
 		}
 
 		[Fact]
+		public void VerticalDistanceComparesParallelSegmentsAtOneXAndIsLargeWithNoCommonX()
+		{
+			var chart = new DynaPlot();
+			Curve a = chart.DataCurves.Add("a", new double[] { 0, 10 }, new double[] { 0, 10 }, -1, true).Curve;
+			Curve b = chart.DataCurves.Add("b", new double[] { 5, 15 }, new double[] { 0, 10 }, -1, true).Curve;
+			Curve c = chart.DataCurves.Add("c", new double[] { 20, 30 }, new double[] { 0, 10 }, -1, true).Curve;
+			Assert.Equal(5.0, a.VerticalDistanceTo(b), 9);
+			Assert.Equal(1e6, a.VerticalDistanceTo(c));
+		}
+
+		[Fact]
 		public void AnUpperLimitFailsACurveThatCrossesItOrStartsAboveIt()
 		{
 			double[] lx = { 0, 9 }, ly = { 5, 5 };

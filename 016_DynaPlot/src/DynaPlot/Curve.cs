@@ -948,12 +948,20 @@ namespace DynaPlot
 				{
 					if (advanceFirst)
 					{
+						if (index1 >= count1 - 2)
+						{
+							break;
+						}
 						index1++;
 						rangeX1.Start = x1.GetValue(index1);
 						rangeX1.end = x1.GetValue(index1 + 1);
 					}
 					else
 					{
+						if (index2 >= count2 - 2)
+						{
+							break;
+						}
 						index2++;
 						rangeX2.Start = x2.GetValue(index2);
 						rangeX2.end = x2.GetValue(index2 + 1);
@@ -1015,7 +1023,9 @@ namespace DynaPlot
 						}
 						else
 						{
-							distance = rangeY1.Start - rangeY2.Start;
+							first1 = InterpolateLinear(rangeY1.Start, slope1, overlap.Start, rangeX1.Start, logX);
+							first2 = InterpolateLinear(rangeY2.Start, slope2, overlap.Start, rangeX2.Start, logX);
+							distance = first1 - first2;
 						}
 						break;
 					case 1:
