@@ -56,6 +56,10 @@ namespace DynaPlot.Tests
 			{
 				p.Axes.YAxis.Annotation = AnnotationType.DateTime; p.Axes.YAxis.From = -5;
 			}));
+			Assert.Equal(ErrorCode.IllegalTimeScaleValues, ErrorOf(p =>
+			{
+				p.Axes.XAxis.Annotation = AnnotationType.DateTime; p.Axes.XAxis.From = 1; p.Axes.XAxis.To = 1e7;
+			}));
 			Assert.Equal(ErrorCode.NoError, ErrorOf(p => { }));
 			Assert.Equal("Illegal scale values", Exception.ErrorMessage(ErrorCode.IllegalScaleValues));
 			Assert.Equal("Illegal time scale values", new Exception(ErrorCode.IllegalTimeScaleValues).Message);

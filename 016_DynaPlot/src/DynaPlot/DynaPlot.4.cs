@@ -54,11 +54,12 @@ namespace DynaPlot
 			}
 			if (this.XAxis.Annotation == AnnotationType.DateTime)
 			{
-				// Only From is range-checked against DateTime; To is not, so a valid From with an
-				// out-of-range To still passes here. The cast is taken after multiplying days by
-				// ticks per day.
+				// Both From and To are range-checked against DateTime. The cast is taken after
+				// multiplying days by ticks per day.
 				if ((long)(this.XAxis.From * DynaPlot.OneDayTicks) < DateTime.MinValue.Ticks
-					|| (long)(this.XAxis.From * DynaPlot.OneDayTicks) > DateTime.MaxValue.Ticks)
+					|| (long)(this.XAxis.From * DynaPlot.OneDayTicks) > DateTime.MaxValue.Ticks
+					|| (long)(this.XAxis.To * DynaPlot.OneDayTicks) < DateTime.MinValue.Ticks
+					|| (long)(this.XAxis.To * DynaPlot.OneDayTicks) > DateTime.MaxValue.Ticks)
 				{
 					DrawError( screen, this.ClientRectangle, ErrorCode.IllegalTimeScaleValues );
 					return;
@@ -79,7 +80,9 @@ namespace DynaPlot
 				if (this.YAxes[i].Annotation == AnnotationType.DateTime)
 				{
 					if ((long)(this.YAxes[i].From * DynaPlot.OneDayTicks) < DateTime.MinValue.Ticks
-						|| (long)(this.YAxes[i].From * DynaPlot.OneDayTicks) > DateTime.MaxValue.Ticks)
+						|| (long)(this.YAxes[i].From * DynaPlot.OneDayTicks) > DateTime.MaxValue.Ticks
+						|| (long)(this.YAxes[i].To * DynaPlot.OneDayTicks) < DateTime.MinValue.Ticks
+						|| (long)(this.YAxes[i].To * DynaPlot.OneDayTicks) > DateTime.MaxValue.Ticks)
 					{
 						DrawError( screen, this.ClientRectangle, ErrorCode.IllegalTimeScaleValues );
 						return;
