@@ -326,7 +326,7 @@ namespace DynaPlot
 					break;
 
 				case MarkerType.HorizontalLine:
-					DataSeries.DrawingUtils.DrawHorizontalLine(graphics, pen, center, size);
+					DataSeries.DrawingUtils.DrawHorizontalLine(graphics, pen, center, plotArea.Width);
 					break;
 
 				case MarkerType.Circle:
