@@ -101,6 +101,8 @@ namespace DynaPlot
 			if (selectedCurve.IsAFunction)
 			{
 				// Find where in the curve the x-value lies
+				if (nPts == 0)
+					return -1;
 				int start = 0;
 				int end = nPts - 1;
 				int midPoint = (end + start) / 2;
