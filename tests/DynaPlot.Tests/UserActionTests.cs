@@ -143,6 +143,9 @@ namespace DynaPlot.Tests
 				Assert.True(chart.Axes.ZoomOut());
 				Assert.Equal(new double[] { 0, 40, 0, 40 }, Range(chart, chart.Axes.Y1Axis));
 				Assert.False(chart.Axes.CanZoomOut());
+				// dragged up and to the left: the same frame, not mirrored axes
+				Drag(chart, 20, 20, 10, 30, Keys.Control);
+				Near(new double[] { 10, 20, 20, 30 }, new[] { chart.Axes.XAxis.From, chart.Axes.XAxis.To, chart.Axes.YAxis.From, chart.Axes.YAxis.To });
 			}
 		}
 

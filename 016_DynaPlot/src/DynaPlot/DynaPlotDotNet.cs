@@ -60,6 +60,8 @@ namespace DynaPlot
             if (isDragging && frameDrawn)
             {
                 DrawSelectionFrame();
+                // A drag up or to the left zooms to the same frame as one down and to the right.
+                SelectionRect = OrderedSelection();
 
                 // Drags of 10 px or less in both directions count as a click and leave the scale
                 // unchanged.
@@ -97,6 +99,16 @@ namespace DynaPlot
         }
 
         /// <summary>
+        /// The selection rectangle with its width and height made positive, whichever way it was
+        /// dragged
+        /// </summary>
+        private Rectangle OrderedSelection()
+        {
+            return Rectangle.FromLTRB(Math.Min(SelectionRect.Left, SelectionRect.Right), Math.Min(SelectionRect.Top, SelectionRect.Bottom),
+                Math.Max(SelectionRect.Left, SelectionRect.Right), Math.Max(SelectionRect.Top, SelectionRect.Bottom));
+        }
+
+        /// <summary>
         /// If a drag selection or the cursor mode is active, the selection frame is drawn reversibly
         /// (drawing it twice clears it again)
         /// </summary>
@@ -104,7 +116,7 @@ namespace DynaPlot
         {
             if (isDragging || cursorModeActive)
             {
-                Rectangle ovlRec = Rectangle.Intersect(SelectionRect, plotArea);
+                Rectangle ovlRec = Rectangle.Intersect(OrderedSelection(), plotArea);
                 ovlRec = RectangleToScreen(ovlRec);
 
                 ControlPaint.DrawReversibleFrame(ovlRec, Color.Transparent, FrameStyle.Dashed);
