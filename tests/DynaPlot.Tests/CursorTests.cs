@@ -146,6 +146,23 @@ namespace DynaPlot.Tests
 			}
 		}
 
+		[Fact]
+		public void CursorsOnCurvesWithoutPointsFloatAndCanBeMoved()
+		{
+			using (var form = new Form())
+			{
+				var chart = new DynaPlot { Dock = DockStyle.Fill };
+				form.Controls.Add(chart);
+				chart.DataCurves.AddParametric("empty", 0, 1, new double[0], -1);
+				form.Show();
+				chart.Cursors.Enable.State = true;
+				Assert.Equal(-1, chart.Cursors.LockCurve);
+				chart.Action.CallActionFunction(ActionType.ToggleCursors);
+				chart.Cursors.Move(4, 5);
+				Assert.Equal(4.0, chart.Cursors.PositionX);
+			}
+		}
+
 		class ToleranceComparer : IEqualityComparer<double>
 		{
 			public bool Equals(double a, double b) { return Math.Abs(a - b) < 1e-9; }

@@ -358,6 +358,8 @@ namespace DynaPlot
               }
               nCurve++;
             }
+            if (nCurve == Curves.Count)
+              nCurve = -1;
           }
         }
         else
@@ -368,14 +370,14 @@ namespace DynaPlot
           Cursors.activeIndex = 1;
 
           nCurve = Cursors.cursorStates[0].m_nLockedToCurve;
-          if ((Curves.Count != 0) && (nCurve >= 0))
+          if ((Curves.Count != 0) && (nCurve >= 0) && (nCurve < Curves.Count))
             nIndex = FindClosestPointIndex(Curves[nCurve].Curve, x, y);
 
           if (!cursorSet.Floating.IsOn() && (Curves.Count != 0))
           {
             // The second cursor must not share the first one's data point, so it shifts one index
             // lower, or to index 1 at the start.
-            if (Cursors.cursorStates[0].m_nLockIndex == nIndex)
+            if (nIndex >= 0 && Cursors.cursorStates[0].m_nLockIndex == nIndex)
             {
               if (nIndex > 0)
                 nIndex--;
