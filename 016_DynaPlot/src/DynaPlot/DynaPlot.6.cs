@@ -590,7 +590,7 @@ namespace DynaPlot
 		{
 			// Takes the newest entry for the active axis and applies it. Index 1 -
 			// ActiveAxis.Index assumes exactly two axis histories, 0 and 1.
-			if (IsAxisListEmpty())
+			if (HasScaleHistory())
 			{
 				ArrayList al = AxisSeries[this.ActiveAxis.Index];
 				ItemState ia = (ItemState)al[0];

@@ -285,7 +285,7 @@ public class Axes
 	
 	public bool CanZoomOut()
 	{
-		return plot.IsAxisListEmpty();
+		return plot.HasScaleHistory();
 	}
 	
 	

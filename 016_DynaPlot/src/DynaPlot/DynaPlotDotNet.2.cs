@@ -52,9 +52,9 @@ namespace DynaPlot
 		}
 		
 		
-		private bool TrySwitchActiveAxis(bool bForward)
+		private bool TrySwitchActiveAxis(bool checkOnly)
 		{
-			if(bForward)
+			if(checkOnly)
 			{
 				if (cursorModeActive)
 					return false;

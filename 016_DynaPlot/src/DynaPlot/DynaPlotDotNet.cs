@@ -14,7 +14,7 @@ namespace DynaPlot
         /// Helper method to tell, if the currently selected Axes contains any Items
         /// </summary>
         /// <returns></returns>
-        internal bool IsAxisListEmpty()
+        internal bool HasScaleHistory()
         {
             // Yields true when the active axis holds at least one item.
             return AxisSeries[ActiveAxis.Index].Count != 0;
