@@ -11,7 +11,7 @@ namespace DynaPlot
 		private System.Threading.TimerCallback flashing_callback = new System.Threading.TimerCallback(OnFlashTimer);
 		private DynaPlot.BoolChangedHandler cCheckForFlashingCurves = null;
 		private DynaPlot.CurveHandler cDataHasChanged = null;
-		private IPlotView cScaleTypeChanged = null;
+		private IPlotView plotView = null;
 		private ToggleSwitch visible = null;
 
 		// Fields
@@ -99,7 +99,7 @@ namespace DynaPlot
 
 		internal void SetPlotTransform(IPlotView plotView)
 		{
-			cScaleTypeChanged = plotView;
+			this.plotView = plotView;
 		}
 
 		/// <summary>
@@ -219,9 +219,7 @@ namespace DynaPlot
 			{
 				if (this.cCheckForFlashingCurves != null)
 				{
-					bool enable = this.curveFlashTimer.Enable;
-					bool flag2 = value;
-					if (enable != flag2)
+					if (this.curveFlashTimer.Enable != value)
 					{
 						if (!value)
 						{
@@ -482,16 +480,16 @@ namespace DynaPlot
 			{
 				return false;
 			}
-			int num = this.yValues.GetCount();
-			if (num < 4)
+			int count = this.yValues.GetCount();
+			if (count < 4)
 			{
 				return false;
 			}
-			if (this.xValues.GetValue(0) != this.xValues.GetValue(num - 1))
+			if (this.xValues.GetValue(0) != this.xValues.GetValue(count - 1))
 			{
 				return false;
 			}
-			return (this.yValues.GetValue(0) == this.yValues.GetValue(num - 1));
+			return (this.yValues.GetValue(0) == this.yValues.GetValue(count - 1));
 		}
 
 		/// <summary>
@@ -845,9 +843,7 @@ namespace DynaPlot
 				x1 = Math.Log10(x1);
 				x2 = Math.Log10(x2);
 			}
-			double num2 = y2 - y1;
-			double num = x2 - x1;
-			return (num2 / num);
+			return (y2 - y1) / (x2 - x1);
 		}
 
 		/// <summary>
@@ -861,10 +857,7 @@ namespace DynaPlot
 				x = Math.Log10(x);
 				x0 = Math.Log10(x0);
 			}
-			double num2 = y0;
-			double num3 = slope;
-			double num = x - x0;
-			return (num2 + (num3 * num));
+			return y0 + slope * (x - x0);
 		}
 
 		/// <summary>
@@ -902,13 +895,7 @@ namespace DynaPlot
 
 		public double VerticalDistanceTo(Curve other)
 		{
-			bool flag2;
-			bool logX;
-			LinearSeries otherX = other.xValues;
-			LinearSeries otherY = other.yValues;
-			logX = this.IsLogX();
-			flag2 = this.IsLogY();
-			return MeasureDistance(this.xValues, this.yValues, otherX, otherY, logX, flag2);
+			return MeasureDistance(this.xValues, this.yValues, other.xValues, other.yValues, this.IsLogX(), this.IsLogY());
 		}
 
 		/// <summary>
@@ -1115,28 +1102,28 @@ namespace DynaPlot
 				double dy = refY - ((Vector2D) points[index]).Y;
 				d[index] = dx * dx + dy * dy;
 			}
-			bool flag;
+			bool swapped;
 			do
 			{
-				flag = false;
+				swapped = false;
 				for (int i = 0; i < (points.Count - 1); i++)
 				{
 					for (int j = i + 1; j < points.Count; j++)
 					{
 						if (d[j] < d[i])
 						{
-							double l5 = d[j];
+							double swapDistance = d[j];
 							Vector2D swap = (Vector2D) points[j];
 							d[j] = d[i];
-							d[i] = l5;
+							d[i] = swapDistance;
 							points[j] = points[i];
 							points[i] = swap;
-							flag = true;
+							swapped = true;
 						}
 					}
 				}
 			}
-			while (flag);
+			while (swapped);
 		}
 		public LegendMode DisplayInLegend
 		{
@@ -1213,9 +1200,9 @@ namespace DynaPlot
 		private bool IsLogX()
 		{
 			int scaleType = 0;
-			if (this.cScaleTypeChanged != null)
+			if (this.plotView != null)
 			{
-				scaleType = this.cScaleTypeChanged.GetScaleType();
+				scaleType = this.plotView.GetScaleType();
 			}
 			return ((scaleType & 1) != 0);
 		}
@@ -1223,9 +1210,9 @@ namespace DynaPlot
 		private bool IsLogY()
 		{
 			int scaleType = 0;
-			if (this.cScaleTypeChanged != null)
+			if (this.plotView != null)
 			{
-				scaleType = this.cScaleTypeChanged.GetScaleType();
+				scaleType = this.plotView.GetScaleType();
 			}
 			if (this.yAxis != 0)
 			{
@@ -1241,24 +1228,24 @@ namespace DynaPlot
 		public int HitTest(int x, int y, out int index)
 		{
 			index = -1;
-			double num = 1E+10;
-			if (this.cScaleTypeChanged != null)
+			double minSquaredDistance = 1E+10;
+			if (this.plotView != null)
 			{
 				ScaleType scaleX = this.IsLogX() ? ScaleType.Log : ScaleType.Lin;
 				ScaleType scaleY = this.IsLogY() ? ScaleType.Log : ScaleType.Lin;
 				for (int i = 0; i < this.xValues.GetCount(); i++)
 				{
-					double dx = x - this.cScaleTypeChanged.LogCoordinateX(this.GetScaledX(i, scaleX));
-					double dy = y - this.cScaleTypeChanged.LogCoordinateY(this.GetScaledY(i, scaleY), this.yAxis);
-					double num10 = dx * dx + dy * dy;
-					if (num10 < num)
+					double dx = x - this.plotView.LogCoordinateX(this.GetScaledX(i, scaleX));
+					double dy = y - this.plotView.LogCoordinateY(this.GetScaledY(i, scaleY), this.yAxis);
+					double squaredDistance = dx * dx + dy * dy;
+					if (squaredDistance < minSquaredDistance)
 					{
-						num = num10;
+						minSquaredDistance = squaredDistance;
 						index = i;
 					}
 				}
 			}
-			return (((int) Math.Sqrt(num)));
+			return (int)Math.Sqrt(minSquaredDistance);
 		}
 
 		public void ShiftVertically(double shift)
@@ -1272,22 +1259,19 @@ namespace DynaPlot
 		/// </summary>
 		internal void ApplyVerticalShift(double shift, bool notify)
 		{
-			double num2;
 			int count = this.yValues.GetCount();
 			if (this.IsLogY())
 			{
-				for (int num3 = 0; num3 < count; num3++)
+				for (int i = 0; i < count; i++)
 				{
-					num2 = this.yValues.GetValue(num3) * shift;
-					this.yValues.SetValue(num3, num2);
+					this.yValues.SetValue(i, this.yValues.GetValue(i) * shift);
 				}
 			}
 			else
 			{
-				for (int num = 0; num < count; num++)
+				for (int i = 0; i < count; i++)
 				{
-					num2 = this.yValues.GetValue(num) + shift;
-					this.yValues.SetValue(num, num2);
+					this.yValues.SetValue(i, this.yValues.GetValue(i) + shift);
 				}
 			}
 			// Data listeners are notified only for curves used as tolerance limits. Redraw is
