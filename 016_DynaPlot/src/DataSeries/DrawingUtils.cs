@@ -103,8 +103,7 @@ namespace DataSeries
 		
 		internal static void NormalizeNumericString(string value)
 		{
-			bool flag = value.IndexOf('.')>0;
-			if (flag && value.IndexOf('e')<0)
+			if (value.IndexOf('.')>0 && value.IndexOf('e')<0)
 			{
 				while (value.Length>1 && value.Substring(value.Length-1, 1)==".")
 				{
@@ -125,14 +124,12 @@ namespace DataSeries
 		private static int GetExponentGroup(double value)
 		{
 			double exponent = 0.0;
-			bool flag = value!=0.0;
-			if (flag)
+			if (value!=0.0)
 			{
 				exponent = Math.Log10(Math.Abs(value));
 			}
-			bool flag2 = exponent>=0.0;
 			int group;
-			if (flag2)
+			if (exponent>=0.0)
 			{
 				group = (int)Math.Floor(Math.Abs(exponent/3.0));
 			}
@@ -140,15 +137,13 @@ namespace DataSeries
 			{
 				group = -(int)Math.Ceiling(Math.Abs(exponent/3.0));
 			}
-			bool flag3 = group>6;
-			if (flag3)
+			if (group>6)
 			{
 				group = 6;
 			}
 			else
 			{
-				bool flag4 = group<-6;
-				if (flag4)
+				if (group<-6)
 				{
 					group = -6;
 				}
@@ -159,8 +154,7 @@ namespace DataSeries
 		
 		internal static void DrawSegment(Graphics graphics, Pen pen, Point start, Point end)
 		{
-			bool flag = !pen.Color.Equals(Color.Transparent);
-			if (flag)
+			if (!pen.Color.Equals(Color.Transparent))
 			{
 				graphics.DrawLine(pen, start, end);
 			}
@@ -169,8 +163,7 @@ namespace DataSeries
 		
 		internal static void DrawSegment(Graphics graphics, Pen pen, int x1, int y1, int x2, int y2)
 		{
-			bool flag = !pen.Color.Equals(Color.Transparent);
-			if (flag)
+			if (!pen.Color.Equals(Color.Transparent))
 			{
 				graphics.DrawLine(pen, x1, y1, x2, y2);
 			}
@@ -208,8 +201,7 @@ namespace DataSeries
 		internal static void FillCircle(Graphics graphics, Pen pen, Point center, int radius)
 		{
 			Rectangle rect = new Rectangle(center.X-radius, center.Y-radius, 2*radius, 2*radius);
-			bool flag = !pen.Color.Equals(Color.Transparent);
-			if (flag)
+			if (!pen.Color.Equals(Color.Transparent))
 			{
 				graphics.FillEllipse(new SolidBrush(pen.Color), rect);
 			}
@@ -219,8 +211,7 @@ namespace DataSeries
 		internal static void DrawCircle(Graphics graphics, Pen pen, Point center, int radius)
 		{
 			Rectangle rect = new Rectangle(center.X-radius, center.Y-radius, 2*radius, 2*radius);
-			bool flag = !pen.Color.Equals(Color.Transparent);
-			if (flag)
+			if (!pen.Color.Equals(Color.Transparent))
 			{
 				graphics.DrawEllipse(pen, rect);
 			}
@@ -230,8 +221,7 @@ namespace DataSeries
 		internal static void DrawSquare(Graphics graphics, Pen pen, Point center, int radius)
 		{
 			Rectangle rectangle = new Rectangle(center.X-radius, center.Y-radius, 2*radius, 2*radius);
-			bool flag = !pen.Color.Equals(Color.Transparent);
-			if (flag)
+			if (!pen.Color.Equals(Color.Transparent))
 			{
 				DrawingUtils.DrawRectangle(graphics, pen, rectangle);
 			}
@@ -247,8 +237,7 @@ namespace DataSeries
 		
 		internal static void FillRectangle(Graphics graphics, SolidBrush brush, int x, int y, int width, int height)
 		{
-			bool flag = !brush.Color.Equals(Color.Transparent);
-			if (flag)
+			if (!brush.Color.Equals(Color.Transparent))
 			{
 				graphics.FillRectangle(brush, x, y, width, height);
 			}
@@ -257,8 +246,7 @@ namespace DataSeries
 		
 		internal static void FillRectangle(Graphics graphics, SolidBrush brush, Rectangle rectangle)
 		{
-			bool flag = !brush.Color.Equals(Color.Transparent);
-			if (flag)
+			if (!brush.Color.Equals(Color.Transparent))
 			{
 				graphics.FillRectangle(brush, rectangle);
 			}
@@ -267,8 +255,7 @@ namespace DataSeries
 		
 		internal static void DrawRectangle(Graphics graphics, Pen pen, int x, int y, int width, int height)
 		{
-			bool flag = !pen.Color.Equals(Color.Transparent);
-			if (flag)
+			if (!pen.Color.Equals(Color.Transparent))
 			{
 				graphics.DrawRectangle(pen, x, y, width, height);
 			}
@@ -277,11 +264,9 @@ namespace DataSeries
 		
 		internal static void DrawPolyline(Graphics graphics, Pen pen, Point[] points, int start, int count)
 		{
-			bool flag = pen!=null && !pen.Color.Equals(Color.Transparent) && count>=2;
-			if (flag)
+			if (pen!=null && !pen.Color.Equals(Color.Transparent) && count>=2)
 			{
-				bool flag2 = start==0 && count==points.Length;
-				if (flag2)
+				if (start==0 && count==points.Length)
 				{
 					graphics.DrawLines(pen, points);
 				}
@@ -300,11 +285,9 @@ namespace DataSeries
 		
 		internal static void FillPolygon(Graphics graphics, Pen pen, Point[] points, int start, int count)
 		{
-			bool flag = pen!=null && !pen.Color.Equals(Color.Transparent) && count>=2;
-			if (flag)
+			if (pen!=null && !pen.Color.Equals(Color.Transparent) && count>=2)
 			{
-				bool flag2 = start==0 && count==points.Length;
-				if (flag2)
+				if (start==0 && count==points.Length)
 				{
 					graphics.FillPolygon(new SolidBrush(pen.Color), points);
 				}
