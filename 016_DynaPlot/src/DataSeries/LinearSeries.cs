@@ -37,20 +37,20 @@ length, StoreAction action)
         {
             if (data != null)
             {
-                int num = 0;
+                int wrapped = 0;
                 int copyLength = length;
                 if (length < 0)
                     copyLength = data.Length;
                 else if (data.Length < length)
                     copyLength = data.Length;
-                // num2 is the first index to write to. num receives how many trailing elements
-                // wrap to the front.
-                int num2 = PrepareRange(start, ref copyLength, action, ref num);
+                // writeStart is the first index to write to. wrapped receives how many trailing
+                // elements wrap to the front.
+                int writeStart = PrepareRange(start, ref copyLength, action, ref wrapped);
                 for (int i = 0; i < copyLength; i++)
-                    values[num2 + i] = data[i];
+                    values[writeStart + i] = data[i];
                 // The wrapped elements follow the first copyLength elements of data. For count 5,
                 // start 3 and length 4, data[0..1] go to 3..4 and data[2..3] go to 0..1.
-                for (int j = 0; j < num; j++)
+                for (int j = 0; j < wrapped; j++)
                     values[j] = data[copyLength + j];
             }
         }
@@ -106,8 +106,7 @@ length, StoreAction action)
             if ((this.GetCount() <= (length + start)) &&
                 (action == StoreAction.PATCH))
             {
-                int num4 = length;
-                overflow = num4 - (this.GetCount() - start);
+                overflow = length - (this.GetCount() - start);
                 length -= overflow;
             }
             // Writes need real storage, so computed values are turned into an array first.
@@ -121,12 +120,12 @@ length, StoreAction action)
             }
             // PUSH scrolls the data left by length and appends at the end. For count 5 and length
             // 2, values 2..4 move to 0..2 and the write starts at 3.
-            int num5 = this.GetCount() - length;
-            for (int i = 0; i < num5; i++)
+            int kept = this.GetCount() - length;
+            for (int i = 0; i < kept; i++)
             {
                 this.values[i] = this.values[length + i];
             }
-            return num5;
+            return kept;
         }
 
         /// <summary>
