@@ -62,7 +62,7 @@ namespace DynaPlot
       public void Clear() 
       {
          // Resets the cycle and cancels a pending replace.
-         while (((System.Collections.IList) List).Count > 0)
+         while (List.Count > 0)
          {
             List.RemoveAt(0);
          }
@@ -73,23 +73,23 @@ namespace DynaPlot
       //---------------
       // constructor
       //---------------
-      internal PenStyles(DynaPlot.BoolChangedHandler pr3)
+      internal PenStyles(DynaPlot.BoolChangedHandler changeHandler)
       {
-         reference_to_plot_for_invocation=pr3;
+         reference_to_plot_for_invocation=changeHandler;
       }
       
       /// add a style to the list
-      public PenStyle Add(Color color, LineStyle es2, int b2)
+      public PenStyle Add(Color color, LineStyle style, int width)
       {                                      
          if (replace_on_add==true)
          {
             List.Clear();
             replace_on_add=false;
          }       
-         PenStyle bs =new PenStyle(color, es2, b2, reference_to_plot_for_invocation);
-         List.Add((object)bs);                   
+         PenStyle penStyle =new PenStyle(color, style, width, reference_to_plot_for_invocation);
+         List.Add(penStyle);                   
          
-         return bs;
+         return penStyle;
       }
       
       /// <summary>
@@ -103,7 +103,7 @@ namespace DynaPlot
             replace_on_add=false;
          }             
          style.SetChangeHandler(reference_to_plot_for_invocation);
-         List.Add((object)style);       
+         List.Add(style);       
       }
 
       // set internally so the next Add clears the list first
@@ -122,18 +122,18 @@ namespace DynaPlot
       {
          // An empty list gets a white dotted width-1 style, so GetNext never fails and the list is
          // never empty afterwards.
-         if (((System.Collections.IList) List).Count==0)  // empty
+         if (List.Count==0)  // empty
          {
-            PenStyle b2 = new PenStyle(Color.FromArgb(255,255,255),LineStyle.Dot,1,reference_to_plot_for_invocation);
-            List.Add((object)b2);
+            PenStyle fallback = new PenStyle(Color.FromArgb(255,255,255),LineStyle.Dot,1,reference_to_plot_for_invocation);
+            List.Add(fallback);
          }          
          
          // Wraps around. An index past the end after removals restarts at 0.
-         if (next_index>=((System.Collections.IList) List).Count) 
+         if (next_index>=List.Count) 
          {
             next_index=0;
          }
-         return (PenStyle) (((System.Collections.IList) List)[next_index++]);//index is incremented in expression
+         return (PenStyle) (List[next_index++]);//index is incremented in expression
       }
       
       // restart the cycle at the first style
@@ -154,7 +154,7 @@ namespace DynaPlot
          int serialization_version_number = 1;  // always write the latest version
          writer.Write(serialization_version_number);
          // Count is written before the entries so ReadBinary knows how many to read.
-         writer.Write(((System.Collections.IList) List).Count);
+         writer.Write(List.Count);
          foreach(PenStyle ps1 in List)
          {
             ps1.WriteBinary(writer);
