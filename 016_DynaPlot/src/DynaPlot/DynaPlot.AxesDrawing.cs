@@ -37,19 +37,19 @@ namespace DynaPlot
 				BuildAxisLabels(YAxes[i], labelSets[i], i, inner.Height, DrawingUtils.maxint(30, inner.Height / 10));
 
 			// sizes of the texts around the plot
-			Size caption = PrepareText(g, CaptionText, CaptionText.Text);
-			Size xText = PrepareText(g, Title, Title.Text);
-			Size xUnit = PrepareText(g, FooterText, FooterText.Text);
+			Size caption = PrepareText(g, TitleText, TitleText.Text);
+			Size xText = PrepareText(g, XTitleText, XTitleText.Text);
+			Size xUnit = PrepareText(g, XUnitText, XUnitText.Text);
 			Size[] yText = new Size[2];
 			Size[] yUnit = new Size[2];
 			Size[] yNumbers = new Size[2];
 			for (i = 0; i < 2; i++)
 			{
-				yText[i] = yShown[i] ? PrepareText(g, ScaleTexts[i], ScaleTexts[i].Text) : Size.Empty;
-				yUnit[i] = yShown[i] ? PrepareText(g, CenterTexts[i], CenterTexts[i].Text) : Size.Empty;
-				yNumbers[i] = yShown[i] ? MeasureLabels(g, AxisTitles[i], labelSets[i]) : Size.Empty;
+				yText[i] = yShown[i] ? PrepareText(g, YTitleTexts[i], YTitleTexts[i].Text) : Size.Empty;
+				yUnit[i] = yShown[i] ? PrepareText(g, YUnitTexts[i], YUnitTexts[i].Text) : Size.Empty;
+				yNumbers[i] = yShown[i] ? MeasureLabels(g, YNumbersTexts[i], labelSets[i]) : Size.Empty;
 			}
-			Size xNumbers = XAxis.Visible ? MeasureLabels(g, HeaderText, axisLabels) : Size.Empty;
+			Size xNumbers = XAxis.Visible ? MeasureLabels(g, XNumbersText, axisLabels) : Size.Empty;
 
 			// margins between the inner chart rectangle and the plot cell
 			int[] margin = new int[4];
@@ -109,7 +109,7 @@ namespace DynaPlot
 			if (yText[0].Width > 0)
 				DrawLeftLabels(g, inner.Left + gap, 0);
 			if (yText[1].Width > 0)
-				DrawLeftLabels(g, inner.Right - legendRect.Width - gap - ScaleTexts[1].Location.X, 1);
+				DrawLeftLabels(g, inner.Right - legendRect.Width - gap - YTitleTexts[1].Location.X, 1);
 			if (yUnit[0].Height > 0)
 				DrawBottomLabels(g, inner.Top + gap / 2, inner.Left + gap, 0);
 			if (yUnit[1].Height > 0)
@@ -256,7 +256,7 @@ namespace DynaPlot
 
 			if (XAxis.Visible)
 			{
-				Pen pen = new Pen(HeaderText.TextColor);
+				Pen pen = new Pen(XNumbersText.TextColor);
 				for (i = 0; i < axisLabels.Count; i++)
 				{
 					int x = XToPixel(axisLabels[i].Position);
@@ -271,7 +271,7 @@ namespace DynaPlot
 			{
 				if (!yShown[axis])
 					continue;
-				Pen pen = new Pen(AxisTitles[axis].TextColor);
+				Pen pen = new Pen(YNumbersTexts[axis].TextColor);
 				for (i = 0; i < labelSets[axis].Count; i++)
 				{
 					int y = YToPixel(labelSets[axis][i].Position, axis);
@@ -332,7 +332,7 @@ namespace DynaPlot
 			char[] separators = new char[] { '\n', '\r', '\0' };
 			int i, j;
 
-			if (XAxis.Visible && HeaderText.Visible && axisLabels.Count > 0)
+			if (XAxis.Visible && XNumbersText.Visible && axisLabels.Count > 0)
 			{
 				PlaceXLabels(g, new PixelRange(edgeInsets.Left, edgeInsets.Right), placed);
 				int top = Layout.GetBottom() + tick + gap / 2;
@@ -344,9 +344,9 @@ namespace DynaPlot
 					int y = top;
 					for (j = 0; j < lines.Count; j++)
 					{
-						SizeF s = g.MeasureString((string)lines[j], HeaderText.Font);
+						SizeF s = g.MeasureString((string)lines[j], XNumbersText.Font);
 						int lx = XAxis.LabelsCenterAligned ? x - (int)s.Width / 2 : x;
-						HeaderText.Draw(lx, y + (int)s.Height / 2, (string)lines[j], g);
+						XNumbersText.Draw(lx, y + (int)s.Height / 2, (string)lines[j], g);
 						y += (int)s.Height;
 					}
 				}
@@ -354,7 +354,7 @@ namespace DynaPlot
 
 			for (int axis = 0; axis < 2; axis++)
 			{
-				if (!yShown[axis] || !AxisTitles[axis].Visible || labelSets[axis].Count == 0)
+				if (!yShown[axis] || !YNumbersTexts[axis].Visible || labelSets[axis].Count == 0)
 					continue;
 				PlaceAxisLabels(axis, g, new PixelRange(edgeInsets.Bottom, edgeInsets.Top), placed);
 				foreach (int index in placed)
@@ -362,13 +362,13 @@ namespace DynaPlot
 					Label label = labelSets[axis][index];
 					DrawingUtils.SplitIntoList(label.Text ?? "", lines, separators);
 					int y = YToPixel(label.Position, axis);
-					SizeF all = DrawingUtils.MeasureMultilineText(g, label.Text ?? "", AxisTitles[axis].Font);
+					SizeF all = DrawingUtils.MeasureMultilineText(g, label.Text ?? "", YNumbersTexts[axis].Font);
 					y -= (int)all.Height / 2;
 					for (j = 0; j < lines.Count; j++)
 					{
-						SizeF s = g.MeasureString((string)lines[j], AxisTitles[axis].Font);
+						SizeF s = g.MeasureString((string)lines[j], YNumbersTexts[axis].Font);
 						int x = (axis == 0) ? Layout.GetLeft() - tick - gap / 2 - (int)s.Width : Layout.GetRight() + tick + gap / 2;
-						AxisTitles[axis].Draw(x, y + (int)s.Height / 2, (string)lines[j], g);
+						YNumbersTexts[axis].Draw(x, y + (int)s.Height / 2, (string)lines[j], g);
 						y += (int)s.Height;
 					}
 				}
@@ -405,19 +405,19 @@ namespace DynaPlot
 			for (i = 0; i < dataBitmaps.Count; i++)
 				if (dataBitmaps[i].DisplayInLegend != LegendMode.NoDisplay)
 					legend2.AddHitItem(new LegendEntry(dataBitmaps[i], legend2.Count));
-			if (legend2.Count == 0 || LeftLabel.Font == null)
+			if (legend2.Count == 0 || LegendEntryText.Font == null)
 				return Rectangle.Empty;
 
 			int count = DrawingUtils.minint(legend2.Count, 256);
 			points = new Point[count];
 			order = new byte[count];
-			SizeF sample = DrawingUtils.MeasureMultilineText(g, "WW", LeftLabel.Font);
+			SizeF sample = DrawingUtils.MeasureMultilineText(g, "WW", LegendEntryText.Font);
 			int width = 0;
 			int y = gap;
 			for (i = 0; i < count; i++)
 			{
 				order[i] = (byte)legend2[i].GetOrder();
-				SizeF s = DrawingUtils.MeasureMultilineText(g, legend2[i].GetName() ?? "", LeftLabel.Font);
+				SizeF s = DrawingUtils.MeasureMultilineText(g, legend2[i].GetName() ?? "", LegendEntryText.Font);
 				width = DrawingUtils.maxint(width, (int)(s.Width + 2 * sample.Width));
 				points[i] = new Point(0, y);
 				y += (int)sample.Height + 2;
@@ -431,7 +431,7 @@ namespace DynaPlot
 				return;
 			Graphics g = Graphics.FromImage(plotBitmap);
 			Rectangle r = legend2[index].Bounds;
-			g.DrawRectangle(new Pen(LeftLabel.TextColor), r.Left - 1, r.Top - 1, r.Width + 1, r.Height + 1);
+			g.DrawRectangle(new Pen(LegendEntryText.TextColor), r.Left - 1, r.Top - 1, r.Width + 1, r.Height + 1);
 			g.Dispose();
 		}
 

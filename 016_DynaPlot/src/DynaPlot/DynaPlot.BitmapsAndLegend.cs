@@ -225,7 +225,7 @@ namespace DynaPlot
   {
    Graphics g=gr;
    string s = TextShifter.ShiftCharacters("ꯅ",645770093);
-   TextDescriptor t = this.LeftLabel;
+   TextDescriptor t = this.LegendEntryText;
 
    SizeF size = DrawingUtils.MeasureMultilineText(g,s,t.Font);
    int spacingy=(int)size.Height;
@@ -236,7 +236,7 @@ namespace DynaPlot
     Point pos = points[i];
     s = legend2[index[i]].GetName();
 
-    size = DrawingUtils.MeasureMultilineText(gr,s,this.LeftLabel.Font);
+    size = DrawingUtils.MeasureMultilineText(gr,s,this.LegendEntryText.Font);
 
     // The sample area is twice the width of the measured string, with the caption placed after it.
     Rectangle rc = new Rectangle(pos.X,pos.Y,(int)(size.Width+2*spacingx-2f),spacingy+1);
@@ -252,7 +252,7 @@ namespace DynaPlot
       Bitmap bm = legend2[index[i]].dataBitmap.LoadBitmap();
       if (bm!=null)
        gr.DrawImage(bm,rc.Left,rc.Top,2*spacingx,rc.Height);
-      this.LeftLabel.Draw(rc.Left+2*spacingx+1,rc.Top,s,gr);
+      this.LegendEntryText.Draw(rc.Left+2*spacingx+1,rc.Top,s,gr);
       break;
 
      case LegendItemType.ToleranceCurve:
@@ -330,7 +330,7 @@ namespace DynaPlot
      break;
    }
 
-   this.LeftLabel.Draw(legendOffsetX,legendRectangle.Top,curve.Name,gr);
+   this.LegendEntryText.Draw(legendOffsetX,legendRectangle.Top,curve.Name,gr);
   }
  }
 }

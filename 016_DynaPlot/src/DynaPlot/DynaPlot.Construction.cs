@@ -45,7 +45,7 @@ namespace DynaPlot
 			legend = new Legend(legend2, legendSwitch);
 
 			InitializeTexts();
-			markers = new Markers(RightLabel, Context);
+			markers = new Markers(MarkerText, Context);
 			Curves = new DataCurves(actionController, Context, UpdateCurve, SetSwitchState);
 			toleranceCurves = new ToleranceCurves(actionController, Context, UpdateCurve, SetSwitchState);
 			dataBitmaps = new DataBitmaps(Context, SetSwitchState);

@@ -137,7 +137,7 @@ namespace DynaPlot
 			{
 				LockState state = cursorSet.cursorStates[line];
 				int axis = GetCursorAxis(line);
-				text = "X: " + FormatXLabel(state.m_OldX) + " " + FooterText.Text + "  Y: " + FormatYLabel(state.m_OldY, axis, false) + " " + CenterTexts[axis].Text;
+				text = "X: " + FormatXLabel(state.m_OldX) + " " + XUnitText.Text + "  Y: " + FormatYLabel(state.m_OldY, axis, false) + " " + YUnitTexts[axis].Text;
 				OnNeedCursorText(line, state.m_nLockedToCurve, state.m_nLockIndex, state.m_OldX, state.m_OldY,
 					(line == cursorSet.activeIndex) ? LockPen.Color : CursorPen.Color, ref text);
 			}

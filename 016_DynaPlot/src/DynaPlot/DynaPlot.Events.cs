@@ -619,30 +619,30 @@ namespace DynaPlot
     /*************************************************************************/
     private void InitializeTexts()
     {
-      this.Title = new TextDescriptor( this.Context );
-      this.Title.Text = TextShifter.ShiftCharacters( "", 1346417629 );
-      this.Title.SizingFactor = 60;
-      this.Title.MinFontSize = 10;
-      this.Title.MaxFontSize = 25;
-      this.Title.Anchor =  TextDescriptor.TextAnchor.CENTRAL;
-      this.HeaderText = new TextDescriptor( this.Context );
-      this.HeaderText.TextFrozen = true;
-      this.HeaderText.Anchor =  TextDescriptor.TextAnchor.Right;
-      this.CaptionText = new TextDescriptor( this.Context );
-      this.CaptionText.Text = TextShifter.ShiftCharacters( "", 1093503854 );
-      this.CaptionText.SizingFactor = 80;
-      this.CaptionText.MinFontSize = 10;
-      this.CaptionText.MaxFontSize = 30;
-      this.CaptionText.Anchor =  TextDescriptor.TextAnchor.CENTRAL;
-      this.FooterText = new TextDescriptor( this.Context );
-      this.FooterText.Text = "";
-      this.FooterText.Anchor =  TextDescriptor.TextAnchor.CENTRAL;
-      this.LeftLabel = new TextDescriptor( this.Context );
-      this.LeftLabel.TextFrozen = true;
-      this.LeftLabel.Anchor =  TextDescriptor.TextAnchor.Right;
-      this.RightLabel = new TextDescriptor( this.Context );
-      this.RightLabel.TextFrozen = true;
-      this.RightLabel.Anchor =  TextDescriptor.TextAnchor.CENTRAL;
+      this.XTitleText = new TextDescriptor( this.Context );
+      this.XTitleText.Text = TextShifter.ShiftCharacters( "", 1346417629 );
+      this.XTitleText.SizingFactor = 60;
+      this.XTitleText.MinFontSize = 10;
+      this.XTitleText.MaxFontSize = 25;
+      this.XTitleText.Anchor =  TextDescriptor.TextAnchor.CENTRAL;
+      this.XNumbersText = new TextDescriptor( this.Context );
+      this.XNumbersText.TextFrozen = true;
+      this.XNumbersText.Anchor =  TextDescriptor.TextAnchor.Right;
+      this.TitleText = new TextDescriptor( this.Context );
+      this.TitleText.Text = TextShifter.ShiftCharacters( "", 1093503854 );
+      this.TitleText.SizingFactor = 80;
+      this.TitleText.MinFontSize = 10;
+      this.TitleText.MaxFontSize = 30;
+      this.TitleText.Anchor =  TextDescriptor.TextAnchor.CENTRAL;
+      this.XUnitText = new TextDescriptor( this.Context );
+      this.XUnitText.Text = "";
+      this.XUnitText.Anchor =  TextDescriptor.TextAnchor.CENTRAL;
+      this.LegendEntryText = new TextDescriptor( this.Context );
+      this.LegendEntryText.TextFrozen = true;
+      this.LegendEntryText.Anchor =  TextDescriptor.TextAnchor.Right;
+      this.MarkerText = new TextDescriptor( this.Context );
+      this.MarkerText.TextFrozen = true;
+      this.MarkerText.Anchor =  TextDescriptor.TextAnchor.CENTRAL;
       this.InfoText = new TextDescriptor( this.Context );
       this.InfoText.TextFrozen = true;
       this.InfoText.BackgroundColor = Color.Black;
@@ -655,31 +655,31 @@ namespace DynaPlot
         this.LegendText.Orientation = 90;
         this.LegendText.FontName = "Arial Unicode MS";
       }
-      this.CenterTexts = new TextDescriptor[2];
-      this.CenterTexts[0] = new TextDescriptor( this.Context );
-      this.CenterTexts[0].Text = TextShifter.ShiftCharacters( "", 795526280 );
-      this.CenterTexts[0].Anchor =  TextDescriptor.TextAnchor.CENTRAL;
-      this.CenterTexts[1] = new TextDescriptor( this.Context );
-      this.CenterTexts[1].Text = TextShifter.ShiftCharacters( "", 820709520 );
-      this.CenterTexts[1].Anchor =  TextDescriptor.TextAnchor.CENTRAL;
-      this.AxisTitles = new TextDescriptor[2];
-      this.AxisTitles[0] = new TextDescriptor( this.Context );
-      this.AxisTitles[0].TextFrozen = true;
-      this.AxisTitles[0].Anchor =  TextDescriptor.TextAnchor.Right;
-      this.AxisTitles[1] = new TextDescriptor( this.Context );
-      this.AxisTitles[1].TextFrozen = true;
-      this.AxisTitles[1].Anchor =  TextDescriptor.TextAnchor.Left;
-      this.ScaleTexts = new TextDescriptor[2];
-      this.ScaleTexts[0] = new TextDescriptor( this.Context );
-      this.ScaleTexts[0].SizingFactor = 60;
-      this.ScaleTexts[0].Text = "";
-      this.ScaleTexts[0].Anchor =  TextDescriptor.TextAnchor.Left;
-      this.ScaleTexts[0].Orientation = 90;
-      this.ScaleTexts[1] = new TextDescriptor( this.Context );
-      this.ScaleTexts[1].SizingFactor = 60;
-      this.ScaleTexts[1].Text = "";
-      this.ScaleTexts[1].Anchor =  TextDescriptor.TextAnchor.Left;
-      this.ScaleTexts[1].Orientation = -90;
+      this.YUnitTexts = new TextDescriptor[2];
+      this.YUnitTexts[0] = new TextDescriptor( this.Context );
+      this.YUnitTexts[0].Text = TextShifter.ShiftCharacters( "", 795526280 );
+      this.YUnitTexts[0].Anchor =  TextDescriptor.TextAnchor.CENTRAL;
+      this.YUnitTexts[1] = new TextDescriptor( this.Context );
+      this.YUnitTexts[1].Text = TextShifter.ShiftCharacters( "", 820709520 );
+      this.YUnitTexts[1].Anchor =  TextDescriptor.TextAnchor.CENTRAL;
+      this.YNumbersTexts = new TextDescriptor[2];
+      this.YNumbersTexts[0] = new TextDescriptor( this.Context );
+      this.YNumbersTexts[0].TextFrozen = true;
+      this.YNumbersTexts[0].Anchor =  TextDescriptor.TextAnchor.Right;
+      this.YNumbersTexts[1] = new TextDescriptor( this.Context );
+      this.YNumbersTexts[1].TextFrozen = true;
+      this.YNumbersTexts[1].Anchor =  TextDescriptor.TextAnchor.Left;
+      this.YTitleTexts = new TextDescriptor[2];
+      this.YTitleTexts[0] = new TextDescriptor( this.Context );
+      this.YTitleTexts[0].SizingFactor = 60;
+      this.YTitleTexts[0].Text = "";
+      this.YTitleTexts[0].Anchor =  TextDescriptor.TextAnchor.Left;
+      this.YTitleTexts[0].Orientation = 90;
+      this.YTitleTexts[1] = new TextDescriptor( this.Context );
+      this.YTitleTexts[1].SizingFactor = 60;
+      this.YTitleTexts[1].Text = "";
+      this.YTitleTexts[1].Anchor =  TextDescriptor.TextAnchor.Left;
+      this.YTitleTexts[1].Orientation = -90;
     }
 
     /*************************************************************************/
@@ -695,23 +695,23 @@ namespace DynaPlot
     {
       //// a) Alle Textobjektkoordinaten neu berechnen (Reaktion auf Skalierung des Viewports):
       int width = Math.Min( bounds.Height, bounds.Width );
-      this.Title.UpdateFont( width, scaleFactor );
-      this.HeaderText.UpdateFont( width, scaleFactor );
-      this.CaptionText.UpdateFont( width, scaleFactor );
-      this.FooterText.UpdateFont( width, scaleFactor );
-      this.LeftLabel.UpdateFont( width, scaleFactor );
-      this.RightLabel.UpdateFont( width, scaleFactor );
+      this.XTitleText.UpdateFont( width, scaleFactor );
+      this.XNumbersText.UpdateFont( width, scaleFactor );
+      this.TitleText.UpdateFont( width, scaleFactor );
+      this.XUnitText.UpdateFont( width, scaleFactor );
+      this.LegendEntryText.UpdateFont( width, scaleFactor );
+      this.MarkerText.UpdateFont( width, scaleFactor );
       this.InfoText.UpdateFont( width, scaleFactor );
 
-      TextDescriptor[] ati = this.CenterTexts;
+      TextDescriptor[] ati = this.YUnitTexts;
       for ( int i = 0; i < ati.Length; i++ )
         ati[i].UpdateFont( width, scaleFactor );
 
-      TextDescriptor[] atd = this.ScaleTexts;
+      TextDescriptor[] atd = this.YTitleTexts;
       for ( int divisAxNum = 0; divisAxNum < 2; divisAxNum++ )
         atd[divisAxNum].UpdateFont( width, scaleFactor );
 
-      TextDescriptor[] atvintAx = this.AxisTitles;
+      TextDescriptor[] atvintAx = this.YNumbersTexts;
       for ( int vAxNum = 0; vAxNum < 2; vAxNum++ )
         atvintAx[vAxNum].UpdateFont( width, scaleFactor );
 

@@ -36,7 +36,7 @@ namespace DynaPlot
 
 			left = plotArea.Left;
 			right = plotArea.Right;
-			System.Drawing.Size tickSize = HeaderText.GetTextSize();
+			System.Drawing.Size tickSize = XNumbersText.GetTextSize();
 			spacing = tickSize.Width;
 			placedLabels.Clear();
 			if (axisLabels.Count == 0) return;
@@ -79,7 +79,7 @@ namespace DynaPlot
 					if (position < left) continue;
 
 					text = axisLabels[label].Text;
-					SizeF textSize = DataSeries.DrawingUtils.MeasureMultilineText(graphics, text, HeaderText.Font);
+					SizeF textSize = DataSeries.DrawingUtils.MeasureMultilineText(graphics, text, XNumbersText.Font);
 					width = (int)textSize.Width;
 					offset = 0;
 					if (XAxis.LabelsCenterAligned) offset = -width / 2;
@@ -89,7 +89,7 @@ namespace DynaPlot
 					{
 						// The sign of the text angle decides which side of the anchor a rotated
 						// label extends to, so the fit test and the split use different edges.
-						if (HeaderText.IsSinPositive())
+						if (XNumbersText.IsSinPositive())
 						{
 							fits = (position + offset + width + spacing / 2) <= range.m_nPixelUpper;
 						}
@@ -106,7 +106,7 @@ namespace DynaPlot
 
 							//split the label space area
 							splitRange = new DataSeries.PixelRange(range);
-							if (HeaderText.IsSinPositive())
+							if (XNumbersText.IsSinPositive())
 							{
 								// The current range keeps the part left of the label and
 								// splitRange takes the part to its right. Inserting splitRange
@@ -168,7 +168,7 @@ namespace DynaPlot
 
 			bottom = plotArea.Bottom;
 			top = plotArea.Top;
-			System.Drawing.Size titleSize = AxisTitles[axis].GetTextSize();
+			System.Drawing.Size titleSize = YNumbersTexts[axis].GetTextSize();
 			// Spacing comes from the title height, and a quarter of it is kept clear at each end
 			// of a label.
 			spacing = titleSize.Height;
@@ -181,7 +181,7 @@ namespace DynaPlot
 			FindLabelIndices((axis == 0) ? AxisType.Y : AxisType.Y1, ref first, ref last);
 			step = (last >= first) ? 1 : -1;
 			last = last + step;
-			title = AxisTitles[axis];
+			title = YNumbersTexts[axis];
 
 			pass = 0;
 			while (pass < 2)
@@ -290,9 +290,9 @@ namespace DynaPlot
 				if (marker.Visible)
 				{
 					descriptor = marker.GetTextDescriptor();
-					// Markers that use RightLabel take its font. All others take their own
+					// Markers that use MarkerText take its font. All others take their own
 					// descriptor's font.
-					font = (descriptor == RightLabel) ? RightLabel.Font : descriptor.Font;
+					font = (descriptor == MarkerText) ? MarkerText.Font : descriptor.Font;
 					PaintMarker(graphics, font, marker);
 				}
 

@@ -140,21 +140,21 @@ namespace DynaPlot
 			SizeF size = new SizeF();
 			// Each line break character starts a new line, so a CR LF pair also yields an empty
 			// line between them.
-			DataSeries.DrawingUtils.SplitIntoList( this.CaptionText.Text, sArray, delimiters );
-			int startYpos = top + this.CaptionText.GetFramingRect().Height / 2;
-			int schmittlength = this.CaptionText.GetTextSize().Height / 8;
+			DataSeries.DrawingUtils.SplitIntoList( this.TitleText.Text, sArray, delimiters );
+			int startYpos = top + this.TitleText.GetFramingRect().Height / 2;
+			int schmittlength = this.TitleText.GetTextSize().Height / 8;
 			int ypos = startYpos + schmittlength;
 			int xcenter = (right + left) / 2;
-			Rectangle br = this.CaptionText.GetFramingRect();
+			Rectangle br = this.TitleText.GetFramingRect();
 			int startXpos = xcenter + br.Width / 2;
-			pt = CaptionText.GetTransformedOrigin();
+			pt = TitleText.GetTransformedOrigin();
 			i = 0;
 			foreach ( string str in sArray )
 			{
 				int lx;
-				if ( CaptionText.Orientation == 0 )
+				if ( TitleText.Orientation == 0 )
 				{
-					size = DataSeries.DrawingUtils.MeasureMultilineText( graphics, str, CaptionText.Font );
+					size = DataSeries.DrawingUtils.MeasureMultilineText( graphics, str, TitleText.Font );
 					lx = ( int ) ( startXpos - size.Width / 2.0f );
 					lx = DataSeries.DrawingUtils.maxint( left, lx );
 				}
@@ -162,7 +162,7 @@ namespace DynaPlot
 					lx = (right + left) / 2;
 				// Each line moves by the transformed origin, so rotated text steps along its own
 				// direction rather than straight down.
-				this.CaptionText.Draw( lx + i * pt.X, ypos + i * pt.Y, str, graphics );
+				this.TitleText.Draw( lx + i * pt.X, ypos + i * pt.Y, str, graphics );
 				i++;
 			}
 			return;
@@ -177,17 +177,17 @@ namespace DynaPlot
 			char[] separators = new char[3]{ '\n', '\r', '\0' };
 			char[] delimiters1 = separators;
 			delimiters = delimiters1;
-			DataSeries.DrawingUtils.SplitIntoList( Title.Text, sArray, delimiters );
-			int xstart = (plotArea.Right + plotArea.Left) / 2 + Title.GetFramingRect().Width / 2;
-			int ystart = ybase - Title.GetFramingRect().Height / 2;
-			pt = Title.GetTransformedOrigin();
+			DataSeries.DrawingUtils.SplitIntoList( XTitleText.Text, sArray, delimiters );
+			int xstart = (plotArea.Right + plotArea.Left) / 2 + XTitleText.GetFramingRect().Width / 2;
+			int ystart = ybase - XTitleText.GetFramingRect().Height / 2;
+			pt = XTitleText.GetTransformedOrigin();
 			i = 0;
 			foreach ( string str in sArray )
 			{
 				int lx;
-				if ( Title.Orientation == 0 )
+				if ( XTitleText.Orientation == 0 )
 				{
-					size = DataSeries.DrawingUtils.MeasureMultilineText( graphics, str, Title.Font );
+					size = DataSeries.DrawingUtils.MeasureMultilineText( graphics, str, XTitleText.Font );
 					lx = ( int ) ( xstart - size.Width / 2.0f );
 					lx = DataSeries.DrawingUtils.maxint( plotArea.Left, lx );
 				}
@@ -195,7 +195,7 @@ namespace DynaPlot
 					lx = (plotArea.Right + plotArea.Left) / 2;
 				// A title line wider than the plot area is skipped rather than clipped.
 				if ( size.Width < plotArea.Width )
-					this.Title.Draw( lx + i * pt.X, ystart + i * pt.Y, str, graphics );
+					this.XTitleText.Draw( lx + i * pt.X, ystart + i * pt.Y, str, graphics );
 				i++;
 			}
 			return;
@@ -215,27 +215,27 @@ namespace DynaPlot
 			ystart = plotArea.Bottom;
 			ytrack = plotArea.Top;
 
-			DataSeries.DrawingUtils.SplitIntoList( this.ScaleTexts[index].Text, sArray, delimiters );
-			s = ScaleTexts[index].GetTextSize().Height;
+			DataSeries.DrawingUtils.SplitIntoList( this.YTitleTexts[index].Text, sArray, delimiters );
+			s = YTitleTexts[index].GetTextSize().Height;
 
 			foreach ( string line in sArray )
 			{
 				str = line;
-				width = ScaleTexts[index].MeasureRotatedWidth( str, graphics );
-				DataSeries.DrawingUtils.MeasureMultilineText( graphics, str, ScaleTexts[index].Font );
+				width = YTitleTexts[index].MeasureRotatedWidth( str, graphics );
+				DataSeries.DrawingUtils.MeasureMultilineText( graphics, str, YTitleTexts[index].Font );
 				// The sign of the sine (the cosine is about zero at both 90 and -90 degrees)
 				// decides which way the text runs, so xpos moves by one text height to the
 				// right or to the left per line.
-				if ( ScaleTexts[index].IsSinPositive() )
+				if ( YTitleTexts[index].IsSinPositive() )
 				{
-					ScaleTexts[index].Draw( xpos, ( ystart + ytrack + width +
-						ScaleTexts[index].GetFramingRect().Height ) / 2, str, graphics );
+					YTitleTexts[index].Draw( xpos, ( ystart + ytrack + width +
+						YTitleTexts[index].GetFramingRect().Height ) / 2, str, graphics );
 					xpos += s;
 				}
 				else
 				{
-					ScaleTexts[index].Draw( xpos, ( ystart + ytrack - width -
-						ScaleTexts[index].GetFramingRect().Height ) / 2, str, graphics );
+					YTitleTexts[index].Draw( xpos, ( ystart + ytrack - width -
+						YTitleTexts[index].GetFramingRect().Height ) / 2, str, graphics );
 					xpos -= s;
 				}
 			}
@@ -252,21 +252,21 @@ namespace DynaPlot
 			char[] separators = new char[3]{ '\n', '\r', '\0' };
 			char[] delimiters1 = separators;
 			delimiters = delimiters1;
-			DataSeries.DrawingUtils.SplitIntoList( this.FooterText.Text, sArray, delimiters );
+			DataSeries.DrawingUtils.SplitIntoList( this.XUnitText.Text, sArray, delimiters );
 				ypos = ybase - 
-					this.FooterText.GetFramingRect().Height / 2 - 2;
-			xpos = xcenter - this.FooterText.GetFramingRect().Width / 2 - 
-				this.FooterText.GetTextSize().Width / 2;
-			pt = FooterText.GetTransformedOrigin();
+					this.XUnitText.GetFramingRect().Height / 2 - 2;
+			xpos = xcenter - this.XUnitText.GetFramingRect().Width / 2 - 
+				this.XUnitText.GetTextSize().Width / 2;
+			pt = XUnitText.GetTransformedOrigin();
 
 			i = 0;
 			foreach(string s2 in sArray)
 			{
 				DataSeries.DrawingUtils.MeasureMultilineText( graphics, s2, 
-					FooterText.Font );
+					XUnitText.Font );
 				// Footer lines that would start at or left of the plot area are not drawn.
 				if ( xpos + i * pt.X > plotArea.Left )
-					FooterText.Draw( xpos + i * pt.X, ypos + i * pt.Y, 
+					XUnitText.Draw( xpos + i * pt.X, ypos + i * pt.Y, 
 						s2, graphics );
 				i++;
 			}
@@ -283,32 +283,32 @@ namespace DynaPlot
 			char[] delimiters1 = separators;
 			delimiters = delimiters1;
 
-			DataSeries.DrawingUtils.SplitIntoList( CenterTexts[index].Text, sArray, delimiters );
-			xpos += CenterTexts[index].GetFramingRect().Width / 2;
+			DataSeries.DrawingUtils.SplitIntoList( YUnitTexts[index].Text, sArray, delimiters );
+			xpos += YUnitTexts[index].GetFramingRect().Width / 2;
 			ystart = ybase + 
-				CenterTexts[index].GetFramingRect().Height / 2 +
-				CenterTexts[index].GetTextSize().Height / 2;
-			assignedWidth = CenterTexts[index].GetFramingRect().Width;
+				YUnitTexts[index].GetFramingRect().Height / 2 +
+				YUnitTexts[index].GetTextSize().Height / 2;
+			assignedWidth = YUnitTexts[index].GetFramingRect().Width;
 
-			pt = CenterTexts[index].GetTransformedOrigin();
+			pt = YUnitTexts[index].GetTransformedOrigin();
 			i = 0;
 
 			foreach(string line in sArray)
 			{
 				str = line;
 				DataSeries.DrawingUtils.MeasureMultilineText( graphics, str, 
-					CenterTexts[index].Font );
+					YUnitTexts[index].Font );
 				// Only the first centre text is limited to the plot's right edge; other indices
 				// always draw.
 				if ( index != 0 || xpos + i * pt.X + assignedWidth < plotArea.Right )
-					CenterTexts[index].Draw( xpos + i * pt.X, ystart + i * pt.Y, 
+					YUnitTexts[index].Draw( xpos + i * pt.X, ystart + i * pt.Y, 
 						str, graphics );
 				i++;
 			}
 			// When the first centre text reaches past the middle between the plot left edge and
 			// the caption, autoScaling is switched off.
 			if ( index == 0 && xpos + i * pt.X + assignedWidth >
-				( plotArea.Left + plotArea.Right - CaptionText.GetFramingRect().Width ) / 2 )
+				( plotArea.Left + plotArea.Right - TitleText.GetFramingRect().Width ) / 2 )
 				autoScaling = false;
 		}
 

@@ -17,64 +17,62 @@ namespace DynaPlot
 		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
 		public TextDescriptor Title
 			{
-			get { return XY.CaptionText; }
+			get { return XY.TitleText; }
 			}
 
 		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
 		public TextDescriptor XText
 			{
-			// The X axis text maps to XY.Title, not to a member named after the axis; the indexer
-			// below keeps the same mapping.
-			get { return XY.Title; }
+			get { return XY.XTitleText; }
 			}
 
 		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
 		public TextDescriptor YText
 			{
 			// Index 0 of the paired arrays belongs to the Y axis and index 1 to the Y1 axis.
-			get { return XY.ScaleTexts[0]; }
+			get { return XY.YTitleTexts[0]; }
 			}
 
 		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
 		public TextDescriptor Y1Text
 			{
-			get { return XY.ScaleTexts[1]; }
+			get { return XY.YTitleTexts[1]; }
 			}
 
 		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
 		public TextDescriptor XUnit
 			{
-			get { return XY.FooterText; }
+			get { return XY.XUnitText; }
 			}
 
 		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
 		public TextDescriptor YUnit
 			{
-			get { return XY.CenterTexts[0]; }
+			get { return XY.YUnitTexts[0]; }
 			}
 
 		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
 		public TextDescriptor Y1Unit
 			{
-			get { return XY.CenterTexts[1]; }
+			get { return XY.YUnitTexts[1]; }
 			}
 
 		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
 		public TextDescriptor XNumbers
 			{
-			get { return XY.HeaderText; }
+			get { return XY.XNumbersText; }
 			}
 
 		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
 		public TextDescriptor YNumbers
 			{
-			get { return XY.AxisTitles[0]; }
+			get { return XY.YNumbersTexts[0]; }
 			}
 
 		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
 		public TextDescriptor Y1Numbers
 			{
-			get { return XY.AxisTitles[1]; }
+			get { return XY.YNumbersTexts[1]; }
 			}
 
 		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
@@ -86,7 +84,7 @@ namespace DynaPlot
 		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
 		public TextDescriptor Legend
 			{
-			get { return XY.LeftLabel; }
+			get { return XY.LegendEntryText; }
 			}
 
 		/// <summary>
@@ -100,37 +98,37 @@ namespace DynaPlot
 				switch (tsID)
 					{
 					case TextDescriptorId.Title:
-						return XY.CaptionText;
+						return XY.TitleText;
 
 					case TextDescriptorId.X:
-						return XY.Title;
+						return XY.XTitleText;
 					case TextDescriptorId.Y:
-						return XY.ScaleTexts[0];
+						return XY.YTitleTexts[0];
 					case TextDescriptorId.Y1:
-						return XY.ScaleTexts[1];
+						return XY.YTitleTexts[1];
 
 					case TextDescriptorId.XUnit:
-						return XY.FooterText;
+						return XY.XUnitText;
 					case TextDescriptorId.YUnit:
-						return XY.CenterTexts[0];
+						return XY.YUnitTexts[0];
 					case TextDescriptorId.Y1Unit:
-						return XY.CenterTexts[1];
+						return XY.YUnitTexts[1];
 
 					case TextDescriptorId.XNumbers:
-						return XY.HeaderText;
+						return XY.XNumbersText;
 					case TextDescriptorId.YNumbers:
-						return XY.AxisTitles[0];
+						return XY.YNumbersTexts[0];
 					case TextDescriptorId.Y1Numbers:
-						return XY.AxisTitles[1];
+						return XY.YNumbersTexts[1];
 
 					case TextDescriptorId.Cursor:
 						return XY.InfoText;
 					case TextDescriptorId.Legend:
-						return XY.LeftLabel;
+						return XY.LegendEntryText;
 					case TextDescriptorId.Marker:
-						return XY.RightLabel;
+						return XY.MarkerText;
 					}
-				return XY.CaptionText;
+				return XY.TitleText;
 				}
 			}
 
