@@ -26,13 +26,13 @@ namespace DynaPlot
         /// <summary>
         /// Ends a drag selection and removes its frame from the screen
         /// </summary>
-        /// <param name="undo"></param>
+        /// <param name="checkOnly"></param>
         /// <returns></returns>
-        private bool EndSelection(bool undo)
+        private bool EndSelection(bool checkOnly)
         {
-            // With undo set, nothing changes; the result only tells whether the action would
+            // With checkOnly set, nothing changes; the result only tells whether the action would
             // apply. The other actions follow the same pattern.
-            if (undo)
+            if (checkOnly)
                 return isDragging;
 
             if (!isDragging)
@@ -50,11 +50,11 @@ namespace DynaPlot
         /// Finalizes a drag selection by applying the selection rectangle to the axis scale
         /// </summary>
         /// <param name="alt"></param>
-        /// <param name="undo"></param>
+        /// <param name="checkOnly"></param>
         /// <returns></returns>
-        private bool UpdateAxisRange(bool alt, bool undo)
+        private bool UpdateAxisRange(bool alt, bool checkOnly)
         {
-            if (undo)
+            if (checkOnly)
                 return isDragging;
 
             if (isDragging && frameDrawn)
@@ -127,11 +127,11 @@ namespace DynaPlot
         /// Initialization of the selection frame, if the Plot is neither dragging nor in cursor mode
         /// and auto scaling is off. Returns true, if the selection is started
         /// </summary>
-        /// <param name="undo"></param>
+        /// <param name="checkOnly"></param>
         /// <returns></returns>
-        private bool BeginSelection(bool undo)
+        private bool BeginSelection(bool checkOnly)
         {
-            if (undo)
+            if (checkOnly)
                 return !isDragging && !cursorModeActive && !AutoScaleSwitch.IsOn();
 
             // A selection never starts during a drag, in cursor mode, or with auto scaling on.
@@ -158,11 +158,11 @@ namespace DynaPlot
         /// </summary>
         /// <param name="actionType"></param>
         /// <param name="alt"></param>
-        /// <param name="undo"></param>
+        /// <param name="checkOnly"></param>
         /// <returns></returns>
-        private bool ScrollByAction(ActionType actionType, bool alt, bool undo)
+        private bool ScrollByAction(ActionType actionType, bool alt, bool checkOnly)
         {
-            if (undo)
+            if (checkOnly)
                 return cursorModeActive;
 
             if (!cursorModeActive)
@@ -226,11 +226,11 @@ namespace DynaPlot
         /// Grows or shrinks the selection frame by one step
         /// </summary>
         /// <param name="actionType"></param>
-        /// <param name="undo"></param>
+        /// <param name="checkOnly"></param>
         /// <returns></returns>
-        private bool ZoomByAction(ActionType actionType, bool undo)
+        private bool ZoomByAction(ActionType actionType, bool checkOnly)
         {
-            if (undo)
+            if (checkOnly)
                 return cursorModeActive;
 
             if (!cursorModeActive)
@@ -281,11 +281,11 @@ namespace DynaPlot
         /// Leaves the cursor mode and applies the selection frame to the axis scale
         /// </summary>
         /// <param name="alt"></param>
-        /// <param name="undo"></param>
+        /// <param name="checkOnly"></param>
         /// <returns></returns>
-        private bool PanAxis(bool alt, bool undo)
+        private bool PanAxis(bool alt, bool checkOnly)
         {
-            if (undo)
+            if (checkOnly)
                 return cursorModeActive;
 
             if (!cursorModeActive)
@@ -321,11 +321,11 @@ namespace DynaPlot
         /// <summary>
         /// Leaves the cursor mode without changing the axis scale
         /// </summary>
-        /// <param name="undo"></param>
+        /// <param name="checkOnly"></param>
         /// <returns></returns>
-        private bool ResetTracking(bool undo)
+        private bool ResetTracking(bool checkOnly)
         {
-            if (undo)
+            if (checkOnly)
                 return cursorModeActive;
 
             if (!cursorModeActive)
@@ -342,11 +342,11 @@ namespace DynaPlot
         /// MouseMove that is currently in progress
         /// </summary>
         /// <param name="pos"></param>
-        /// <param name="undo"></param>
+        /// <param name="checkOnly"></param>
         /// <returns></returns>
-        private bool ExtendSelection(System.Drawing.Point pos, bool undo)
+        private bool ExtendSelection(System.Drawing.Point pos, bool checkOnly)
         {
-            if (undo)
+            if (checkOnly)
                 return isDragging;
 
             if (!isDragging)
@@ -408,9 +408,9 @@ namespace DynaPlot
         /// <summary>
         /// Remembers the edge or corner of the selection frame under the cursor and starts moving it
         /// </summary>
-        private bool UpdateHitZone(System.Drawing.Point pos, bool undo)
+        private bool UpdateHitZone(System.Drawing.Point pos, bool checkOnly)
         {
-            if (undo || !cursorModeActive)
+            if (checkOnly || !cursorModeActive)
                 return true;
 
             // The grabbed side is stored as the integer value of the BorderSides flags. Zero means
@@ -426,9 +426,9 @@ namespace DynaPlot
         /// <summary>
         /// Forgets the edge or corner of the selection frame that was grabbed
         /// </summary>
-        private bool ClearHitZone(bool undo)
+        private bool ClearHitZone(bool checkOnly)
         {
-            if (undo)
+            if (checkOnly)
                 return cursorModeActive;
 
             // Releasing outside cursor mode leaves currentIndex untouched. The result is always
@@ -445,9 +445,9 @@ namespace DynaPlot
         /// Resizes the selection frame, based upon the currently grabbed edge or corner,
         /// or centers it on the position, if the whole frame is grabbed
         /// </summary>
-        private bool MoveSelectionEdge(System.Drawing.Point pos, bool undo)
+        private bool MoveSelectionEdge(System.Drawing.Point pos, bool checkOnly)
         {
-            if (undo)
+            if (checkOnly)
             {
                 if (!cursorModeActive)
                     return false;
