@@ -563,7 +563,7 @@ namespace DynaPlot
 			// The history is a stack stored per axis, with the newest entry at index 0.
 			// forceOverwrite is stored with the entry, and on restore it causes the other axis to
 			// be popped as well.
-			AxisSeries[ActiveAxis.Index].Insert(0, new ItemState(CreateRange(ActiveAxis.Index), forceOverwrite));
+			scaleHistory[ActiveAxis.Index].Insert(0, new ItemState(CreateRange(ActiveAxis.Index), forceOverwrite));
 
 			// set new axes scales
 			ApplyRange(newInfo, ActiveAxis.Index);
@@ -592,19 +592,19 @@ namespace DynaPlot
 			// ActiveAxis.Index assumes exactly two axis histories, 0 and 1.
 			if (HasScaleHistory())
 			{
-				ArrayList al = AxisSeries[this.ActiveAxis.Index];
-				ItemState ia = (ItemState)al[0];
-				al.RemoveAt(0);
-				ApplyRange(ia.Target, this.ActiveAxis.Index);
-				if (ia.IsActive)
+				ArrayList history = scaleHistory[this.ActiveAxis.Index];
+				ItemState entry = (ItemState)history[0];
+				history.RemoveAt(0);
+				ApplyRange(entry.Target, this.ActiveAxis.Index);
+				if (entry.IsActive)
 				{
 					// restore the other axis as well
-					ArrayList tmp = AxisSeries[1 - this.ActiveAxis.Index];
+					ArrayList otherHistory = scaleHistory[1 - this.ActiveAxis.Index];
 					// Pops the other axis's newest entry, keeping the two histories in step for
 					// entries that were pushed together.
-					ia = (ItemState)tmp[0];
-					tmp.RemoveAt(0);
-					ApplyRange(ia.Target, 1 - this.ActiveAxis.Index);
+					entry = (ItemState)otherHistory[0];
+					otherHistory.RemoveAt(0);
+					ApplyRange(entry.Target, 1 - this.ActiveAxis.Index);
 				}
 				return true;
 			}

@@ -66,7 +66,7 @@ namespace DynaPlot
 			Rectangle legendRect = Rectangle.Empty;
 			Point[] legendPoints = null;
 			byte[] legendOrder = null;
-			legend2.Clear();
+			legendEntries.Clear();
 			if (legendSwitch.IsOn())
 				legendRect = LayoutLegend(g, inner, gap, ref legendPoints, ref legendOrder);
 			margin[(int)Edge.Right] += legendRect.Width;
@@ -398,17 +398,17 @@ namespace DynaPlot
 			int i;
 			for (i = 0; i < Curves.Count; i++)
 				if (Curves[i].Curve.DisplayInLegend != LegendMode.NoDisplay)
-					legend2.AddHitItem(new LegendEntry(Curves[i], legend2.Count));
+					legendEntries.AddHitItem(new LegendEntry(Curves[i], legendEntries.Count));
 			for (i = 0; i < toleranceCurves.Count; i++)
 				if (toleranceCurves[i].Curve.DisplayInLegend != LegendMode.NoDisplay)
-					legend2.AddHitItem(new LegendEntry(toleranceCurves[i], legend2.Count));
+					legendEntries.AddHitItem(new LegendEntry(toleranceCurves[i], legendEntries.Count));
 			for (i = 0; i < dataBitmaps.Count; i++)
 				if (dataBitmaps[i].DisplayInLegend != LegendMode.NoDisplay)
-					legend2.AddHitItem(new LegendEntry(dataBitmaps[i], legend2.Count));
-			if (legend2.Count == 0 || LegendEntryText.Font == null)
+					legendEntries.AddHitItem(new LegendEntry(dataBitmaps[i], legendEntries.Count));
+			if (legendEntries.Count == 0 || LegendEntryText.Font == null)
 				return Rectangle.Empty;
 
-			int count = DrawingUtils.minint(legend2.Count, 256);
+			int count = DrawingUtils.minint(legendEntries.Count, 256);
 			points = new Point[count];
 			order = new byte[count];
 			SizeF sample = DrawingUtils.MeasureMultilineText(g, "WW", LegendEntryText.Font);
@@ -416,8 +416,8 @@ namespace DynaPlot
 			int y = gap;
 			for (i = 0; i < count; i++)
 			{
-				order[i] = (byte)legend2[i].GetOrder();
-				SizeF s = DrawingUtils.MeasureMultilineText(g, legend2[i].GetName() ?? "", LegendEntryText.Font);
+				order[i] = (byte)legendEntries[i].GetOrder();
+				SizeF s = DrawingUtils.MeasureMultilineText(g, legendEntries[i].GetName() ?? "", LegendEntryText.Font);
 				width = DrawingUtils.maxint(width, (int)(s.Width + 2 * sample.Width));
 				points[i] = new Point(0, y);
 				y += (int)sample.Height + 2;
@@ -427,19 +427,19 @@ namespace DynaPlot
 
 		private void DrawLegendSelection(int index)
 		{
-			if (index < 0 || index >= legend2.Count || plotBitmap == null)
+			if (index < 0 || index >= legendEntries.Count || plotBitmap == null)
 				return;
 			Graphics g = Graphics.FromImage(plotBitmap);
-			Rectangle r = legend2[index].Bounds;
+			Rectangle r = legendEntries[index].Bounds;
 			g.DrawRectangle(new Pen(LegendEntryText.TextColor), r.Left - 1, r.Top - 1, r.Width + 1, r.Height + 1);
 			g.Dispose();
 		}
 
 		private void InvalidateLegendItem(int index)
 		{
-			if (index < 0 || index >= legend2.Count)
+			if (index < 0 || index >= legendEntries.Count)
 				return;
-			Rectangle r = legend2[index].Bounds;
+			Rectangle r = legendEntries[index].Bounds;
 			r.Inflate(2, 2);
 			Invalidate(r);
 		}

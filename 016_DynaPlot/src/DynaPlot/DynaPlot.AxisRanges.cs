@@ -163,7 +163,7 @@ namespace DynaPlot
 			// Both axis series are cleared before the saved ranges are restored and reapplied to
 			// every axis.
 			for(int i = 0; i < 2; i++)
-				AxisSeries[i].Clear();
+				scaleHistory[i].Clear();
 
 			XAxis.RestoreRange();
 			YAxes[0].RestoreRange();

@@ -231,36 +231,36 @@ namespace DynaPlot
    int spacingy=(int)size.Height;
    int spacingx=(int)size.Width;
 
-   for(int i=0;i<legend2.Count;i++)
+   for(int i=0;i<legendEntries.Count;i++)
    {
     Point pos = points[i];
-    s = legend2[index[i]].GetName();
+    s = legendEntries[index[i]].GetName();
 
     size = DrawingUtils.MeasureMultilineText(gr,s,this.LegendEntryText.Font);
 
     // The sample area is twice the width of the measured string, with the caption placed after it.
     Rectangle rc = new Rectangle(pos.X,pos.Y,(int)(size.Width+2*spacingx-2f),spacingy+1);
-    legend2[index[i]].Bounds = rc;
+    legendEntries[index[i]].Bounds = rc;
 
-    switch(legend2[index[i]].ItemType)
+    switch(legendEntries[index[i]].ItemType)
     {
      case LegendItemType.DataCurve:
-      this.DrawCurve(gr,legend2[index[i]].dataCurve.Curve,rc,rc.Left+2*spacingx+1);
+      this.DrawCurve(gr,legendEntries[index[i]].dataCurve.Curve,rc,rc.Left+2*spacingx+1);
       break;
 
      case LegendItemType.DataBitmap:
-      Bitmap bm = legend2[index[i]].dataBitmap.LoadBitmap();
+      Bitmap bm = legendEntries[index[i]].dataBitmap.LoadBitmap();
       if (bm!=null)
        gr.DrawImage(bm,rc.Left,rc.Top,2*spacingx,rc.Height);
       this.LegendEntryText.Draw(rc.Left+2*spacingx+1,rc.Top,s,gr);
       break;
 
      case LegendItemType.ToleranceCurve:
-      this.DrawCurve(gr,legend2[index[i]].toleranceCurve.Curve,rc,rc.Left+2*spacingx+1);
+      this.DrawCurve(gr,legendEntries[index[i]].toleranceCurve.Curve,rc,rc.Left+2*spacingx+1);
       break;
     }
 
-    if (this.Legend.EnableSelection && this.legend2.LastHitIndex==i)
+    if (this.Legend.EnableSelection && this.legendEntries.LastHitIndex==i)
      this.DrawLegendSelection(i);
    }
   }

@@ -41,8 +41,8 @@ namespace DynaPlot
 			ActiveAxis = new ActiveYAxis(Context);
 			AutoScaleSwitch = new ToggleSwitch(false, SetSwitchState);
 			legendSwitch = new ToggleSwitch(false, SetSwitchState);
-			legend2 = new HitTestCollection();
-			legend = new Legend(legend2, legendSwitch);
+			legendEntries = new HitTestCollection();
+			legend = new Legend(legendEntries, legendSwitch);
 
 			InitializeTexts();
 			markers = new Markers(MarkerText, Context);
@@ -60,7 +60,7 @@ namespace DynaPlot
 
 			pendingAction = new Action(ExecuteAction);
 			refreshTimer = new Timer(TimerTick, this);
-			AxisSeries = new ArrayList[] { new ArrayList(), new ArrayList() };
+			scaleHistory = new ArrayList[] { new ArrayList(), new ArrayList() };
 			currentScale = new BoundingBox();
 			cursorXValues = new double[2];
 			cursorYValues = new double[2];

@@ -71,7 +71,7 @@ namespace DynaPlot
 		private ToleranceCurves toleranceCurves;
 		private DataBitmaps dataBitmaps;
 		private Cursors cursorSet;
-		private HitTestCollection legend2;
+		private HitTestCollection legendEntries;
 		private Legend legend;
 		private ErrorCode lastError;
 		private string UnitSymbol;
@@ -84,7 +84,7 @@ namespace DynaPlot
 		private bool isDirty;
 		private bool[] seriesVisible;
 		private int activeSeries;
-		private ArrayList[] AxisSeries;
+		private ArrayList[] scaleHistory;
 		private bool keepZoomStack;
 		private System.Drawing.Rectangle SelectionRect;
 		private bool isDragging;

@@ -42,26 +42,26 @@ namespace DynaPlot
 			{
 				if (legendSwitch.IsOn())
 				{
-					int hitIndex=legend2.IndexOfHit(point);
+					int hitIndex=legendEntries.IndexOfHit(point);
 					this.CreateGraphics();
-					if (legend2.LastHitIndex!=hitIndex)
+					if (legendEntries.LastHitIndex!=hitIndex)
 					{
 						LegendItemType itemType=LegendItemType.None;
 						int curveIndex=-1;
-						if (legend2.LastHitIndex>=0 && legend2.LastHitIndex<legend2.Count)
+						if (legendEntries.LastHitIndex>=0 && legendEntries.LastHitIndex<legendEntries.Count)
 						{
-							InvalidateLegendItem(legend2.LastHitIndex);
+							InvalidateLegendItem(legendEntries.LastHitIndex);
 						}//if
             if (hitIndex>=0)
 						{
 							InvalidateLegendItem(hitIndex);
-							legend2[hitIndex].Highlight();
-							itemType=legend2[hitIndex].ItemType;
-							curveIndex=legend2[hitIndex].GetIndex();
+							legendEntries[hitIndex].Highlight();
+							itemType=legendEntries[hitIndex].ItemType;
+							curveIndex=legendEntries[hitIndex].GetIndex();
 						}//if
 						OnEnterLegendRectangle(curveIndex,itemType);
 					}//if
-					legend2.LastHitIndex=hitIndex;
+					legendEntries.LastHitIndex=hitIndex;
 				}
 			}//if
 		}//UpdateLegendHover
@@ -345,8 +345,8 @@ namespace DynaPlot
       {
         if (!owner.keepZoomStack)
         {
-          owner.AxisSeries[0].Clear();
-          owner.AxisSeries[1].Clear();
+          owner.scaleHistory[0].Clear();
+          owner.scaleHistory[1].Clear();
         }
       }//ClearZoomStack
 

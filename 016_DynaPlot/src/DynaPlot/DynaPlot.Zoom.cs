@@ -17,7 +17,7 @@ namespace DynaPlot
         internal bool HasScaleHistory()
         {
             // Yields true when the active axis holds at least one item.
-            return AxisSeries[ActiveAxis.Index].Count != 0;
+            return scaleHistory[ActiveAxis.Index].Count != 0;
         }
 
 
