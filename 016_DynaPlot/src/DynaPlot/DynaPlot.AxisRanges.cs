@@ -151,7 +151,7 @@ namespace DynaPlot
 		/// <summary>
 		/// Stores the current ranges so RescaleAxes can return to them.
 		/// </summary>
-		internal void ResetAxes()
+		internal void SaveAxisRanges()
 		{            
 			XAxis.SaveRange();            
 			YAxes[0].SaveRange();
@@ -265,7 +265,7 @@ namespace DynaPlot
 			if(!AutoScaleSwitch.IsOn())
 			{
 				ReconnectCurvesToAxes();
-				ResetAxes2();
+				MergeLinkedAxisRanges();
 				OnAutoScale();
 			}
 		}

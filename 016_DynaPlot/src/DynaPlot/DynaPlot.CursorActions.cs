@@ -306,7 +306,7 @@ namespace DynaPlot
         UpdateCursorPixels(null);
         PaintCursorLabels(null);
 
-        SetAxisPrecision(Cursors.activeIndex);
+        SyncLinkedActiveCursor(Cursors.activeIndex);
         return true;
       }
 
@@ -411,7 +411,7 @@ namespace DynaPlot
         base.Invalidate();
       }
 
-      SetAxisPrecision(Cursors.activeIndex);
+      SyncLinkedActiveCursor(Cursors.activeIndex);
     }
   }
 }

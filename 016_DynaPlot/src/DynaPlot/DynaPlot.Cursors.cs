@@ -247,7 +247,7 @@ namespace DynaPlot
 				Invalidate();
 			}
 			OnCursorModeChanged(on);
-			SetAutoscale(on);
+			SyncLinkedCursorEnabled(on);
 		}
 
 		/// <summary>
@@ -261,7 +261,7 @@ namespace DynaPlot
 			cursorSet.activeIndex = index;
 			UpdateCursorPixels(null);
 			PaintCursorLabels(null);
-			SetAxisPrecision(index);
+			SyncLinkedActiveCursor(index);
 		}
 
 		/// <summary>

@@ -387,7 +387,7 @@ namespace DynaPlot
 			}
 			else if (toggleSwitch == cursorSet.Floating)
 			{
-				SetAxisVisibility(toggleSwitch.IsOn());
+				SyncLinkedFloatingCursor(toggleSwitch.IsOn());
 				Refresh();
 			}
 			else if (toggleSwitch == AutoScaleSwitch)

@@ -205,7 +205,7 @@ namespace DynaPlot
       }//if
     }//PanYAxis
 
-    private void SetAutoscale(bool enabled)
+    private void SyncLinkedCursorEnabled(bool enabled)
     {
       if (AxesPart.XAxis.Link!=null)
       {
@@ -219,9 +219,9 @@ namespace DynaPlot
       {
         AxesPart.Y1Axis.Link.SetCursorEnabled(AxesPart.Y1Axis.LinkIndex,enabled);
       }//if
-    }//SetAutoscale
+    }//SyncLinkedCursorEnabled
 
-    private void SetAxisPrecision(int index)
+    private void SyncLinkedActiveCursor(int index)
     {
       if (AxesPart.XAxis.Link!=null)
       {
@@ -235,9 +235,9 @@ namespace DynaPlot
       {
         AxesPart.Y1Axis.Link.SetActiveCursor(AxesPart.Y1Axis.LinkIndex,index);
       }
-    }//SetAxisPrecision
+    }//SyncLinkedActiveCursor
 
-    private void SetAxisVisibility(bool enabled)
+    private void SyncLinkedFloatingCursor(bool enabled)
     {
       if (AxesPart.XAxis.Link!=null)
       {
@@ -251,9 +251,9 @@ namespace DynaPlot
       {
         AxesPart.Y1Axis.Link.SetFloatingCursor(AxesPart.Y1Axis.LinkIndex,enabled);
       }
-    }//SetAxisVisibility
+    }//SyncLinkedFloatingCursor
 
-    private void ResetAxes2()
+    private void MergeLinkedAxisRanges()
     {
       if (AxesPart.XAxis.Link!=null)
       {
@@ -267,7 +267,7 @@ namespace DynaPlot
       {
         AxesPart.Y1Axis.Link.MergeAxisRange(AxesPart.Y1Axis.LinkIndex);
       }
-    }//ResetAxes2
+    }//MergeLinkedAxisRanges
 
     public void SaveSkin(string fileName)
     {

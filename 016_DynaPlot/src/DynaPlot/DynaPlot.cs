@@ -303,7 +303,7 @@ public class Axes
 	
 	public void SetOriginalScale()
 	{
-		plot.ResetAxes();
+		plot.SaveAxisRanges();
 	}
 	
 	
