@@ -153,7 +153,7 @@ namespace DynaPlot
 		{
 			var temp = FromHandle(msg.HWnd);
 			
-			if (temp != null && temp == this)
+			if (temp == this)
 			{
 				switch (msg.Msg - WmKeyDown)
 				{

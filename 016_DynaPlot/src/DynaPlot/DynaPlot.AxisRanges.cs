@@ -16,7 +16,7 @@ namespace DynaPlot
 		private void UpdateCursor(Point p)
 		{
 			// The cursor only changes in cursor mode while item 0 is current.
-			if (cursorModeActive == false || currentIndex != 0) return;
+			if (!cursorModeActive || currentIndex != 0) return;
 
 			BorderSides val  = HitTest(p.X, p.Y, SelectionRect);
 

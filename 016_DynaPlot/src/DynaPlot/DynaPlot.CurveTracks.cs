@@ -366,7 +366,7 @@ namespace DynaPlot
 			for (int i = 0; i < Curves.Count; i++)
 			{
 				DataCurve dataCurve = Curves[i];
-				if ((object)dataCurve.Curve == (object)curve && dataCurve.ToleranceCurves.Count != 0)
+				if (dataCurve.Curve == curve && dataCurve.ToleranceCurves.Count != 0)
 				{
 					// The curve's own tolerance curves share its axis
 					tolerances = dataCurve.ToleranceCurves;

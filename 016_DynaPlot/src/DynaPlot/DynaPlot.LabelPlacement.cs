@@ -368,7 +368,7 @@ namespace DynaPlot
 		#region Notify code of event
 		private void RedrawIfNeeded(bool rebuild)
 		{
-			if (rebuild == true)
+			if (rebuild)
 				RebuildCurveSegments();
 			Invalidate();
 		}
