@@ -104,10 +104,10 @@ public class Action : System.Collections.DictionaryBase
 		SetActionEntry(UIMessage.KEYDOWN, false, false, false, Keys.P, ActionType.ShowProperties);
 		SetActionEntry(UIMessage.KEYDOWN, false, false, false, Keys.Y, ActionType.ToggleYAxis);
 		
-		// These Add calls must come after the Set calls for the same combinations (line 67 and
-		// line 70). A plain mouse down then runs MoveCursor and CaptureKeyboardZoomBorder, and a
-		// left-drag runs MoveCursor and MoveKeyboardZoomBorder. Using Set here would drop the
-		// cursor action.
+		// These Add calls must come after the Set calls for the same combinations (the plain mouse
+		// down, mouse up and left-drag bindings above). A plain mouse down then runs MoveCursor
+		// and CaptureKeyboardZoomBorder, and a left-drag runs MoveCursor and
+		// MoveKeyboardZoomBorder. Using Set here would drop the cursor action.
 		AddActionEntry(UIMessage.LBUTTONDOWN, false, false, false, Keys.None, ActionType.CaptureKeyboardZoomBorder);
 		AddActionEntry(UIMessage.LBUTTONUP, false, false, false, Keys.None, ActionType.ReleaseKeyboardZoomBorder);
 		// Set is correct here because no earlier entry binds a plain mouse move with no button.
