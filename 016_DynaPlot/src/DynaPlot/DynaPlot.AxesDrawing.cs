@@ -101,19 +101,19 @@ namespace DynaPlot
 
 			// titles and units
 			if (caption.Height > 0)
-				DrawSideLabel(g, inner.Top + gap / 2, inner.Left, inner.Right);
+				DrawTitle(g, inner.Top + gap / 2, inner.Left, inner.Right);
 			if (xText.Height > 0)
-				DrawTopLabel(g, inner.Bottom - gap);
+				DrawXTitle(g, inner.Bottom - gap);
 			if (xUnit.Height > 0)
-				DrawBottomLabel(g, plotArea.Right, inner.Bottom - gap);
+				DrawXUnit(g, plotArea.Right, inner.Bottom - gap);
 			if (yText[0].Width > 0)
-				DrawLeftLabels(g, inner.Left + gap, 0);
+				DrawYTitle(g, inner.Left + gap, 0);
 			if (yText[1].Width > 0)
-				DrawLeftLabels(g, inner.Right - legendRect.Width - gap - YTitleTexts[1].Location.X, 1);
+				DrawYTitle(g, inner.Right - legendRect.Width - gap - YTitleTexts[1].Location.X, 1);
 			if (yUnit[0].Height > 0)
-				DrawBottomLabels(g, inner.Top + gap / 2, inner.Left + gap, 0);
+				DrawYUnit(g, inner.Top + gap / 2, inner.Left + gap, 0);
 			if (yUnit[1].Height > 0)
-				DrawBottomLabels(g, inner.Top + gap / 2, Layout.GetRight() - yUnit[1].Width, 1);
+				DrawYUnit(g, inner.Top + gap / 2, Layout.GetRight() - yUnit[1].Width, 1);
 
 			DrawBitmaps(g);
 

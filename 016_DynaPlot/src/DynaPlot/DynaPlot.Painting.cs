@@ -130,7 +130,7 @@ namespace DynaPlot
 				HighlightMarkerAt( lastMousePosition );
 		}
 
-		private void DrawSideLabel( Graphics graphics, int top, int left, int right )
+		private void DrawTitle( Graphics graphics, int top, int left, int right )
 		{
 			int i;
 			Point pt;
@@ -167,7 +167,7 @@ namespace DynaPlot
 			}
 			return;
 		}
-		private void DrawTopLabel( Graphics graphics, int ybase )
+		private void DrawXTitle( Graphics graphics, int ybase )
 		{
 			int i;
 			Point pt;
@@ -200,7 +200,7 @@ namespace DynaPlot
 			}
 			return;
 		}
-		private void DrawLeftLabels( Graphics graphics, int xpos, int index )
+		private void DrawYTitle( Graphics graphics, int xpos, int index )
 		{
 			int s;
 			ArrayList sArray = new ArrayList();
@@ -242,7 +242,7 @@ namespace DynaPlot
 			return;
 		}
 		
-		private void DrawBottomLabel( Graphics graphics, int xcenter, int ybase )
+		private void DrawXUnit( Graphics graphics, int xcenter, int ybase )
 		{
 			int ypos, xpos, i;
 			ArrayList sArray = new ArrayList();
@@ -272,7 +272,7 @@ namespace DynaPlot
 			}
 		} 
 
-		private void DrawBottomLabels( Graphics graphics, int ybase, int xpos, int index )
+		private void DrawYUnit( Graphics graphics, int ybase, int xpos, int index )
 		{
 			int ystart, i, assignedWidth;
 			Point pt;
