@@ -135,8 +135,7 @@ namespace DynaPlot
 			int i;
 			Point pt;
 			ArrayList sArray = new ArrayList();
-			char[] separators = new char[3]{ '\n', '\r', '\0' };
-			char[] delimiters = separators;
+			char[] delimiters = new char[3]{ '\n', '\r', '\0' };
 			SizeF size = new SizeF();
 			// Each line break character starts a new line, so a CR LF pair also yields an empty
 			// line between them.
@@ -172,11 +171,8 @@ namespace DynaPlot
 			int i;
 			Point pt;
 			ArrayList sArray = new ArrayList();
-			char[] delimiters;
 			SizeF size = new SizeF();
-			char[] separators = new char[3]{ '\n', '\r', '\0' };
-			char[] delimiters1 = separators;
-			delimiters = delimiters1;
+			char[] delimiters = new char[3]{ '\n', '\r', '\0' };
 			DataSeries.DrawingUtils.SplitIntoList( XTitleText.Text, sArray, delimiters );
 			int xstart = (plotArea.Right + plotArea.Left) / 2 + XTitleText.GetFramingRect().Width / 2;
 			int ystart = ybase - XTitleText.GetFramingRect().Height / 2;
@@ -204,13 +200,10 @@ namespace DynaPlot
 		{
 			int s;
 			ArrayList sArray = new ArrayList();
-			char[] delimiters;
 			int ystart, ytrack, width;
 			string str;
 
-			char[] separators = new char[3]{ '\n', '\r', '\0' };
-			char[] delimiters1 = separators;
-			delimiters = delimiters1;
+			char[] delimiters = new char[3]{ '\n', '\r', '\0' };
 
 			ystart = plotArea.Bottom;
 			ytrack = plotArea.Top;
@@ -246,12 +239,9 @@ namespace DynaPlot
 		{
 			int ypos, xpos, i;
 			ArrayList sArray = new ArrayList();
-			char[] delimiters;
 			Point pt;
 
-			char[] separators = new char[3]{ '\n', '\r', '\0' };
-			char[] delimiters1 = separators;
-			delimiters = delimiters1;
+			char[] delimiters = new char[3]{ '\n', '\r', '\0' };
 			DataSeries.DrawingUtils.SplitIntoList( this.XUnitText.Text, sArray, delimiters );
 				ypos = ybase - 
 					this.XUnitText.GetFramingRect().Height / 2 - 2;
@@ -277,11 +267,8 @@ namespace DynaPlot
 			int ystart, i, assignedWidth;
 			Point pt;
 			ArrayList sArray = new ArrayList();
-			char[] delimiters;
 			string str;
-			char[] separators = new char[3]{ '\n', '\r', '\0' };
-			char[] delimiters1 = separators;
-			delimiters = delimiters1;
+			char[] delimiters = new char[3]{ '\n', '\r', '\0' };
 
 			DataSeries.DrawingUtils.SplitIntoList( YUnitTexts[index].Text, sArray, delimiters );
 			xpos += YUnitTexts[index].GetFramingRect().Width / 2;
