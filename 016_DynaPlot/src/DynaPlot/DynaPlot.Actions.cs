@@ -50,7 +50,7 @@ namespace DynaPlot
 
 			// Rounds to the nearest multiple of lastX. With lastX 0.5, the value 3.7 gives
 			// floor(7.4 + 0.5) * 0.5 = 3.5.
-			if (AutoScaleSwitch.IsOn())
+			if (BitmapModeSwitch.IsOn())
 				value = Math.Floor(value / lastX + 0.5) * lastX;
 			return value;
 		}
@@ -89,7 +89,7 @@ namespace DynaPlot
 			}
 
 			// Snaps to a multiple of lastY, as the x conversion does.
-			if (AutoScaleSwitch.IsOn())
+			if (BitmapModeSwitch.IsOn())
 				retVal = Math.Floor(retVal / lastY + 0.5) * lastY;
 			return retVal;
 		}
@@ -458,7 +458,7 @@ namespace DynaPlot
 
 				case ActionType.ToggleBitmapMode:
 					if (!check_only)
-						AutoScaleSwitch.Toggle();
+						BitmapModeSwitch.Toggle();
 					ret = true;
 					break;
 
@@ -570,14 +570,14 @@ namespace DynaPlot
 		}
 
 		/// <summary>
-		/// Zooming out is unavailable while AutoScaleSwitch is on. ScaleChanged fires only when a
+		/// Zooming out is unavailable while BitmapModeSwitch is on. ScaleChanged fires only when a
 		/// history entry was actually restored.
 		/// </summary>
 		internal bool ZoomOut(bool check_only)
 		{
 			if (check_only)
-				return !AutoScaleSwitch.IsOn();
-			if (AutoScaleSwitch.IsOn() || !this.RestoreScaleHistory())
+				return !BitmapModeSwitch.IsOn();
+			if (BitmapModeSwitch.IsOn() || !this.RestoreScaleHistory())
 				return false;
 			else
 			{

@@ -262,7 +262,7 @@ namespace DynaPlot
 		internal void AutoScaleAxes()
 		{
 			// Autoscaling only runs while the switch is off.
-			if(!AutoScaleSwitch.IsOn())
+			if(!BitmapModeSwitch.IsOn())
 			{
 				ReconnectCurvesToAxes();
 				MergeLinkedAxisRanges();
@@ -271,7 +271,7 @@ namespace DynaPlot
 		}
 
 		internal void AutoScaleAxis(AxisType axistype){
-			if(!AutoScaleSwitch.IsOn())
+			if(!BitmapModeSwitch.IsOn())
 				AutoScaleSingleAxis(axistype);
 		}
 

@@ -139,7 +139,7 @@ namespace DynaPlot
   {
    if (dataBitmaps.Count==0)
     return true;
-   if (!AutoScaleSwitch.IsOn())
+   if (!BitmapModeSwitch.IsOn())
     return true;
 
    DataBitmap first = dataBitmaps[0];
@@ -179,7 +179,7 @@ namespace DynaPlot
 
    // Auto-scale draws the image at its own pixel size, anchored at the screen position of data
    // point (0,1).
-   if (AutoScaleSwitch.IsOn())
+   if (BitmapModeSwitch.IsOn())
    {
     rX[0]=0;
     rY[0]=0;

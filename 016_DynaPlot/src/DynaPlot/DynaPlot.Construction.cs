@@ -39,7 +39,7 @@ namespace DynaPlot
 			XAxis.StringFrom = YAxes[0].StringFrom = YAxes[1].StringFrom = "-1.1";
 			XAxis.StringTo = YAxes[0].StringTo = YAxes[1].StringTo = "21";
 			ActiveAxis = new ActiveYAxis(Context);
-			AutoScaleSwitch = new ToggleSwitch(false, SetSwitchState);
+			BitmapModeSwitch = new ToggleSwitch(false, SetSwitchState);
 			legendSwitch = new ToggleSwitch(false, SetSwitchState);
 			legendEntries = new HitTestCollection();
 			legend = new Legend(legendEntries, legendSwitch);

@@ -63,7 +63,7 @@ namespace DynaPlot
 
       // Rounds to the nearest multiple of the grid step, e.g. x = 7.4 with lastX = 2 gives
       // floor(3.7 + 0.5) * 2 = 8.
-      if (AutoScaleSwitch.IsOn())
+      if (BitmapModeSwitch.IsOn())
       {
         x = Math.Floor(x / lastX + 0.5) * lastX;
         y = Math.Floor(y / lastY + 0.5) * lastY;
@@ -103,7 +103,7 @@ namespace DynaPlot
 
       // Snapping runs again after the new position is chosen, so even a locked cursor lands on the
       // grid.
-      if (AutoScaleSwitch.IsOn())
+      if (BitmapModeSwitch.IsOn())
       {
         x = Math.Floor(x / lastX + 0.5) * lastX;
         y = Math.Floor(y / lastY + 0.5) * lastY;
@@ -170,7 +170,7 @@ namespace DynaPlot
           y = y + delta;
         }
 
-        if (AutoScaleSwitch.IsOn())
+        if (BitmapModeSwitch.IsOn())
         {
           x = Math.Floor(x / lastX + 0.5) * lastX;
           y = Math.Floor(y / lastY + 0.5) * lastY;
@@ -399,7 +399,7 @@ namespace DynaPlot
         Cursors.cursorStates[Cursors.activeIndex].m_nLockIndex = nIndex;
         Cursors.cursorStates[Cursors.activeIndex].m_nLockedToCurve = nCurve;
 
-        if (AutoScaleSwitch.IsOn())
+        if (BitmapModeSwitch.IsOn())
         {
           x = Math.Floor(x / lastX + 0.5) * lastX;
           y = Math.Floor(y / lastY + 0.5) * lastY;

@@ -47,7 +47,7 @@ namespace DynaPlot
 		internal BoolChangedHandler Context;
 		private System.Threading.TimerCallback timerCallback;
 		private ToggleSwitch legendSwitch;
-		internal ToggleSwitch AutoScaleSwitch;
+		internal ToggleSwitch BitmapModeSwitch;
 		internal ActiveYAxis ActiveAxis;
 		internal PenStyle primaryStyle;
 		internal PenStyle secondaryStyle;

@@ -87,9 +87,9 @@ namespace DynaPlot
 		private bool BeginMouseZoom(Point point, bool checkOnly)
 		{
 			if (checkOnly)
-				return !isDragging && !cursorModeActive && !AutoScaleSwitch.IsOn();
+				return !isDragging && !cursorModeActive && !BitmapModeSwitch.IsOn();
 
-			if (isDragging || cursorModeActive || AutoScaleSwitch.IsOn())
+			if (isDragging || cursorModeActive || BitmapModeSwitch.IsOn())
 				return false;
 
 			isDragging = true;

@@ -390,7 +390,7 @@ namespace DynaPlot
 				SyncLinkedFloatingCursor(toggleSwitch.IsOn());
 				Refresh();
 			}
-			else if (toggleSwitch == AutoScaleSwitch)
+			else if (toggleSwitch == BitmapModeSwitch)
 			{
 				this.Refresh();
 			}

@@ -132,10 +132,10 @@ namespace DynaPlot
         private bool BeginSelection(bool checkOnly)
         {
             if (checkOnly)
-                return !isDragging && !cursorModeActive && !AutoScaleSwitch.IsOn();
+                return !isDragging && !cursorModeActive && !BitmapModeSwitch.IsOn();
 
             // A selection never starts during a drag, in cursor mode, or with auto scaling on.
-            if (isDragging || cursorModeActive || AutoScaleSwitch.IsOn())
+            if (isDragging || cursorModeActive || BitmapModeSwitch.IsOn())
                 return false;
 
             Cursor.Current = System.Windows.Forms.Cursors.Cross;

@@ -237,7 +237,7 @@ public class Axes
 	
 	public ToggleSwitch BitmapMode
 	{
-		get { return plot.AutoScaleSwitch; }
+		get { return plot.BitmapModeSwitch; }
 	}
 	
 	
