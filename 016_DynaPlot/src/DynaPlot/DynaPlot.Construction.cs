@@ -64,7 +64,7 @@ namespace DynaPlot
 			currentScale = new BoundingBox();
 			cursorXValues = new double[2];
 			cursorYValues = new double[2];
-			axisNames = new string[3];
+			cursorTextLines = new string[3];
 			NumberFormats = new string[] { "0.0", "0.0" };
 			UnitSymbol = "0.0";
 

@@ -341,7 +341,7 @@ namespace DynaPlot
         if (Cursors.ShownCount == 0)
         {
           Cursors.ShownCount = 1;
-          axisNames[0] = "";
+          cursorTextLines[0] = "";
           Cursors.activeIndex = 0;
 
           nCurve = -1;
@@ -364,8 +364,8 @@ namespace DynaPlot
         }
         else
         {
-          axisNames[1] = "";
-          axisNames[2] = "";
+          cursorTextLines[1] = "";
+          cursorTextLines[2] = "";
           Cursors.ShownCount = 2;
           Cursors.activeIndex = 1;
 

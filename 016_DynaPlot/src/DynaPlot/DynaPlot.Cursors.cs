@@ -48,7 +48,7 @@ namespace DynaPlot
 
 		/// <summary>
 		/// Composes the cursor read-out (one line per cursor and the delta line, on one to three
-		/// lines as MeasureLegendColumns finds room in the plot) and draws it at the top left of
+		/// lines as CountCursorTextLines finds room in the plot) and draws it at the top left of
 		/// the plot. Without g it is drawn over the plot on the screen.
 		/// </summary>
 		private void PaintCursorLabels(Graphics g)
@@ -57,32 +57,32 @@ namespace DynaPlot
 			if (cursorSet.ShownCount > 0)
 			{
 				// Measuring asks for the texts (raising NeedCursorText and NeedCursorDeltaText)
-				// and leaves them in axisNames; before the first layout there is no font yet.
+				// and leaves them in cursorTextLines; before the first layout there is no font yet.
 				int textLines = 3;
 				if (InfoText.Font != null)
 				{
 					Graphics canvas = g ?? CreateGraphics();
-					textLines = MeasureLegendColumns(plotArea, canvas);
+					textLines = CountCursorTextLines(plotArea, canvas);
 					if (g == null)
 						canvas.Dispose();
 				}
 				else
 				{
-					FilterAxisLabels(0);
+					BuildCursorText(0);
 					if (cursorSet.ShownCount == 2)
 					{
-						FilterAxisLabels(1);
-						FilterAxisLabels(2);
+						BuildCursorText(1);
+						BuildCursorText(2);
 					}
 				}
 				if (cursorSet.ShownCount == 1)
-					lines = new string[] { axisNames[0] };
+					lines = new string[] { cursorTextLines[0] };
 				else if (textLines == 1)
-					lines = new string[] { axisNames[0] + "    " + axisNames[1] + "    " + axisNames[2] };
+					lines = new string[] { cursorTextLines[0] + "    " + cursorTextLines[1] + "    " + cursorTextLines[2] };
 				else if (textLines == 2)
-					lines = new string[] { axisNames[0] + "    " + axisNames[1], axisNames[2] };
+					lines = new string[] { cursorTextLines[0] + "    " + cursorTextLines[1], cursorTextLines[2] };
 				else
-					lines = new string[] { axisNames[0], axisNames[1], axisNames[2] };
+					lines = new string[] { cursorTextLines[0], cursorTextLines[1], cursorTextLines[2] };
 			}
 			cursorLabelLines = lines;
 			if (g != null)
@@ -128,9 +128,9 @@ namespace DynaPlot
 		/// <summary>
 		/// Cursor text: line 0 for the first cursor, 1 for the second, 2 for the difference
 		/// between them. A NeedCursorText or NeedCursorDeltaText handler may replace it; the result
-		/// is kept in axisNames[line].
+		/// is kept in cursorTextLines[line].
 		/// </summary>
-		private string FilterAxisLabels(int line)
+		private string BuildCursorText(int line)
 		{
 			string text;
 			if (line < 2)
@@ -149,7 +149,7 @@ namespace DynaPlot
 				OnNeedCursorDeltaText(first.m_nLockIndex, second.m_nLockIndex, first.m_OldX, second.m_OldX, first.m_OldY, second.m_OldY,
 					(cursorSet.activeIndex == 0) ? LockPen.Color : CursorPen.Color, (cursorSet.activeIndex == 1) ? LockPen.Color : CursorPen.Color, ref text);
 			}
-			axisNames[line] = text;
+			cursorTextLines[line] = text;
 			return text;
 		}
 

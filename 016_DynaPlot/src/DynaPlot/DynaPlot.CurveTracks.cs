@@ -149,24 +149,24 @@ namespace DynaPlot
 			return nMinIndex;
 		}
 
-		private int MeasureLegendColumns(System.Drawing.Rectangle marginSize, Graphics canvas)
+		private int CountCursorTextLines(System.Drawing.Rectangle marginSize, Graphics canvas)
 		{
 			int textLines = 1;
 			if(this.cursorSet.ShownCount > 0)
 			{
 				SizeF sizeF;
-				string s = FilterAxisLabels(0);
+				string s = BuildCursorText(0);
 				// The widths of the cursor labels are only measured when exactly two cursors are
 				// shown; otherwise one line is kept.
 				if(this.cursorSet.ShownCount == 2)
 				{
-					string s2 = FilterAxisLabels(1);
+					string s2 = BuildCursorText(1);
 					sizeF = DrawingUtils.MeasureMultilineText(canvas, s + "    " + s2, this.InfoText.Font);
 					if(sizeF.Width > marginSize.Width)
 					{
 						textLines = 3;
 					}
-					string[] s5 = new string[]{s, "    ", s2, "    ", FilterAxisLabels(2)};
+					string[] s5 = new string[]{s, "    ", s2, "    ", BuildCursorText(2)};
 					sizeF = DrawingUtils.MeasureMultilineText(canvas, string.Concat(s5), this.InfoText.Font);
 					if(sizeF.Width > marginSize.Width)
 					{

@@ -76,7 +76,7 @@ namespace DynaPlot
 		private ErrorCode lastError;
 		private string UnitSymbol;
 		private string[] NumberFormats;
-		private string[] axisNames;
+		private string[] cursorTextLines;
 		private string[] cursorTexts;
 		private string footer;
 		private System.Drawing.Rectangle plotArea;
