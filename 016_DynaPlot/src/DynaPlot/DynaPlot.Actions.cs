@@ -242,28 +242,28 @@ namespace DynaPlot
 			{
 				case ActionType.ScrollUpBothAxes:
 					if (!check_only)
-						ret = HandleAction(ActionType.ScrollUp, false, true);
+						ret = ScrollView(ActionType.ScrollUp, false, true);
 					else
 						ret = true;
 					break;
 
 				case ActionType.ScrollDownBothAxes:
 					if (!check_only)
-						ret = HandleAction(ActionType.ScrollDown, false, true);
+						ret = ScrollView(ActionType.ScrollDown, false, true);
 					else
 						ret = true;
 					break;
 
 				case ActionType.ScrollDownFastBothAxes:
 					if (!check_only)
-						ret = HandleAction(ActionType.ScrollDown, true, true);
+						ret = ScrollView(ActionType.ScrollDown, true, true);
 					else
 						ret = true;
 					break;
 
 				case ActionType.ScrollUpFastBothAxes:
 					if (!check_only)
-						ret = HandleAction(ActionType.ScrollUp, true, true);
+						ret = ScrollView(ActionType.ScrollUp, true, true);
 					else
 						ret = true;
 					break;
@@ -364,7 +364,7 @@ namespace DynaPlot
 					if (!check_only)
 						ret
 							=
-							HandleAction(ActionType.ScrollLeft, true, false);
+							ScrollView(ActionType.ScrollLeft, true, false);
 					else
 						ret = true;
 					break;
@@ -383,14 +383,14 @@ namespace DynaPlot
 
 				case ActionType.ScrollDown:
 					if (!check_only)
-						ret = HandleAction(ActionType.ScrollDown, false, false);
+						ret = ScrollView(ActionType.ScrollDown, false, false);
 					else
 						ret = true;
 					break;
 
 				case ActionType.ScrollDownFast:
 					if (!check_only)
-						ret = HandleAction(ActionType.ScrollDown, true, false);
+						ret = ScrollView(ActionType.ScrollDown, true, false);
 					else
 						ret = true;
 					break;
@@ -401,14 +401,14 @@ namespace DynaPlot
 
 				case ActionType.ScrollRightFast:
 					if (!check_only)
-						ret = HandleAction(ActionType.ScrollRight, true, false);
+						ret = ScrollView(ActionType.ScrollRight, true, false);
 					else
 						ret = true;
 					break;
 
 				case ActionType.ScrollUp:
 					if (!check_only)
-						ret = HandleAction(ActionType.ScrollUp, false, false);
+						ret = ScrollView(ActionType.ScrollUp, false, false);
 					else
 						ret = true;
 					break;
@@ -422,14 +422,14 @@ namespace DynaPlot
 
 				case ActionType.ScrollRight:
 					if (!check_only)
-						ret = HandleAction(ActionType.ScrollRight, false, false);
+						ret = ScrollView(ActionType.ScrollRight, false, false);
 					else
 						ret = true;
 					break;
 
 				case ActionType.ScrollUpFast:
 					if (!check_only)
-						ret = HandleAction(ActionType.ScrollUp, true, false);
+						ret = ScrollView(ActionType.ScrollUp, true, false);
 					else
 						ret = true;
 					break;
@@ -510,7 +510,7 @@ namespace DynaPlot
 
 				case ActionType.ScrollLeft:
 					if (!check_only)
-						ret = HandleAction(ActionType.ScrollLeft, false, false);
+						ret = ScrollView(ActionType.ScrollLeft, false, false);
 					else
 						ret = true;
 					break;

@@ -183,7 +183,7 @@ namespace DynaPlot
 			ApplyRange(xz,nActiveYAx);
 		}
 		
-		private bool HandleAction(ActionType zoom, bool bModifyOnlySelectedYAxis, bool bModifyOtherYAxis)
+		private bool ScrollView(ActionType direction, bool fast, bool bothYAxes)
 		{
 			int 					cWidth , cHeight;
 			int 					nLeft, nRight;
@@ -203,10 +203,10 @@ namespace DynaPlot
 			nTop 		= plotArea.Y;
 
 			// The step is a fraction of the plot size, with integer division. A width of 400 gives
-			// 400/40 = 10 pixels, or 400/2 = 200 pixels when only the selected axis moves. maxF
+			// 400/40 = 10 pixels, or 400/2 = 200 pixels for a fast scroll. maxF
 			// keeps it at 1 pixel or more.
 			scrollStep 	= 40;
-			if(bModifyOnlySelectedYAxis) scrollStep = 2;			
+			if(fast) scrollStep = 2;			
 
 			// The range is taken for both Y axes before the switch, so the other axis can be
 			// shifted by the same pixel amount.
@@ -214,7 +214,7 @@ namespace DynaPlot
 			zvOther = CreateRange(1 - ActiveAxis.Index);
 
 
-			switch(zoom)
+			switch(direction)
 			{
 				case ActionType.ScrollLeft:
 					zvActive.left = PixelToSnappedX((int)(nLeft - DrawingUtils.maxF(1d, cWidth / scrollStep)));
@@ -228,7 +228,7 @@ namespace DynaPlot
 					zvActive.top = PixelToSnappedY((int)(nTop - DrawingUtils.maxF(1d, cHeight / scrollStep)), ActiveAxis.Index);
 					zvActive.bottom = PixelToSnappedY((int)(nBottom - DrawingUtils.maxF(1d, cHeight / scrollStep)), ActiveAxis.Index);
 					bYChanged = true;
-					if(bModifyOtherYAxis)
+					if(bothYAxes)
 					{
 						zvOther.top = PixelToSnappedY((int)(nTop - DrawingUtils.maxF(1d, cHeight / scrollStep)), 1 - ActiveAxis.Index);
 						zvOther.bottom = PixelToSnappedY((int)(nBottom - DrawingUtils.maxF(1d, cHeight / scrollStep)), 1 - ActiveAxis.Index);
@@ -238,7 +238,7 @@ namespace DynaPlot
 					zvActive.top = PixelToSnappedY((int)(nTop + DrawingUtils.maxF(1d, cHeight / scrollStep)), ActiveAxis.Index);
 					zvActive.bottom = PixelToSnappedY((int)(nBottom + DrawingUtils.maxF(1d, cHeight / scrollStep)), ActiveAxis.Index);
 					bYChanged = true;
-					if(bModifyOtherYAxis)
+					if(bothYAxes)
 					{
 						zvOther.top = PixelToSnappedY((int)(nTop + DrawingUtils.maxF(1d, cHeight / scrollStep)), 1 - ActiveAxis.Index);
 						zvOther.bottom = PixelToSnappedY((int)(nBottom + DrawingUtils.maxF(1d, cHeight / scrollStep)), 1 - ActiveAxis.Index);
@@ -252,7 +252,7 @@ namespace DynaPlot
 
 			// The other Y axis is only moved for vertical scrolls; horizontal scrolls leave it as
 			// it was.
-			if(bModifyOtherYAxis && bYChanged)
+			if(bothYAxes && bYChanged)
 				SetRange(zvOther, 1 - ActiveAxis.Index);
 
 			OnScaleChanged();

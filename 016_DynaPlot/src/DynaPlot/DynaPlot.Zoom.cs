@@ -195,13 +195,13 @@ namespace DynaPlot
             // When the step would push the frame past a border, the axis itself is scrolled in
             // that direction instead. The frame then moves only as far as the border allows.
             if (SelectionRect.Right + dx - plotArea.Right > 0)
-                HandleAction(ActionType.ScrollRight, false, alt);
+                ScrollView(ActionType.ScrollRight, false, alt);
             if (SelectionRect.Left + dx - plotArea.Left < 0)
-                HandleAction(ActionType.ScrollLeft, false, alt);
+                ScrollView(ActionType.ScrollLeft, false, alt);
             if (SelectionRect.Bottom + dy - plotArea.Bottom > 0)
-                HandleAction(ActionType.ScrollDown, false, alt);
+                ScrollView(ActionType.ScrollDown, false, alt);
             if (SelectionRect.Top + dy - plotArea.Top < 0)
-                HandleAction(ActionType.ScrollUp, false, alt);
+                ScrollView(ActionType.ScrollUp, false, alt);
 
             if (dx != 0)
             {
