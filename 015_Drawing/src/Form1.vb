@@ -68,6 +68,9 @@ Friend Class Form1
 
         ' The one-pixel offset keeps the text off the frame line.
         DrawingGraphics.DrawString("Hello World!", DrawingFont, DrawingBrush, DrawingRegion.X + 1, DrawingRegion.Y + 1)
+        DrawingBrush.Dispose()
+        DrawingFont.Dispose()
+        DrawingPen.Dispose()
 
     End Sub
 
