@@ -432,24 +432,24 @@ int right, int bottom, int top)
         private static byte ComputeOutcode(int x, int y, int
 left, int right, int bottom, int top)
         {
-            byte num = 0;
+            byte outcode = 0;
             if (x < left)
             {
-                num = 1;
+                outcode = 1;
             }
             else if (x > right)
             {
-                num = 2;
+                outcode = 2;
             }
             if (y < top)
             {
-                num = (byte) (num | 8);
+                outcode = (byte) (outcode | 8);
             }
             else if (y > bottom)
             {
-                num = (byte) (num | 4);
+                outcode = (byte) (outcode | 4);
             }
-            return num;
+            return outcode;
         }
     }
 }

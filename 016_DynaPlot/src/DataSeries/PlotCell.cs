@@ -135,18 +135,18 @@ namespace DataSeries
 			// dpi 300: 200 * 20 / 1000 = 4, the cap is 8 * 0.5 = 4, and the result is 4.
 			int    size  = DrawingUtils.minint(GetHeight(), GetWidth());
 			double scale = dpi / 600.0;
-			int    num   = size * BorderElement.SizingFactor / 1000;
+			int    thickness = size * BorderElement.SizingFactor / 1000;
 			// A zero-sized cell falls back to the scaled maximum instead of the proportional
 			// value.
-			if (size == 0 || num > BorderElement.MaxWidth * scale)
+			if (size == 0 || thickness > BorderElement.MaxWidth * scale)
 			{
-				num = (int)(BorderElement.MaxWidth * scale);
+				thickness = (int)(BorderElement.MaxWidth * scale);
 			}
-			if (num < 1)
+			if (thickness < 1)
 			{
-				num = 1;
+				thickness = 1;
 			}
-			return num;
+			return thickness;
 		}
 
 		internal void SetLeftAnchor(AnchorMode mode, int firstValue, SizeUnit firstUnit, int secondValue, SizeUnit secondUnit)
@@ -220,61 +220,61 @@ namespace DataSeries
 			// outer band, so a thickness of 5 gives outer 3 and inner 2.
 			int       innerThickness = thickness / 2;
 			int       outerThickness = thickness - innerThickness;
-			Pen outerPen;
-			Pen outerPen2;
-			Pen innerPen;
-			Pen innerPen2;
+			Pen outerTopLeftPen;
+			Pen outerBottomRightPen;
+			Pen innerTopLeftPen;
+			Pen innerBottomRightPen;
 			// Each style picks a pen pair per band, and the order within a pair gives the bevel
 			// direction. Swapping the first and second pen turns a raised look into a sunken one.
 			switch (BorderElement.Type)
 			{
 			case DynaPlot.BorderType.EtchedOut:
-				outerPen  = lightPen;
-				outerPen2 = mediumPen;
-				innerPen  = mediumPen;
-				innerPen2 = lightPen;
+				outerTopLeftPen     = lightPen;
+				outerBottomRightPen = mediumPen;
+				innerTopLeftPen     = mediumPen;
+				innerBottomRightPen = lightPen;
 				break;
 			case DynaPlot.BorderType.EtchedIn:
-				outerPen  = mediumPen;
-				outerPen2 = lightPen;
-				innerPen  = lightPen;
-				innerPen2 = mediumPen;
+				outerTopLeftPen     = mediumPen;
+				outerBottomRightPen = lightPen;
+				innerTopLeftPen     = lightPen;
+				innerBottomRightPen = mediumPen;
 				break;
 			case DynaPlot.BorderType.FrameOut:
-				outerPen  = fullPen;
-				outerPen2 = darkPen;
-				innerPen  = lightPen;
-				innerPen2 = mediumPen;
+				outerTopLeftPen     = fullPen;
+				outerBottomRightPen = darkPen;
+				innerTopLeftPen     = lightPen;
+				innerBottomRightPen = mediumPen;
 				break;
 			case DynaPlot.BorderType.Sunken:
-				outerPen  = mediumPen;
-				outerPen2 = lightPen;
-				innerPen  = mediumPen;
-				innerPen2 = lightPen;
+				outerTopLeftPen     = mediumPen;
+				outerBottomRightPen = lightPen;
+				innerTopLeftPen     = mediumPen;
+				innerBottomRightPen = lightPen;
 				break;
 			case DynaPlot.BorderType.Raised:
-				outerPen  = lightPen;
-				outerPen2 = mediumPen;
-				innerPen  = lightPen;
-				innerPen2 = mediumPen;
+				outerTopLeftPen     = lightPen;
+				outerBottomRightPen = mediumPen;
+				innerTopLeftPen     = lightPen;
+				innerBottomRightPen = mediumPen;
 				break;
 			case DynaPlot.BorderType.Plain:
-				outerPen  = fullPen;
-				outerPen2 = fullPen;
-				innerPen  = fullPen;
-				innerPen2 = fullPen;
+				outerTopLeftPen     = fullPen;
+				outerBottomRightPen = fullPen;
+				innerTopLeftPen     = fullPen;
+				innerBottomRightPen = fullPen;
 				break;
 			case DynaPlot.BorderType.FrameIn:
-				outerPen  = darkPen;
-				outerPen2 = fullPen;
-				innerPen  = mediumPen;
-				innerPen2 = lightPen;
+				outerTopLeftPen     = darkPen;
+				outerBottomRightPen = fullPen;
+				innerTopLeftPen     = mediumPen;
+				innerBottomRightPen = lightPen;
 				break;
 			default:
-				outerPen  = null;
-				outerPen2 = null;
-				innerPen  = null;
-				innerPen2 = null;
+				outerTopLeftPen     = null;
+				outerBottomRightPen = null;
+				innerTopLeftPen     = null;
+				innerBottomRightPen = null;
 				break;
 			}
 			// The fill covers the whole cell before the border is drawn, so the border paints over
@@ -291,14 +291,14 @@ namespace DataSeries
 			{
 				return;
 			}
-			PlotFrame.DrawTopLeftEdge(graphics, outerPen, outerRect, outerThickness);
-			PlotFrame.DrawBottomRightEdge(graphics, outerPen2, outerRect, outerThickness);
+			PlotFrame.DrawTopLeftEdge(graphics, outerTopLeftPen, outerRect, outerThickness);
+			PlotFrame.DrawBottomRightEdge(graphics, outerBottomRightPen, outerRect, outerThickness);
 			// The inner band starts where the outer band ends. The background image fills only
 			// what is left inside both bands.
 			Rectangle innerRect = outerRect;
 			innerRect.Inflate(-outerThickness, -outerThickness);
-			PlotFrame.DrawTopLeftEdge(graphics, innerPen, innerRect, innerThickness);
-			PlotFrame.DrawBottomRightEdge(graphics, innerPen2, innerRect, innerThickness);
+			PlotFrame.DrawTopLeftEdge(graphics, innerTopLeftPen, innerRect, innerThickness);
+			PlotFrame.DrawBottomRightEdge(graphics, innerBottomRightPen, innerRect, innerThickness);
 			DrawBackground(graphics, innerRect);
 		}
 
@@ -336,8 +336,8 @@ namespace DataSeries
 			Rectangle result = rect;
 			if (BorderElement.Type != DynaPlot.BorderType.None)
 			{
-				int num = BorderElement.ComputeWidth(rect, borderScale);
-				result.Inflate(-num, -num);
+				int borderWidth = BorderElement.ComputeWidth(rect, borderScale);
+				result.Inflate(-borderWidth, -borderWidth);
 				if (result.Width < 0 || result.Height < 0)
 				{
 					int resultLeft = result.Left;
