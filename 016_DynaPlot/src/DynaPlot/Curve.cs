@@ -193,17 +193,16 @@ namespace DynaPlot
 		{
 			Curve curve = (Curve)state;
 			LineStyle style = curve.PenStyle.Style;
-			LineStyle style2 = style;
-			if (style2 == LineStyle.Dash)
+			if (style == LineStyle.Dash)
 			{
-				style2 = LineStyle.Dot5;
+				style = LineStyle.Dot5;
 			}
 			else
 			{
-				style2 = LineStyle.Dash;
+				style = LineStyle.Dash;
 			}
-			curve.PenStyle.Style = style2;
-			curve.Segments.ApplyStyleExceptInvisible(style2);
+			curve.PenStyle.Style = style;
+			curve.Segments.ApplyStyleExceptInvisible(style);
 		}
 
 		// Properties
