@@ -105,6 +105,31 @@ namespace DynaPlot.Tests
 		}
 
 		[Fact]
+		public void EditsStayWhenAnotherAxisOrTextIsPickedAndEachTabWritesItsOwnAxis()
+		{
+			using (var form = new Form())
+			{
+				DynaPlot plot = ShownChart(form);
+				plot.Axes.XAxis.Labels.Clear();
+				plot.Axes.Y1Axis.Annotation = AnnotationType.Custom;
+				var dialog = new PropertiesEditorDialog(null, plot.Properties);
+				dialog.Show();
+				Find<TabControl>(dialog, "tabControl").SelectedIndex = 5;
+				Find<Button>(dialog, "button10").PerformClick();
+				Find<TextBox>(dialog, "fromTextBox").Text = "-5";
+				Find<ComboBox>(dialog, "axisComboBox").SelectedIndex = 1;
+				Find<TextBox>(dialog, "descriptorTextTextBox").Text = "Edited";
+				Find<ComboBox>(dialog, "textDescriptorComboBox").SelectedIndex = 1;
+				Find<ComboBox>(dialog, "labelAxisComboBox").SelectedIndex = 2;
+				Find<Button>(dialog, "button1").PerformClick();
+
+				Assert.Equal(-5.0, plot.Axes.XAxis.From);
+				Assert.Equal("Edited", plot.Chart.TextDescriptor[TextDescriptorId.Title].Text);
+				Assert.Equal(AnnotationType.Custom, plot.Axes.Y1Axis.Annotation);
+			}
+		}
+
+		[Fact]
 		public void AboutBoxesOpen()
 		{
 			string version = null;

@@ -124,6 +124,8 @@ namespace DynaPlot
 
 		private Axis currentAxis;
 
+		private Axis labelAxis;
+
 		private TextDescriptors textDescriptors;
 
 		private TextDescriptor currentTextDescriptor;
@@ -648,6 +650,10 @@ namespace DynaPlot
 		private void axisComboBox_SelectedIndexChanged(
 			object sender, System.EventArgs e)
 		{
+			if (currentAxis != null)
+			{
+				SaveAxis();
+			}
 			switch (axisComboBox.SelectedIndex)
 			{
 			case 1:
@@ -741,6 +747,10 @@ namespace DynaPlot
 		private void textDescriptorComboBox_SelectedIndexChanged(
 			object sender, System.EventArgs e)
 		{
+			if (currentTextDescriptor != null)
+			{
+				SaveTextDescriptor();
+			}
 			selectedTextDescriptorIndex = textDescriptorComboBox.SelectedIndex;
 			currentTextDescriptor = textDescriptors[(TextDescriptorId)selectedTextDescriptorIndex];
 			if (selectedTextDescriptorIndex >= 7)
@@ -895,15 +905,16 @@ namespace DynaPlot
 			labelGridLinesListBox.Items.Clear();
 			labelTickMarksListBox.Items.Clear();
 			labelPrioritiesListBox.Items.Clear();
-			int labelCount = currentAxis.Labels.Count;
+			selectedLabelIndex = -1;
+			int labelCount = labelAxis.Labels.Count;
 			for (int i = 0; i < labelCount; i++)
 			{
-				labelTextsListBox.Items.Add(currentAxis.Labels[i].Text);
-				labelPositionsListBox.Items.Add(currentAxis.Labels[i].Position.ToString(
+				labelTextsListBox.Items.Add(labelAxis.Labels[i].Text);
+				labelPositionsListBox.Items.Add(labelAxis.Labels[i].Position.ToString(
 				                                    DrawingUtils.InvariantNumberFormat));
-				labelGridLinesListBox.Items.Add(currentAxis.Labels[i].Gridline);
-				labelTickMarksListBox.Items.Add(currentAxis.Labels[i].TickMark);
-				labelPrioritiesListBox.Items.Add(currentAxis.Labels[i].Priority);
+				labelGridLinesListBox.Items.Add(labelAxis.Labels[i].Gridline);
+				labelTickMarksListBox.Items.Add(labelAxis.Labels[i].TickMark);
+				labelPrioritiesListBox.Items.Add(labelAxis.Labels[i].Priority);
 			}
 			if (labelCount != 0)
 			{
@@ -917,25 +928,29 @@ namespace DynaPlot
 		private void labelAxisComboBox_SelectedIndexChanged(
 			object sender, System.EventArgs e)
 		{
+			if (labelAxis != null)
+			{
+				SaveLabels();
+			}
 			switch (labelAxisComboBox.SelectedIndex)
 			{
 			case 0:
-				currentAxis = EditedProperties.owner.Axes.XAxis;
+				labelAxis = EditedProperties.owner.Axes.XAxis;
 				break;
 
 			case 1:
-				currentAxis = EditedProperties.owner.Axes.YAxis;
+				labelAxis = EditedProperties.owner.Axes.YAxis;
 				break;
 
 			case 2:
-				currentAxis = EditedProperties.owner.Axes.Y1Axis;
+				labelAxis = EditedProperties.owner.Axes.Y1Axis;
 				break;
 
 			default:
-				currentAxis = null;
+				labelAxis = null;
 				break;
 			}
-			if (currentAxis != null)
+			if (labelAxis != null)
 			{
 				LoadLabels();
 			}
@@ -1135,11 +1150,11 @@ namespace DynaPlot
 
 		private void SaveLabels()
 		{
-			currentAxis.Labels.Clear();
+			labelAxis.Labels.Clear();
 			for (int index = 0; index < labelTextsListBox.Items.Count; index++)
 			{
 				string text = (string)labelTextsListBox.Items[index];
-				Label label = currentAxis.Labels
+				Label label = labelAxis.Labels
 				              .Add(text, double.Parse((string)labelPositionsListBox.Items[index],
 				                                      DrawingUtils.InvariantNumberFormat));
 				label.Gridline = (GridLine)
