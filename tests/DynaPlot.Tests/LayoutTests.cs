@@ -66,6 +66,16 @@ namespace DynaPlot.Tests
 		}
 
 		[Fact]
+		public void ADateXAxisLeavesALinearYAxisBelowZeroAsSet()
+		{
+			var plot = NewPlot();
+			plot.Axes.YAxis.From = -10; plot.Axes.YAxis.To = -1;
+			plot.Axes.XAxis.From = Days(new DateTime(2020, 1, 1)); plot.Axes.XAxis.To = Days(new DateTime(2020, 2, 1));
+			plot.Axes.XAxis.Annotation = AnnotationType.DateTime;
+			Assert.Equal(-1.0, plot.Axes.YAxis.To);
+		}
+
+		[Fact]
 		public void AutoAnnotationPutsFormattedLabelsOnRoundStepsEitherWay()
 		{
 			var plot = NewPlot();

@@ -418,7 +418,7 @@ namespace DynaPlot
                 owner.YAxes[i].From=0;
               }//if
             }//if
-            if (owner.YAxes[i].To<0)
+            if (owner.YAxes[i].Annotation==AnnotationType.DateTime && owner.YAxes[i].To<0)
             {
               owner.YAxes[i].To=0;
             }//if
