@@ -95,13 +95,13 @@ namespace DataSeries
 		}
 
 		
-		internal static void TrimString(string text)
+		internal static void TrimString(ref string text)
 		{
 			text = text.Trim();
 		}
 
 		
-		internal static void NormalizeNumericString(string value)
+		internal static void NormalizeNumericString(ref string value)
 		{
 			if (value.IndexOf('.')>0 && value.IndexOf('e')<0)
 			{
@@ -304,7 +304,7 @@ namespace DataSeries
 		}
 
 		
-		internal static void SwapObjects(object first, object second)
+		internal static void SwapObjects(ref object first, ref object second)
 		{
 			object obj = first;
 			first = second;

@@ -464,8 +464,8 @@ namespace DynaPlot
 				s = val.ToString(UnitSymbol, DrawingUtils.InvariantNumberFormat);
 			}
 
-			DrawingUtils.TrimString(s);
-			DrawingUtils.NormalizeNumericString(s);
+			DrawingUtils.TrimString(ref s);
+			DrawingUtils.NormalizeNumericString(ref s);
 			return s;
 		}
 
@@ -516,8 +516,8 @@ namespace DynaPlot
 				return s;
 			}
 
-			DrawingUtils.TrimString(s);
-			DrawingUtils.NormalizeNumericString(s);
+			DrawingUtils.TrimString(ref s);
+			DrawingUtils.NormalizeNumericString(ref s);
 			return s;
 		}
 
